@@ -36,10 +36,10 @@ Public Class Signature
         Dim imgfileCLEAR As String
         Dim imgfilePlease As String
 
-        imgfileSign = Application.StartupPath & "\Sign.bmp"
-        imgfileOK = Application.StartupPath & "\OK.bmp"
-        imgfileCLEAR = Application.StartupPath & "\CLEAR.bmp"
-        imgfilePlease = Application.StartupPath & "\please.bmp"
+        imgfileSign = IO.Path.Combine(Application.StartupPath, "Sign.bmp")
+        imgfileOK = IO.Path.Combine(Application.StartupPath, "OK.bmp")
+        imgfileCLEAR = IO.Path.Combine(Application.StartupPath, "CLEAR.bmp")
+        imgfilePlease = IO.Path.Combine(Application.StartupPath, "please.bmp")
         Dim bm1 As New System.Drawing.Bitmap(imgfileSign)
         Dim bm2, bm3, bm4 As System.Drawing.Bitmap
 

@@ -303,7 +303,7 @@ Public Class SignatureForms
                 TryCast(oPDFDoc.AcroForm.Fields("date"), PDFEdit).Text = Today.ToShortDateString()
             End If
             If Not oPDFDoc.AcroForm.Fields("date_time") Is Nothing Then
-                TryCast(oPDFDoc.AcroForm.Fields("date_time"), PDFEdit).Text = Today.ToShortDateString() & " " & Today.ToShortTimeString()
+                TryCast(oPDFDoc.AcroForm.Fields("date_time"), PDFEdit).Text = Today.ToShortDateString() & " " & Now.ToShortTimeString()
             End If
             If Not oPDFDoc.AcroForm.Fields("day_of_month") Is Nothing Then
                 TryCast(oPDFDoc.AcroForm.Fields("day_of_month"), PDFEdit).Text = Today.Day.ToString
@@ -634,11 +634,11 @@ Public Class SignatureForms
         Dim pleasebm As Bitmap
 
         Dim wacomScreen As String = Application.StartupPath()
-        wacomScreen = wacomScreen + "\Sign4x5.bmp"
+        wacomScreen = IO.Path.Combine(wacomScreen, "Sign4x5.bmp")
         sigbm = New Bitmap(wacomScreen)
-        okbm = New Bitmap(Application.StartupPath + "\OK.bmp")
-        clearbm = New Bitmap(Application.StartupPath + "\CLEAR.bmp")
-        pleasebm = New Bitmap(Application.StartupPath + "\please.bmp")
+        okbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "OK.bmp"))
+        clearbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "CLEAR.bmp"))
+        pleasebm = New Bitmap(IO.Path.Combine(Application.StartupPath, "please.bmp"))
 
         sign = sigbm.GetHbitmap()
         ok = okbm.GetHbitmap()
@@ -752,11 +752,11 @@ Public Class SignatureForms
         Dim pleasebm As Bitmap
 
         Dim wacomScreen As String = Application.StartupPath()
-        wacomScreen = wacomScreen + "\Sign1x5.bmp"
+        wacomScreen = IO.Path.Combine(wacomScreen, "Sign1x5.bmp")
         sigbm = New Bitmap(wacomScreen)
-        okbm = New Bitmap(Application.StartupPath + "\OK.bmp")
-        clearbm = New Bitmap(Application.StartupPath + "\CLEAR.bmp")
-        pleasebm = New Bitmap(Application.StartupPath + "\please.bmp")
+        okbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "OK.bmp"))
+        clearbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "CLEAR.bmp"))
+        pleasebm = New Bitmap(IO.Path.Combine(Application.StartupPath, "please.bmp"))
 
         sign = sigbm.GetHbitmap()
         ok = okbm.GetHbitmap()
@@ -855,11 +855,11 @@ Public Class SignatureForms
         Dim pleasebm As Bitmap
 
         Dim wacomScreen As String = Application.StartupPath()
-        wacomScreen = wacomScreen + "\Sign4x3.bmp"
+        wacomScreen = IO.Path.Combine(wacomScreen, "Sign4x3.bmp")
         sigbm = New Bitmap(wacomScreen)
-        okbm = New Bitmap(Application.StartupPath + "\OK.bmp")
-        clearbm = New Bitmap(Application.StartupPath + "\CLEAR.bmp")
-        pleasebm = New Bitmap(Application.StartupPath + "\please.bmp")
+        okbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "OK.bmp"))
+        clearbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "CLEAR.bmp"))
+        pleasebm = New Bitmap(IO.Path.Combine(Application.StartupPath, "please.bmp"))
 
         sign = sigbm.GetHbitmap()
         ok = okbm.GetHbitmap()

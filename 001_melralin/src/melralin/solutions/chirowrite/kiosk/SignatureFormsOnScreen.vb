@@ -214,7 +214,7 @@ Public Class SignatureFormsOnScreen
             End If
 
             If Not vDoc.AcroForm.Fields("date_time") Is Nothing Then
-                TryCast(vDoc.AcroForm.Fields("date_time"), PDFEdit).Text = Today.ToShortDateString & " " & Today.ToShortTimeString
+                TryCast(vDoc.AcroForm.Fields("date_time"), PDFEdit).Text = Today.ToShortDateString & " " & Now.ToShortTimeString
             End If
 
             If Not vDoc.AcroForm.Fields("day_of_month") Is Nothing Then
