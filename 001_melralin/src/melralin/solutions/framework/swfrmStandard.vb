@@ -17,7 +17,7 @@ Namespace melralin.solutions.swfrmStandard
         Public Property bManualSave As Boolean
         Public Property ColorCheckedControls As Boolean
         Public Property bInkOverlayEnable As Boolean = True
-        Public inkForm As Object
+        Public inkForm As New Microsoft.Ink.Ink
         Public ReadOnly ErrorMessages As New List(Of String)
 
         ' Whether LoadRecord found no row and made a new one.
