@@ -1,0 +1,529 @@
+// Stand-in for Microsoft SQL Server's network side: one client connection speaking TDS 7.4 as
+// System.Data.SqlClient (also Mono's) uses it, without encryption. Requests are handed to TsqlRunner.
+using System.Net.Sockets;
+using System.Text;
+
+namespace SqlServerStandIn;
+
+sealed class TdsSession
+{
+    const int PacketSize = 4096;
+    const ushort DoneMore = 0x01, DoneError = 0x02, DoneCount = 0x10, DoneAttn = 0x20;
+    static readonly byte[] Collation = { 0x09, 0x04, 0xD0, 0x00, 0x34 };
+    static readonly Encoding Ansi = CodePagesEncoding();
+
+    readonly NetworkStream _stream;
+    readonly TsqlRunner _runner;
+
+    public TdsSession(TcpClient client, TsqlRunner runner)
+    {
+        _stream = client.GetStream();
+        _runner = runner;
+    }
+
+    static Encoding CodePagesEncoding()
+    {
+        Encoding.RegisterProvider(CodePagesEncodingProvider.Instance);
+        return Encoding.GetEncoding(1252);
+    }
+
+    public void Run()
+    {
+        while (true)
+        {
+            var (type, payload) = ReadMessage();
+            if (payload == null)
+            {
+                return;
+            }
+            switch (type)
+            {
+                case 0x12: SendPrelogin(); break;
+                case 0x10: SendLoginAck(); break;
+                case 0x01: Execute(Encoding.Unicode.GetString(payload, HeadersLength(payload), payload.Length - HeadersLength(payload)), null); break;
+                case 0x03: HandleRpc(payload); break;
+                case 0x0E: HandleTransaction(payload); break;
+                case 0x06: Send(Done(0, DoneAttn, 0)); break;
+                default: SendError($"TDS packet type 0x{type:X2} is not supported by the stand-in."); break;
+            }
+        }
+    }
+
+    (byte, byte[]) ReadMessage()
+    {
+        var body = new MemoryStream();
+        byte type = 0;
+        var header = new byte[8];
+        while (true)
+        {
+            if (!ReadExactly(header))
+            {
+                return (0, null);
+            }
+            type = header[0];
+            var data = new byte[((header[2] << 8) | header[3]) - 8];
+            if (!ReadExactly(data))
+            {
+                return (0, null);
+            }
+            body.Write(data);
+            if ((header[1] & 0x01) != 0)
+            {
+                return (type, body.ToArray());
+            }
+        }
+    }
+
+    bool ReadExactly(byte[] buffer)
+    {
+        try
+        {
+            _stream.ReadExactly(buffer);
+            return true;
+        }
+        catch (Exception e) when (e is IOException or EndOfStreamException)
+        {
+            return false;
+        }
+    }
+
+    static int HeadersLength(byte[] payload) => BitConverter.ToInt32(payload, 0);
+
+    void Send(byte[] tokens)
+    {
+        var offset = 0;
+        byte packetId = 1;
+        do
+        {
+            var chunk = Math.Min(PacketSize - 8, tokens.Length - offset);
+            var packet = new byte[chunk + 8];
+            packet[0] = 0x04;
+            packet[1] = (byte)(offset + chunk >= tokens.Length ? 0x01 : 0x00);
+            packet[2] = (byte)(packet.Length >> 8);
+            packet[3] = (byte)packet.Length;
+            packet[6] = packetId++;
+            Array.Copy(tokens, offset, packet, 8, chunk);
+            _stream.Write(packet);
+            offset += chunk;
+        }
+        while (offset < tokens.Length);
+    }
+
+    void SendPrelogin()
+    {
+        // VERSION 14.0.4000, ENCRYPTION = NOT_SUP, INSTOPT, THREADID (empty), MARS off.
+        byte[][] values = { new byte[] { 14, 0, 0x0F, 0xA0, 0, 0 }, new byte[] { 0x02 }, new byte[] { 0 }, Array.Empty<byte>(), new byte[] { 0 } };
+        var w = new MemoryStream();
+        var offset = values.Length * 5 + 1;
+        for (var i = 0; i < values.Length; i++)
+        {
+            w.Write(new[] { (byte)i, (byte)(offset >> 8), (byte)offset, (byte)(values[i].Length >> 8), (byte)values[i].Length });
+            offset += values[i].Length;
+        }
+        w.WriteByte(0xFF);
+        foreach (var v in values)
+        {
+            w.Write(v);
+        }
+        Send(w.ToArray());
+    }
+
+    void SendLoginAck()
+    {
+        var w = new TokenWriter();
+        w.Byte(0xE3);
+        w.UShort(1 + 1 + Collation.Length + 1);
+        w.Byte(7);
+        w.Byte((byte)Collation.Length);
+        w.Bytes(Collation);
+        w.Byte(0);
+        var name = "Microsoft SQL Server";
+        w.Byte(0xAD);
+        w.UShort(1 + 4 + 1 + name.Length * 2 + 4);
+        w.Byte(1);
+        w.Bytes(new byte[] { 0x74, 0x00, 0x00, 0x04 });
+        w.BVarChar(name);
+        w.Bytes(new byte[] { 14, 0, 0x0F, 0xA0 });
+        w.Bytes(Done(0, 0, 0));
+        Send(w.ToArray());
+    }
+
+    void HandleTransaction(byte[] payload)
+    {
+        // TM_BEGIN_XACT / TM_COMMIT_XACT / TM_ROLLBACK_XACT: statements run straight away, so they only get a DONE.
+        Send(Done(0, 0, 0));
+    }
+
+    void HandleRpc(byte[] payload)
+    {
+        var r = new TdsReader(payload, HeadersLength(payload));
+        var nameLength = r.UShort();
+        if (nameLength != 0xFFFF)
+        {
+            SendError($"Stored procedure '{r.Unicode(nameLength)}' is not supported by the stand-in.");
+            return;
+        }
+        var procId = r.UShort();
+        if (procId != 10)
+        {
+            SendError($"RPC procedure id {procId} is not supported by the stand-in; only sp_executesql.");
+            return;
+        }
+        r.UShort();
+        var values = new List<(string Name, object Value)>();
+        while (!r.AtEnd && r.Peek() != 0xFF && r.Peek() != 0x80)
+        {
+            var paramName = r.Unicode(r.Byte());
+            r.Byte();
+            values.Add((paramName, r.TypedValue(Ansi)));
+        }
+        var vars = new Dictionary<string, object>();
+        for (var i = 2; i < values.Count; i++)
+        {
+            vars[values[i].Name.TrimStart('@').ToLowerInvariant()] = values[i].Value;
+        }
+        Execute(values.Count > 0 ? values[0].Value as string ?? "" : "", vars);
+    }
+
+    void Execute(string sql, Dictionary<string, object> vars)
+    {
+        var results = new List<StatementResult>();
+        string error = null;
+        try
+        {
+            _runner.Execute(sql, vars, results);
+        }
+        catch (TsqlException e)
+        {
+            error = e.Message;
+        }
+        var w = new TokenWriter();
+        foreach (var result in results)
+        {
+            if (result.Columns != null)
+            {
+                WriteResultSet(w, result);
+                w.Bytes(Done(DoneMore | DoneCount, 0xC1, result.Rows.Count));
+            }
+            else
+            {
+                w.Bytes(Done(DoneMore | DoneCount, result.Command, result.Count));
+            }
+        }
+        if (error != null)
+        {
+            WriteError(w, error);
+        }
+        w.Bytes(Done(error != null ? DoneError : (ushort)0, 0, 0));
+        Send(w.ToArray());
+    }
+
+    void SendError(string message)
+    {
+        var w = new TokenWriter();
+        WriteError(w, message);
+        w.Bytes(Done(DoneError, 0, 0));
+        Send(w.ToArray());
+    }
+
+    static void WriteError(TokenWriter w, string message)
+    {
+        var server = "127.0.0.1";
+        w.Byte(0xAA);
+        w.UShort(4 + 1 + 1 + 2 + message.Length * 2 + 1 + server.Length * 2 + 1 + 4);
+        w.Int(50000);
+        w.Byte(1);
+        w.Byte(16);
+        w.UShort(message.Length);
+        w.Unicode(message);
+        w.BVarChar(server);
+        w.BVarChar("");
+        w.Int(1);
+    }
+
+    static byte[] Done(ushort status, ushort command, long count)
+    {
+        var w = new TokenWriter();
+        w.Byte(0xFD);
+        w.UShort(status);
+        w.UShort(command);
+        w.Long(count);
+        return w.ToArray();
+    }
+
+    static void WriteResultSet(TokenWriter w, StatementResult result)
+    {
+        w.Byte(0x81);
+        w.UShort(result.Columns.Count);
+        foreach (var column in result.Columns)
+        {
+            w.Int(0);
+            w.UShort(0x0001);
+            switch (column.Type)
+            {
+                case ColumnType.Int: w.Byte(0x26); w.Byte(4); break;
+                case ColumnType.BigInt: w.Byte(0x26); w.Byte(8); break;
+                case ColumnType.Bit: w.Byte(0x68); w.Byte(1); break;
+                case ColumnType.Float: w.Byte(0x6D); w.Byte(8); break;
+                case ColumnType.Decimal: w.Byte(0x6A); w.Byte(17); w.Byte(38); w.Byte(4); break;
+                case ColumnType.DateTime: w.Byte(0x6F); w.Byte(8); break;
+                case ColumnType.NVarChar: w.Byte(0xE7); w.UShort(8000); w.Bytes(Collation); break;
+                case ColumnType.NText: w.Byte(0x63); w.Int(0x7FFFFFFE); w.Bytes(Collation); TableName(w, column.Table); break;
+                case ColumnType.Image: w.Byte(0x22); w.Int(0x7FFFFFFF); TableName(w, column.Table); break;
+            }
+            w.BVarChar(column.Name);
+        }
+        foreach (var row in result.Rows)
+        {
+            w.Byte(0xD1);
+            for (var i = 0; i < result.Columns.Count; i++)
+            {
+                WriteValue(w, result.Columns[i].Type, row[i]);
+            }
+        }
+    }
+
+    static void TableName(TokenWriter w, string table)
+    {
+        w.Byte(1);
+        w.UShort(table.Length);
+        w.Unicode(table);
+    }
+
+    static void WriteValue(TokenWriter w, ColumnType type, object value)
+    {
+        if (value == null)
+        {
+            switch (type)
+            {
+                case ColumnType.NVarChar: w.UShort(0xFFFF); break;
+                default: w.Byte(0); break;
+            }
+            return;
+        }
+        switch (type)
+        {
+            case ColumnType.Int: w.Byte(4); w.Int((int)(long)value); break;
+            case ColumnType.BigInt: w.Byte(8); w.Long((long)value); break;
+            case ColumnType.Bit: w.Byte(1); w.Byte((byte)((long)value != 0 ? 1 : 0)); break;
+            case ColumnType.Float: w.Byte(8); w.Bytes(BitConverter.GetBytes((double)value)); break;
+            case ColumnType.Decimal:
+                var bits = decimal.GetBits(decimal.Round((decimal)value * 10000m));
+                w.Byte(17);
+                w.Byte((byte)(bits[3] < 0 ? 0 : 1));
+                w.Int(bits[0]);
+                w.Int(bits[1]);
+                w.Int(bits[2]);
+                w.Int(0);
+                break;
+            case ColumnType.DateTime:
+                var date = (DateTime)value;
+                w.Byte(8);
+                w.Int((date.Date - new DateTime(1900, 1, 1)).Days);
+                w.Int((int)Math.Round(date.TimeOfDay.Ticks / (TimeSpan.TicksPerSecond / 300.0)));
+                break;
+            case ColumnType.NVarChar:
+                var text = Encoding.Unicode.GetBytes((string)value);
+                w.UShort(text.Length);
+                w.Bytes(text);
+                break;
+            case ColumnType.NText:
+            case ColumnType.Image:
+                var data = value as byte[] ?? Encoding.Unicode.GetBytes((string)value);
+                w.Byte(16);
+                w.Bytes(new byte[16 + 8]);
+                w.Int(data.Length);
+                w.Bytes(data);
+                break;
+        }
+    }
+}
+
+sealed class TokenWriter
+{
+    readonly MemoryStream _buffer = new();
+
+    public void Byte(byte value) => _buffer.WriteByte(value);
+    public void Bytes(byte[] value) => _buffer.Write(value);
+    public void UShort(int value) => _buffer.Write(BitConverter.GetBytes((ushort)value));
+    public void Int(int value) => _buffer.Write(BitConverter.GetBytes(value));
+    public void Long(long value) => _buffer.Write(BitConverter.GetBytes(value));
+    public void Unicode(string value) => _buffer.Write(Encoding.Unicode.GetBytes(value));
+
+    public void BVarChar(string value)
+    {
+        Byte((byte)value.Length);
+        Unicode(value);
+    }
+
+    public byte[] ToArray() => _buffer.ToArray();
+}
+
+sealed class TdsReader
+{
+    readonly byte[] _data;
+    int _pos;
+
+    public TdsReader(byte[] data, int start)
+    {
+        _data = data;
+        _pos = start;
+    }
+
+    public bool AtEnd => _pos >= _data.Length;
+    public byte Peek() => _data[_pos];
+    public byte Byte() => _data[_pos++];
+
+    public ushort UShort()
+    {
+        _pos += 2;
+        return BitConverter.ToUInt16(_data, _pos - 2);
+    }
+
+    public int Int()
+    {
+        _pos += 4;
+        return BitConverter.ToInt32(_data, _pos - 4);
+    }
+
+    public byte[] Bytes(int count)
+    {
+        var result = new byte[count];
+        Array.Copy(_data, _pos, result, 0, count);
+        _pos += count;
+        return result;
+    }
+
+    public string Unicode(int chars) => Encoding.Unicode.GetString(Bytes(chars * 2));
+
+    // Reads a parameter's TYPE_INFO and value and returns it as a value SQLite can bind.
+    public object TypedValue(Encoding ansi)
+    {
+        var type = Byte();
+        switch (type)
+        {
+            case 0x26: case 0x68: case 0x6D: case 0x6F: case 0x6E: case 0x24:
+                Byte();
+                return FixedValue(type, Byte());
+            case 0x6A: case 0x6C:
+                Byte();
+                Byte();
+                var scale = Byte();
+                var length = Byte();
+                if (length == 0)
+                {
+                    return null;
+                }
+                var positive = Byte() == 1;
+                var magnitude = new System.Numerics.BigInteger(Bytes(length - 1), isUnsigned: true);
+                var number = (double)magnitude / Math.Pow(10, scale);
+                return positive ? number : -number;
+            case 0x28:
+                return DateValue(Byte(), 0);
+            case 0x29: case 0x2A: case 0x2B:
+                var timeScale = Byte();
+                return DateValue(Byte(), timeScale, type);
+            case 0xA5: case 0xA7: case 0xAD: case 0xAF: case 0xE7: case 0xEF:
+                var maxLength = UShort();
+                var isText = type is 0xA7 or 0xAF or 0xE7 or 0xEF;
+                if (isText)
+                {
+                    Bytes(5);
+                }
+                var raw = maxLength == 0xFFFF ? Plp() : ShortValue();
+                return raw == null ? null : !isText ? raw : type is 0xE7 or 0xEF ? Encoding.Unicode.GetString(raw) : ansi.GetString(raw);
+            case 0x22: case 0x23: case 0x63:
+                Int();
+                if (type != 0x22)
+                {
+                    Bytes(5);
+                }
+                var size = Int();
+                if (size == -1)
+                {
+                    return null;
+                }
+                var bytes = Bytes(size);
+                return type == 0x22 ? bytes : type == 0x63 ? Encoding.Unicode.GetString(bytes) : ansi.GetString(bytes);
+            case 0x30: return (long)Byte();
+            case 0x34: return (long)(short)UShort();
+            case 0x38: return (long)Int();
+            case 0x7F: return BitConverter.ToInt64(Bytes(8), 0);
+            case 0x32: return (long)Byte();
+            case 0x3E: return BitConverter.ToDouble(Bytes(8), 0);
+            case 0x3D: return FixedValue(0x6F, 8);
+            case 0x1F: return null;
+            default:
+                throw new TsqlException($"Parameter type 0x{type:X2} is not supported by the stand-in.");
+        }
+    }
+
+    object FixedValue(byte type, int length)
+    {
+        if (length == 0)
+        {
+            return null;
+        }
+        var b = Bytes(length);
+        switch (type)
+        {
+            case 0x26: case 0x68:
+                return length switch { 1 => (long)b[0], 2 => (long)BitConverter.ToInt16(b, 0), 4 => (long)BitConverter.ToInt32(b, 0), _ => BitConverter.ToInt64(b, 0) };
+            case 0x6D:
+                return length == 4 ? BitConverter.ToSingle(b, 0) : BitConverter.ToDouble(b, 0);
+            case 0x6E:
+                var money = length == 4 ? BitConverter.ToInt32(b, 0) : ((long)BitConverter.ToInt32(b, 0) << 32) | BitConverter.ToUInt32(b, 4);
+                return money / 10000.0;
+            case 0x6F:
+                var date = length == 4
+                    ? new DateTime(1900, 1, 1).AddDays(BitConverter.ToUInt16(b, 0)).AddMinutes(BitConverter.ToUInt16(b, 2))
+                    : new DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(b, 0)).AddTicks((long)Math.Round(BitConverter.ToUInt32(b, 4) * (TimeSpan.TicksPerSecond / 300.0)));
+                return TsqlRunner.FormatDate(date);
+            default:
+                return new Guid(b).ToString();
+        }
+    }
+
+    object DateValue(int length, int scale, byte type = 0x28)
+    {
+        if (length == 0)
+        {
+            return null;
+        }
+        var b = Bytes(length);
+        var timeLength = type == 0x28 ? 0 : type == 0x2B ? length - 5 : type == 0x2A ? length - 3 : length;
+        long ticks = 0;
+        for (var i = timeLength - 1; i >= 0; i--)
+        {
+            ticks = (ticks << 8) | b[i];
+        }
+        ticks = (long)(ticks * Math.Pow(10, 7 - scale));
+        if (type == 0x29)
+        {
+            return new TimeSpan(ticks).ToString();
+        }
+        var days = b[timeLength] | (b[timeLength + 1] << 8) | (b[timeLength + 2] << 16);
+        return TsqlRunner.FormatDate(new DateTime(1, 1, 1).AddDays(days).AddTicks(ticks));
+    }
+
+    byte[] ShortValue()
+    {
+        var length = UShort();
+        return length == 0xFFFF ? null : Bytes(length);
+    }
+
+    byte[] Plp()
+    {
+        var total = BitConverter.ToUInt64(Bytes(8), 0);
+        if (total == ulong.MaxValue)
+        {
+            return null;
+        }
+        var result = new MemoryStream();
+        for (var chunk = Int(); chunk != 0; chunk = Int())
+        {
+            result.Write(Bytes(chunk));
+        }
+        return result.ToArray();
+    }
+}

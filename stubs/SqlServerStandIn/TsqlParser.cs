@@ -1,0 +1,584 @@
+// Stand-in for SQL Server's T-SQL parser: splits a batch into statements (T-SQL needs no semicolons), reads its
+// control flow, and rewrites the T-SQL spellings SQLite lacks (dbo., isnull, len, dateadd parts, TOP, CONVERT,
+// the database's own scalar functions such as dbo.offsetdate, and SQL Server column types in CREATE TABLE).
+using System.Text;
+
+namespace SqlServerStandIn;
+
+enum TokenKind { Word, Variable, String, Number, Blob, Symbol }
+
+sealed record Token(TokenKind Kind, string Text)
+{
+    public string Bare => Kind == TokenKind.Word && Text.StartsWith('[') ? Text[1..^1] : Text;
+
+    public bool Is(string word) => Kind == TokenKind.Word && string.Equals(Bare, word, StringComparison.OrdinalIgnoreCase);
+}
+
+abstract record Stmt;
+sealed record SqlStmt(List<Token> Tokens) : Stmt;
+sealed record BlockStmt(List<Stmt> Statements) : Stmt;
+sealed record IfStmt(List<Token> Condition, Stmt Then, Stmt Else) : Stmt;
+sealed record DeclareStmt(List<(string Name, List<Token> Init)> Variables) : Stmt;
+sealed record SetStmt(string Name, List<Token> Expression) : Stmt;
+sealed record FmtOnlyStmt(bool On) : Stmt;
+sealed record CreateFunctionStmt(string Name, List<string> Parameters, List<Token> Body, List<Token> Source) : Stmt;
+sealed record ReturnStmt : Stmt;
+sealed record NoOpStmt : Stmt;
+
+sealed partial class TsqlRunner
+{
+    static readonly string[] CharTypes = { "varchar", "nvarchar", "char", "nchar", "text", "ntext" };
+
+    public static List<Token> Tokenize(string sql)
+    {
+        var tokens = new List<Token>();
+        var i = 0;
+        while (i < sql.Length)
+        {
+            var c = sql[i];
+            var next = i + 1 < sql.Length ? sql[i + 1] : '\0';
+            if (char.IsWhiteSpace(c))
+            {
+                i++;
+            }
+            else if (c == '-' && next == '-')
+            {
+                while (i < sql.Length && sql[i] != '\n') i++;
+            }
+            else if (c == '/' && next == '*')
+            {
+                var end = sql.IndexOf("*/", i + 2, StringComparison.Ordinal);
+                i = end < 0 ? sql.Length : end + 2;
+            }
+            else if (c == '\'' || ((c == 'N' || c == 'n') && next == '\''))
+            {
+                i += c == '\'' ? 1 : 2;
+                var text = new StringBuilder();
+                while (i < sql.Length && !(sql[i] == '\'' && (i + 1 >= sql.Length || sql[i + 1] != '\'')))
+                {
+                    text.Append(sql[i]);
+                    i += sql[i] == '\'' ? 2 : 1;
+                }
+                if (i >= sql.Length)
+                {
+                    throw new TsqlException($"Unclosed quotation mark after the character string '{text}'.");
+                }
+                i++;
+                tokens.Add(new Token(TokenKind.String, text.ToString()));
+            }
+            else if (c == '[' || c == '"')
+            {
+                var end = sql.IndexOf(c == '[' ? ']' : '"', i + 1);
+                end = end < 0 ? sql.Length - 1 : end;
+                tokens.Add(new Token(TokenKind.Word, "[" + sql[(i + 1)..end] + "]"));
+                i = end + 1;
+            }
+            else if (c == '@')
+            {
+                var start = i;
+                i++;
+                while (i < sql.Length && (char.IsLetterOrDigit(sql[i]) || sql[i] is '_' or '@' or '#' or '$')) i++;
+                tokens.Add(new Token(TokenKind.Variable, sql[(start + 1)..i].ToLowerInvariant()));
+            }
+            else if (c == '0' && (next == 'x' || next == 'X'))
+            {
+                var start = i + 2;
+                i = start;
+                while (i < sql.Length && Uri.IsHexDigit(sql[i])) i++;
+                tokens.Add(new Token(TokenKind.Blob, sql[start..i]));
+            }
+            else if (char.IsDigit(c) || (c == '.' && char.IsDigit(next)))
+            {
+                var start = i;
+                while (i < sql.Length && (char.IsDigit(sql[i]) || sql[i] == '.')) i++;
+                if (i < sql.Length && sql[i] is 'e' or 'E' && i + 1 < sql.Length && (char.IsDigit(sql[i + 1]) || sql[i + 1] is '-' or '+'))
+                {
+                    i += 2;
+                    while (i < sql.Length && char.IsDigit(sql[i])) i++;
+                }
+                tokens.Add(new Token(TokenKind.Number, sql[start..i]));
+            }
+            else if (char.IsLetter(c) || c is '_' or '#')
+            {
+                var start = i;
+                while (i < sql.Length && (char.IsLetterOrDigit(sql[i]) || sql[i] is '_' or '#' or '$')) i++;
+                tokens.Add(new Token(TokenKind.Word, sql[start..i]));
+            }
+            else
+            {
+                var two = sql.Substring(i, Math.Min(2, sql.Length - i));
+                var symbol = two is "<>" or "!=" or "<=" or ">=" or "||" or "!<" or "!>" ? two : c.ToString();
+                tokens.Add(new Token(TokenKind.Symbol, symbol));
+                i += symbol.Length;
+            }
+        }
+        return tokens;
+    }
+
+    static string Render(IEnumerable<Token> tokens)
+    {
+        var text = new StringBuilder();
+        foreach (var token in tokens)
+        {
+            if (text.Length > 0)
+            {
+                text.Append(' ');
+            }
+            text.Append(token.Kind switch
+            {
+                TokenKind.String => "'" + token.Text.Replace("'", "''") + "'",
+                TokenKind.Variable => "@" + token.Text,
+                TokenKind.Blob => "X'" + token.Text + "'",
+                _ => token.Text,
+            });
+        }
+        return text.ToString();
+    }
+
+    // Finds the ')' that closes the '(' at open, and the arguments between them split at top-level commas.
+    static (int Close, List<List<Token>> Args) Arguments(List<Token> tokens, int open)
+    {
+        var args = new List<List<Token>> { new() };
+        var depth = 0;
+        for (var i = open; i < tokens.Count; i++)
+        {
+            var text = tokens[i].Kind == TokenKind.Symbol ? tokens[i].Text : "";
+            if (text == "(" && depth++ == 0)
+            {
+                continue;
+            }
+            if (text == ")" && --depth == 0)
+            {
+                return (i, args);
+            }
+            if (text == "," && depth == 1)
+            {
+                args.Add(new());
+                continue;
+            }
+            args[^1].Add(tokens[i]);
+        }
+        throw new TsqlException("Incorrect syntax: missing ')'.");
+    }
+
+    List<Token> Rewrite(List<Token> tokens, int depth = 0)
+    {
+        var result = new List<Token>();
+        for (var i = 0; i < tokens.Count; i++)
+        {
+            var token = tokens[i];
+            var next = i + 1 < tokens.Count ? tokens[i + 1] : null;
+            var isCall = next != null && next.Text == "(" && next.Kind == TokenKind.Symbol;
+            if (token.Is("dbo") && next?.Text == ".")
+            {
+                i++;
+            }
+            else if (token.Is("with") && isCall && i + 2 < tokens.Count && tokens[i + 2].Is("nolock"))
+            {
+                i = Arguments(tokens, i + 1).Close;
+            }
+            else if (token.Is("current_timestamp"))
+            {
+                result.AddRange(Tokenize("getdate()"));
+            }
+            else if (isCall && (token.Is("isnull") || token.Is("len") || token.Is("substring")))
+            {
+                result.Add(new Token(TokenKind.Word, token.Is("isnull") ? "ifnull" : token.Is("len") ? "length" : "substr"));
+            }
+            else if (isCall && (token.Is("dateadd") || token.Is("datediff") || token.Is("datepart")) && i + 2 < tokens.Count && tokens[i + 2].Kind == TokenKind.Word)
+            {
+                result.Add(token);
+                result.Add(next);
+                result.Add(new Token(TokenKind.String, tokens[i + 2].Bare));
+                i += 2;
+            }
+            else if (isCall && token.Is("convert"))
+            {
+                var (close, args) = Arguments(tokens, i + 1);
+                var inner = new List<Token> { new(TokenKind.Word, "cast"), next };
+                inner.AddRange(args[1]);
+                inner.Add(new Token(TokenKind.Word, "as"));
+                inner.AddRange(args[0].Where(t => !t.Is("max")));
+                inner.Add(tokens[close]);
+                result.AddRange(Rewrite(inner, depth));
+                i = close;
+            }
+            else if (isCall && _functions.TryGetValue(token.Bare, out var function) && depth < 10)
+            {
+                var (close, args) = Arguments(tokens, i + 1);
+                if (args.Count == 1 && args[0].Count == 0)
+                {
+                    args.Clear();
+                }
+                if (args.Count != function.Parameters.Count)
+                {
+                    throw new TsqlException($"An insufficient number of arguments were supplied for the function {function.Name}.");
+                }
+                var body = new List<Token> { new(TokenKind.Symbol, "(") };
+                foreach (var part in function.Body)
+                {
+                    var index = part.Kind == TokenKind.Variable ? function.Parameters.IndexOf(part.Text) : -1;
+                    if (index < 0)
+                    {
+                        body.Add(part);
+                        continue;
+                    }
+                    body.Add(new Token(TokenKind.Symbol, "("));
+                    body.AddRange(args[index]);
+                    body.Add(new Token(TokenKind.Symbol, ")"));
+                }
+                body.Add(new Token(TokenKind.Symbol, ")"));
+                result.AddRange(Rewrite(body, depth + 1));
+                i = close;
+            }
+            else
+            {
+                result.Add(token);
+            }
+        }
+        return result;
+    }
+
+    // CREATE TABLE in SQL Server spelling: drops what SQLite lacks and makes text columns compare case-insensitively.
+    static List<Token> RewriteDdl(List<Token> tokens)
+    {
+        var result = new List<Token>();
+        var isTable = tokens.Count > 1 && tokens[0].Is("create") && tokens[1].Is("table");
+        for (var i = 0; i < tokens.Count; i++)
+        {
+            var token = tokens[i];
+            if (token.Is("clustered") || token.Is("nonclustered"))
+            {
+                continue;
+            }
+            if (token.Is("identity") && i + 1 < tokens.Count && tokens[i + 1].Text == "(")
+            {
+                i = Arguments(tokens, i + 1).Close;
+                continue;
+            }
+            if (token.Is("dbo") && i + 1 < tokens.Count && tokens[i + 1].Text == ".")
+            {
+                i++;
+                continue;
+            }
+            result.Add(token);
+            if (isTable && token.Kind == TokenKind.Word && CharTypes.Any(token.Is) && i > 0 && tokens[i - 1].Kind == TokenKind.Word)
+            {
+                if (i + 1 < tokens.Count && tokens[i + 1].Text == "(")
+                {
+                    var close = Arguments(tokens, i + 1).Close;
+                    if (!tokens[i + 2].Is("max"))
+                    {
+                        result.AddRange(tokens.GetRange(i + 1, close - i));
+                    }
+                    i = close;
+                }
+                result.AddRange(Tokenize("collate nocase"));
+            }
+        }
+        return result;
+    }
+
+    // SELECT [DISTINCT] TOP n ... becomes SELECT ... LIMIT n.
+    static List<Token> MoveTopToLimit(List<Token> tokens)
+    {
+        var at = tokens.Count > 1 && tokens[1].Is("distinct") ? 2 : 1;
+        if (!tokens[0].Is("select") || tokens.Count <= at + 1 || !tokens[at].Is("top"))
+        {
+            return tokens;
+        }
+        var parens = tokens[at + 1].Text == "(";
+        var count = tokens[at + (parens ? 2 : 1)];
+        var result = tokens.Take(at).Concat(tokens.Skip(at + (parens ? 4 : 2))).ToList();
+        result.Add(new Token(TokenKind.Word, "limit"));
+        result.Add(count);
+        return result;
+    }
+
+    sealed class Parser
+    {
+        readonly List<Token> _t;
+        int _p;
+
+        public Parser(List<Token> tokens) => _t = tokens;
+
+        Token Peek(int offset = 0) => _p + offset < _t.Count ? _t[_p + offset] : null;
+
+        static bool IsStart(Token token) => token.Kind == TokenKind.Word && StatementStarts.Contains(token.Bare) || token.Text == ";" && token.Kind == TokenKind.Symbol;
+
+        public List<Stmt> ParseAll()
+        {
+            var result = new List<Stmt>();
+            while (_p < _t.Count)
+            {
+                var statement = ParseStatement();
+                if (statement != null)
+                {
+                    result.Add(statement);
+                }
+            }
+            return result;
+        }
+
+        Token Expect(string text)
+        {
+            var token = Peek() ?? throw new TsqlException($"Incorrect syntax: expected '{text}' at the end of the batch.");
+            if (!token.Is(text) && token.Text != text)
+            {
+                throw new TsqlException($"Incorrect syntax near '{token.Text}': expected '{text}'.");
+            }
+            _p++;
+            return token;
+        }
+
+        Stmt ParseStatement()
+        {
+            var token = Peek();
+            if (token.Kind == TokenKind.Symbol && token.Text == ";")
+            {
+                _p++;
+                return null;
+            }
+            if (token.Is("begin"))
+            {
+                if (Peek(1) != null && (Peek(1).Is("tran") || Peek(1).Is("transaction")))
+                {
+                    _p += 2;
+                    SkipName();
+                    return new NoOpStmt();
+                }
+                _p++;
+                var statements = new List<Stmt>();
+                while (Peek() != null && !Peek().Is("end"))
+                {
+                    var inner = ParseStatement();
+                    if (inner != null)
+                    {
+                        statements.Add(inner);
+                    }
+                }
+                Expect("end");
+                return new BlockStmt(statements);
+            }
+            if (token.Is("commit") || token.Is("rollback"))
+            {
+                _p++;
+                if (Peek() != null && (Peek().Is("tran") || Peek().Is("transaction") || Peek().Is("work")))
+                {
+                    _p++;
+                }
+                SkipName();
+                return new NoOpStmt();
+            }
+            if (token.Is("if"))
+            {
+                _p++;
+                var condition = Expression(false);
+                var then = ParseStatement();
+                while (Peek() != null && Peek().Text == ";" && Peek(1) != null && Peek(1).Is("else"))
+                {
+                    _p++;
+                }
+                Stmt otherwise = null;
+                if (Peek() != null && Peek().Is("else"))
+                {
+                    _p++;
+                    otherwise = ParseStatement();
+                }
+                return new IfStmt(condition, then, otherwise);
+            }
+            if (token.Is("declare"))
+            {
+                _p++;
+                var variables = new List<(string, List<Token>)>();
+                while (true)
+                {
+                    var name = Peek();
+                    if (name == null || name.Kind != TokenKind.Variable)
+                    {
+                        throw new TsqlException("Incorrect syntax near 'declare'.");
+                    }
+                    _p++;
+                    TypeName();
+                    List<Token> init = null;
+                    if (Peek()?.Text == "=")
+                    {
+                        _p++;
+                        init = Expression(true);
+                    }
+                    variables.Add((name.Text, init));
+                    if (Peek()?.Text != ",")
+                    {
+                        break;
+                    }
+                    _p++;
+                }
+                return new DeclareStmt(variables);
+            }
+            if (token.Is("set"))
+            {
+                _p++;
+                if (Peek()?.Kind == TokenKind.Variable)
+                {
+                    var name = Peek().Text;
+                    _p++;
+                    Expect("=");
+                    return new SetStmt(name, Expression(false));
+                }
+                var option = Expression(false);
+                if (option.Count == 2 && option[0].Is("fmtonly"))
+                {
+                    return new FmtOnlyStmt(option[1].Is("on"));
+                }
+                return new NoOpStmt();
+            }
+            if (token.Is("create") && Peek(1) != null && Peek(1).Is("function"))
+            {
+                return CreateFunction();
+            }
+            if (token.Is("print") || token.Is("use"))
+            {
+                _p++;
+                Expression(false);
+                return new NoOpStmt();
+            }
+            if (token.Is("go"))
+            {
+                _p++;
+                return new NoOpStmt();
+            }
+            if (token.Is("return"))
+            {
+                _p++;
+                return new ReturnStmt();
+            }
+            if (token.Is("select") || token.Is("insert") || token.Is("update") || token.Is("delete") || token.Is("with")
+                || token.Is("create") || token.Is("drop") || token.Is("alter") || token.Is("truncate"))
+            {
+                return new SqlStmt(Statement());
+            }
+            throw new TsqlException($"Incorrect syntax near '{token.Text}'.");
+        }
+
+        void SkipName()
+        {
+            if (Peek() != null && !IsStart(Peek()) && Peek().Kind is TokenKind.Word or TokenKind.Variable)
+            {
+                _p++;
+            }
+        }
+
+        void TypeName()
+        {
+            if (Peek() != null && Peek().Is("as"))
+            {
+                _p++;
+            }
+            _p++;
+            if (Peek()?.Text == "(")
+            {
+                _p = Arguments(_t, _p).Close + 1;
+            }
+        }
+
+        // Tokens of a condition or expression: up to the next statement keyword (or comma) outside parentheses.
+        List<Token> Expression(bool stopAtComma)
+        {
+            var result = new List<Token>();
+            int depth = 0, cases = 0;
+            while (Peek() != null)
+            {
+                var token = Peek();
+                if (depth == 0 && cases == 0 && (IsStart(token) || (stopAtComma && token.Text == ",")))
+                {
+                    break;
+                }
+                Track(token, ref depth, ref cases);
+                result.Add(token);
+                _p++;
+            }
+            return result;
+        }
+
+        static void Track(Token token, ref int depth, ref int cases)
+        {
+            if (token.Kind == TokenKind.Symbol)
+            {
+                depth += token.Text == "(" ? 1 : token.Text == ")" ? -1 : 0;
+            }
+            else if (token.Is("case"))
+            {
+                cases++;
+            }
+            else if (token.Is("end") && cases > 0)
+            {
+                cases--;
+            }
+        }
+
+        // One SELECT/INSERT/UPDATE/DELETE/DDL statement: INSERT ... SELECT, UPDATE ... SET and UNION stay in it.
+        List<Token> Statement()
+        {
+            var first = Peek();
+            var result = new List<Token> { first };
+            _p++;
+            bool insertSource = first.Is("insert"), updateSet = first.Is("update");
+            int depth = 0, cases = 0;
+            while (Peek() != null)
+            {
+                var token = Peek();
+                if (depth == 0 && cases == 0)
+                {
+                    var previous = result[^1];
+                    if (token.Is("select") && (insertSource || previous.Is("union") || previous.Is("all") || previous.Is("except") || previous.Is("intersect")))
+                    {
+                        insertSource = false;
+                    }
+                    else if (token.Is("set") && updateSet)
+                    {
+                        updateSet = false;
+                    }
+                    else if (IsStart(token))
+                    {
+                        break;
+                    }
+                    if (token.Is("values"))
+                    {
+                        insertSource = false;
+                    }
+                }
+                Track(token, ref depth, ref cases);
+                result.Add(token);
+                _p++;
+            }
+            return result;
+        }
+
+        Stmt CreateFunction()
+        {
+            var start = _p;
+            _p += 2;
+            if (Peek(1)?.Text == ".")
+            {
+                _p += 2;
+            }
+            var name = Peek().Bare;
+            _p++;
+            var parameters = new List<string>();
+            var (close, args) = Arguments(_t, _p);
+            foreach (var arg in args.Where(a => a.Count > 0))
+            {
+                parameters.Add(arg[0].Text);
+            }
+            _p = close + 1;
+            Expect("returns");
+            TypeName();
+            Expect("as");
+            Expect("begin");
+            Expect("return");
+            var body = Expression(false);
+            Expect("end");
+            return new CreateFunctionStmt(name, parameters, body, _t.GetRange(start, _p - start));
+        }
+    }
+}

@@ -1,0 +1,409 @@
+// Stand-in for SQL Server's query engine: runs the T-SQL the kiosk sends (several statements a batch, DECLARE,
+// SET and SELECT @v =, IF [NOT] EXISTS, BEGIN/END, ELSE, CREATE FUNCTION, sysobjects/syscolumns) on SQLite,
+// rewriting what SQLite spells otherwise. Datetimes are kept as text 'yyyy-MM-dd HH:mm:ss.fff'.
+using System.Globalization;
+using System.Text;
+using Microsoft.Data.Sqlite;
+
+namespace SqlServerStandIn;
+
+enum ColumnType { Int, BigInt, Bit, Float, Decimal, DateTime, NVarChar, NText, Image }
+
+sealed record ResultColumn(string Name, ColumnType Type, string Table);
+
+sealed class StatementResult
+{
+    public List<ResultColumn> Columns;
+    public List<object[]> Rows;
+    public ushort Command;
+    public long Count;
+}
+
+sealed class TsqlException : Exception
+{
+    public TsqlException(string message) : base(message)
+    {
+    }
+}
+
+sealed partial class TsqlRunner
+{
+    static readonly HashSet<string> StatementStarts = new(StringComparer.OrdinalIgnoreCase)
+    {
+        "select", "insert", "update", "delete", "if", "else", "begin", "end", "declare", "set", "while", "return",
+        "print", "create", "drop", "alter", "exec", "execute", "commit", "rollback", "go", "use", "truncate",
+    };
+
+    readonly object _lock = new();
+    readonly SqliteConnection _db;
+    readonly Dictionary<string, FunctionDef> _functions = new(StringComparer.OrdinalIgnoreCase);
+
+    sealed record FunctionDef(string Name, List<string> Parameters, List<Token> Body);
+
+    sealed class Context
+    {
+        public Dictionary<string, object> Vars;
+        public List<StatementResult> Results;
+        public bool FmtOnly;
+    }
+
+    public TsqlRunner(string path)
+    {
+        _db = new SqliteConnection(new SqliteConnectionStringBuilder { DataSource = path }.ToString());
+        _db.Open();
+        _db.CreateFunction("getdate", () => FormatDate(DateTime.Now), isDeterministic: false);
+        _db.CreateFunction<object, object, object, object>("dateadd", (part, n, date) => date is null or DBNull ? null : FormatDate(DateAdd((string)part, Convert.ToDouble(n, CultureInfo.InvariantCulture), ParseDate(date))));
+        _db.CreateFunction<object, object, object, object>("datediff", (part, a, b) => a is null or DBNull || b is null or DBNull ? null : DateDiff((string)part, ParseDate(a), ParseDate(b)));
+        _db.CreateFunction<object, object>("year", d => d is null or DBNull ? null : ParseDate(d).Year);
+        _db.CreateFunction<object, object>("month", d => d is null or DBNull ? null : ParseDate(d).Month);
+        _db.CreateFunction<object, object>("day", d => d is null or DBNull ? null : ParseDate(d).Day);
+        Run("create table if not exists standin_functions (name text primary key, source text)");
+        Run("create temp view sysobjects as select name as id, name, case type when 'table' then 'U' else 'V' end as xtype, " +
+            "case type when 'table' then 'U' else 'V' end as type from main.sqlite_master where type in ('table', 'view') and name not like 'sqlite%' and name <> 'standin_functions'");
+        Run("create temp view syscolumns as select m.name as id, p.name as name, p.cid + 1 as colid, p.type as type_name " +
+            "from main.sqlite_master m join pragma_table_info(m.name) p where m.type = 'table'");
+        using var cmd = _db.CreateCommand();
+        cmd.CommandText = "select source from standin_functions";
+        using var reader = cmd.ExecuteReader();
+        while (reader.Read())
+        {
+            var tokens = Tokenize(reader.GetString(0));
+            DefineFunction((CreateFunctionStmt)new Parser(tokens).ParseAll()[0], persist: false);
+        }
+    }
+
+    void Run(string sql)
+    {
+        using var cmd = _db.CreateCommand();
+        cmd.CommandText = sql;
+        cmd.ExecuteNonQuery();
+    }
+
+    public void Execute(string sql, Dictionary<string, object> parameters, List<StatementResult> results)
+    {
+        lock (_lock)
+        {
+            var context = new Context { Vars = new(parameters ?? new(), StringComparer.OrdinalIgnoreCase), Results = results };
+            try
+            {
+                var statements = new Parser(Tokenize(sql)).ParseAll();
+                foreach (var statement in statements)
+                {
+                    if (!RunStatement(statement, context))
+                    {
+                        break;
+                    }
+                }
+            }
+            catch (SqliteException e)
+            {
+                throw new TsqlException(e.Message);
+            }
+            catch (Exception e) when (e is FormatException or InvalidCastException or OverflowException)
+            {
+                throw new TsqlException(e.Message);
+            }
+        }
+    }
+
+    bool RunStatement(Stmt statement, Context context)
+    {
+        switch (statement)
+        {
+            case BlockStmt block:
+                foreach (var inner in block.Statements)
+                {
+                    if (!RunStatement(inner, context))
+                    {
+                        return false;
+                    }
+                }
+                return true;
+            case IfStmt branch:
+                var chosen = Convert.ToInt64(Scalar(Concat("select case when", branch.Condition, "then 1 else 0 end"), context)) == 1 ? branch.Then : branch.Else;
+                return chosen == null || RunStatement(chosen, context);
+            case DeclareStmt declare:
+                foreach (var (name, init) in declare.Variables)
+                {
+                    context.Vars[name] = init == null ? null : Scalar(Concat("select", init, null), context);
+                }
+                return true;
+            case SetStmt set:
+                if (!context.Vars.ContainsKey(set.Name))
+                {
+                    throw new TsqlException($"Must declare the scalar variable \"@{set.Name}\".");
+                }
+                context.Vars[set.Name] = Scalar(Concat("select", set.Expression, null), context);
+                return true;
+            case FmtOnlyStmt fmtOnly:
+                context.FmtOnly = fmtOnly.On;
+                return true;
+            case CreateFunctionStmt create:
+                DefineFunction(create, persist: true);
+                return true;
+            case ReturnStmt:
+                return false;
+            case SqlStmt sql:
+                RunSql(sql.Tokens, context);
+                return true;
+            default:
+                return true;
+        }
+    }
+
+    static List<Token> Concat(string before, List<Token> middle, string after)
+    {
+        var result = Tokenize(before);
+        result.AddRange(middle);
+        if (after != null)
+        {
+            result.AddRange(Tokenize(after));
+        }
+        return result;
+    }
+
+    object Scalar(List<Token> selectTokens, Context context)
+    {
+        var result = Query(selectTokens, context);
+        return result.Rows.Count == 0 ? null : VariableValue(result.Rows[0][0]);
+    }
+
+    static object VariableValue(object value) => value switch
+    {
+        DateTime date => FormatDate(date),
+        decimal number => (double)number,
+        _ => value,
+    };
+
+    void DefineFunction(CreateFunctionStmt create, bool persist)
+    {
+        _functions[create.Name] = new FunctionDef(create.Name, create.Parameters, create.Body);
+        if (persist)
+        {
+            using var cmd = _db.CreateCommand();
+            cmd.CommandText = "insert or replace into standin_functions (name, source) values (@name, @source)";
+            cmd.Parameters.AddWithValue("@name", create.Name);
+            cmd.Parameters.AddWithValue("@source", Render(create.Source));
+            cmd.ExecuteNonQuery();
+        }
+    }
+
+    void RunSql(List<Token> tokens, Context context)
+    {
+        var first = tokens[0];
+        if (first.Is("select") || first.Is("with"))
+        {
+            var start = 1;
+            while (start < tokens.Count && (tokens[start].Is("distinct") || tokens[start].Is("all")))
+            {
+                start++;
+            }
+            if (start + 1 < tokens.Count && tokens[start].Kind == TokenKind.Variable && tokens[start + 1].Text == "=")
+            {
+                AssignSelect(tokens, start, context);
+                return;
+            }
+            var result = Query(tokens, context);
+            if (context.FmtOnly)
+            {
+                result.Rows.Clear();
+            }
+            context.Results.Add(result);
+            return;
+        }
+        if (context.FmtOnly)
+        {
+            return;
+        }
+        if (first.Is("truncate"))
+        {
+            tokens = Concat("delete from", tokens.Skip(2).ToList(), null);
+        }
+        var isDdl = first.Is("create") || first.Is("drop") || first.Is("alter");
+        using var cmd = Command(isDdl ? RewriteDdl(tokens) : tokens, context);
+        var count = cmd.ExecuteNonQuery();
+        if (!isDdl)
+        {
+            var command = first.Is("insert") ? 0xC3 : first.Is("update") ? 0xC5 : 0xC4;
+            context.Results.Add(new StatementResult { Command = (ushort)command, Count = count });
+        }
+    }
+
+    void AssignSelect(List<Token> tokens, int start, Context context)
+    {
+        var names = new List<string>();
+        var select = Tokenize("select");
+        var depth = 0;
+        var i = start;
+        var expectName = true;
+        for (; i < tokens.Count; i++)
+        {
+            var token = tokens[i];
+            if (depth == 0 && (token.Is("from") || token.Is("where") || token.Is("order") || token.Is("group")))
+            {
+                break;
+            }
+            if (expectName)
+            {
+                names.Add(token.Text);
+                i++;
+                expectName = false;
+                continue;
+            }
+            depth += token.Text == "(" ? 1 : token.Text == ")" ? -1 : 0;
+            if (depth == 0 && token.Text == ",")
+            {
+                expectName = true;
+            }
+            select.Add(token);
+        }
+        select.AddRange(tokens.Skip(i));
+        foreach (var name in names.Where(n => !context.Vars.ContainsKey(n)))
+        {
+            throw new TsqlException($"Must declare the scalar variable \"@{name}\".");
+        }
+        foreach (var row in Query(select, context).Rows)
+        {
+            for (var n = 0; n < names.Count; n++)
+            {
+                context.Vars[names[n]] = VariableValue(row[n]);
+            }
+        }
+    }
+
+    StatementResult Query(List<Token> tokens, Context context)
+    {
+        tokens = MoveTopToLimit(tokens);
+        using var cmd = Command(tokens, context);
+        using var reader = cmd.ExecuteReader();
+        var declared = new string[reader.FieldCount];
+        var raw = new List<object[]>();
+        for (var i = 0; i < declared.Length; i++)
+        {
+            declared[i] = reader.GetDataTypeName(i);
+        }
+        while (reader.Read())
+        {
+            var row = new object[reader.FieldCount];
+            for (var i = 0; i < row.Length; i++)
+            {
+                row[i] = reader.IsDBNull(i) ? null : reader.GetValue(i);
+            }
+            raw.Add(row);
+        }
+        var result = new StatementResult { Columns = new(), Rows = raw };
+        for (var i = 0; i < declared.Length; i++)
+        {
+            var type = ColumnTypeOf(declared[i], raw.Select(r => r[i]));
+            var name = reader.GetName(i);
+            result.Columns.Add(new ResultColumn(IsIdentifier(name) ? name : "", type, "t"));
+            foreach (var row in raw)
+            {
+                row[i] = ConvertValue(row[i], type);
+            }
+        }
+        return result;
+    }
+
+    static bool IsIdentifier(string name) => name.Length > 0 && name.All(c => char.IsLetterOrDigit(c) || c == '_') && !char.IsDigit(name[0]);
+
+    SqliteCommand Command(List<Token> tokens, Context context)
+    {
+        tokens = Rewrite(tokens);
+        var cmd = _db.CreateCommand();
+        cmd.CommandText = Render(tokens);
+        foreach (var name in tokens.Where(t => t.Kind == TokenKind.Variable).Select(t => t.Text).Distinct())
+        {
+            if (!context.Vars.TryGetValue(name, out var value))
+            {
+                cmd.Dispose();
+                throw new TsqlException($"Must declare the scalar variable \"@{name}\".");
+            }
+            cmd.Parameters.AddWithValue("@" + name, value ?? DBNull.Value);
+        }
+        return cmd;
+    }
+
+    static ColumnType ColumnTypeOf(string declared, IEnumerable<object> values)
+    {
+        var d = (declared ?? "").ToLowerInvariant();
+        if (declared is not ("INTEGER" or "REAL" or "TEXT" or "BLOB") && d.Length > 0)
+        {
+            if (d.Contains("bigint")) return ColumnType.BigInt;
+            if (d.Contains("int")) return ColumnType.Int;
+            if (d == "bit") return ColumnType.Bit;
+            if (d.Contains("date") || d.Contains("time")) return ColumnType.DateTime;
+            if (d.Contains("float") || d.Contains("real") || d.Contains("double")) return ColumnType.Float;
+            if (d.Contains("decimal") || d.Contains("numeric") || d.Contains("money")) return ColumnType.Decimal;
+            if (d.Contains("binary") || d.Contains("image") || d.Contains("blob")) return ColumnType.Image;
+            if (d is "text" or "ntext") return ColumnType.NText;
+        }
+        var present = values.Where(v => v != null).ToList();
+        if (present.Count == 0) return d.Contains("char") || d.Contains("text") ? ColumnType.NVarChar : ColumnType.Int;
+        if (present.Any(v => v is string s && s.Length > 4000)) return ColumnType.NText;
+        if (d.Contains("char") || d.Contains("text") || present.Any(v => v is string)) return ColumnType.NVarChar;
+        if (present.Any(v => v is byte[])) return ColumnType.Image;
+        if (present.Any(v => v is double)) return ColumnType.Float;
+        return present.All(v => (long)v is >= int.MinValue and <= int.MaxValue) ? ColumnType.Int : ColumnType.BigInt;
+    }
+
+    static object ConvertValue(object value, ColumnType type)
+    {
+        if (value == null)
+        {
+            return null;
+        }
+        var inv = CultureInfo.InvariantCulture;
+        switch (type)
+        {
+            case ColumnType.Int:
+            case ColumnType.BigInt:
+            case ColumnType.Bit:
+                if (value is string s && !long.TryParse(s, NumberStyles.Integer, inv, out _))
+                {
+                    throw new TsqlException($"Conversion failed when converting the nvarchar value '{s}' to data type int.");
+                }
+                return value is double dbl ? (long)dbl : Convert.ToInt64(value, inv);
+            case ColumnType.Float: return Convert.ToDouble(value, inv);
+            case ColumnType.Decimal: return Convert.ToDecimal(value, inv);
+            case ColumnType.DateTime: return ParseDate(value);
+            case ColumnType.Image: return value as byte[] ?? Encoding.UTF8.GetBytes(Convert.ToString(value, inv));
+            default: return value is byte[] bytes ? Convert.ToHexString(bytes) : value is double f ? f.ToString("R", inv) : Convert.ToString(value, inv);
+        }
+    }
+
+    public static string FormatDate(DateTime date) => date.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture);
+
+    static DateTime ParseDate(object value)
+    {
+        if (value is string s && DateTime.TryParse(s, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, out var date))
+        {
+            return date;
+        }
+        throw new TsqlException($"Conversion failed when converting date and/or time from character string '{value}'.");
+    }
+
+    static DateTime DateAdd(string part, double n, DateTime date) => part.ToLowerInvariant() switch
+    {
+        "year" or "yy" or "yyyy" => date.AddYears((int)n),
+        "month" or "mm" or "m" => date.AddMonths((int)n),
+        "day" or "dd" or "d" or "dayofyear" or "dy" or "y" or "weekday" or "dw" => date.AddDays(n),
+        "week" or "wk" or "ww" => date.AddDays(7 * n),
+        "hour" or "hh" => date.AddHours(n),
+        "minute" or "mi" or "n" => date.AddMinutes(n),
+        "second" or "ss" or "s" => date.AddSeconds(n),
+        "millisecond" or "ms" => date.AddMilliseconds(n),
+        _ => throw new TsqlException($"'{part}' is not a recognized dateadd option."),
+    };
+
+    static long DateDiff(string part, DateTime a, DateTime b) => part.ToLowerInvariant() switch
+    {
+        "year" or "yy" or "yyyy" => b.Year - a.Year,
+        "month" or "mm" or "m" => (b.Year - a.Year) * 12 + b.Month - a.Month,
+        "day" or "dd" or "d" => (long)(b.Date - a.Date).TotalDays,
+        "hour" or "hh" => (long)(b.Date.AddHours(b.Hour) - a.Date.AddHours(a.Hour)).TotalHours,
+        "minute" or "mi" or "n" => (long)(new DateTime(b.Year, b.Month, b.Day, b.Hour, b.Minute, 0) - new DateTime(a.Year, a.Month, a.Day, a.Hour, a.Minute, 0)).TotalMinutes,
+        "second" or "ss" or "s" => (long)(b.AddTicks(-(b.Ticks % TimeSpan.TicksPerSecond)) - a.AddTicks(-(a.Ticks % TimeSpan.TicksPerSecond))).TotalSeconds,
+        _ => throw new TsqlException($"'{part}' is not a recognized datediff option."),
+    };
+}
