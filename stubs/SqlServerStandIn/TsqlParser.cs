@@ -20,7 +20,7 @@ sealed record BlockStmt(List<Stmt> Statements) : Stmt;
 sealed record IfStmt(List<Token> Condition, Stmt Then, Stmt Else) : Stmt;
 sealed record DeclareStmt(List<(string Name, List<Token> Init)> Variables) : Stmt;
 sealed record SetStmt(string Name, List<Token> Expression) : Stmt;
-sealed record FmtOnlyStmt(bool On) : Stmt;
+sealed record OptionStmt(string Name, Token Value) : Stmt;
 sealed record CreateFunctionStmt(string Name, List<string> Parameters, List<Token> Body, List<Token> Source) : Stmt;
 sealed record ReturnStmt : Stmt;
 sealed record NoOpStmt : Stmt;
@@ -426,11 +426,7 @@ sealed partial class TsqlRunner
                     return new SetStmt(name, Expression(false));
                 }
                 var option = Expression(false);
-                if (option.Count == 2 && option[0].Is("fmtonly"))
-                {
-                    return new FmtOnlyStmt(option[1].Is("on"));
-                }
-                return new NoOpStmt();
+                return option.Count == 2 ? new OptionStmt(option[0].Bare.ToLowerInvariant(), option[1]) : new NoOpStmt();
             }
             if (token.Is("create") && Peek(1) != null && Peek(1).Is("function"))
             {

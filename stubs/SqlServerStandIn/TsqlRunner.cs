@@ -45,6 +45,7 @@ sealed partial class TsqlRunner
         public Dictionary<string, object> Vars;
         public List<StatementResult> Results;
         public bool FmtOnly;
+        public int RowCount;
     }
 
     public TsqlRunner(string path)
@@ -135,8 +136,11 @@ sealed partial class TsqlRunner
                 }
                 context.Vars[set.Name] = Scalar(Concat("select", set.Expression, null), context);
                 return true;
-            case FmtOnlyStmt fmtOnly:
-                context.FmtOnly = fmtOnly.On;
+            case OptionStmt { Name: "fmtonly" } option:
+                context.FmtOnly = option.Value.Is("on");
+                return true;
+            case OptionStmt { Name: "rowcount" } option:
+                context.RowCount = option.Value.Kind == TokenKind.Variable ? Convert.ToInt32(context.Vars[option.Value.Text]) : int.Parse(option.Value.Text);
                 return true;
             case CreateFunctionStmt create:
                 DefineFunction(create, persist: true);
@@ -204,9 +208,9 @@ sealed partial class TsqlRunner
                 return;
             }
             var result = Query(tokens, context);
-            if (context.FmtOnly)
+            if (context.FmtOnly || (context.RowCount > 0 && result.Rows.Count > context.RowCount))
             {
-                result.Rows.Clear();
+                result.Rows.RemoveRange(context.FmtOnly ? 0 : context.RowCount, result.Rows.Count - (context.FmtOnly ? 0 : context.RowCount));
             }
             context.Results.Add(result);
             return;
@@ -219,6 +223,10 @@ sealed partial class TsqlRunner
         {
             tokens = Concat("delete from", tokens.Skip(2).ToList(), null);
         }
+        if (first.Is("update"))
+        {
+            tokens = UpdateFrom(tokens);
+        }
         var isDdl = first.Is("create") || first.Is("drop") || first.Is("alter");
         using var cmd = Command(isDdl ? RewriteDdl(tokens) : tokens, context);
         var count = cmd.ExecuteNonQuery();
@@ -227,6 +235,61 @@ sealed partial class TsqlRunner
             var command = first.Is("insert") ? 0xC3 : first.Is("update") ? 0xC5 : 0xC4;
             context.Results.Add(new StatementResult { Command = (ushort)command, Count = count });
         }
+    }
+
+    // T-SQL's UPDATE t SET ... FROM t, k WHERE ... names the target again in FROM; SQLite joins only the others.
+    static List<Token> UpdateFrom(List<Token> tokens)
+    {
+        int depth = 0, from = -1, end = tokens.Count;
+        for (var i = 0; i < tokens.Count; i++)
+        {
+            depth += tokens[i].Text == "(" ? 1 : tokens[i].Text == ")" ? -1 : 0;
+            if (depth == 0 && from < 0 && tokens[i].Is("from"))
+            {
+                from = i;
+            }
+            else if (depth == 0 && from >= 0 && tokens[i].Is("where"))
+            {
+                end = i;
+                break;
+            }
+        }
+        if (from < 0)
+        {
+            return tokens;
+        }
+        var target = tokens[1];
+        var head = tokens.Take(from).ToList();
+        var items = Arguments(Concat("(", tokens.GetRange(from + 1, end - from - 1), ")"), 0).Args;
+        var kept = new List<List<Token>>();
+        foreach (var item in items)
+        {
+            var alias = item.Count > 1 ? item[^1] : null;
+            if (item.Count == 1 && item[0].Bare.Equals(target.Bare, StringComparison.OrdinalIgnoreCase))
+            {
+                continue;
+            }
+            if (alias != null && alias.Bare.Equals(target.Bare, StringComparison.OrdinalIgnoreCase) && item.Count <= 3)
+            {
+                head.InsertRange(1, new[] { item[0], new Token(TokenKind.Word, "as") });
+                continue;
+            }
+            kept.Add(item);
+        }
+        if (kept.Count > 0)
+        {
+            head.Add(tokens[from]);
+            for (var k = 0; k < kept.Count; k++)
+            {
+                if (k > 0)
+                {
+                    head.Add(new Token(TokenKind.Symbol, ","));
+                }
+                head.AddRange(kept[k]);
+            }
+        }
+        head.AddRange(tokens.Skip(end));
+        return head;
     }
 
     void AssignSelect(List<Token> tokens, int start, Context context)
