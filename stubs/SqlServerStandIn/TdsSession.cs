@@ -171,11 +171,19 @@ sealed class TdsSession
         }
         r.UShort();
         var values = new List<(string Name, object Value)>();
-        while (!r.AtEnd && r.Peek() != 0xFF && r.Peek() != 0x80)
+        try
         {
-            var paramName = r.Unicode(r.Byte());
-            r.Byte();
-            values.Add((paramName, r.TypedValue(Ansi)));
+            while (!r.AtEnd && r.Peek() != 0xFF && r.Peek() != 0x80)
+            {
+                var paramName = r.Unicode(r.Byte());
+                r.Byte();
+                values.Add((paramName, r.TypedValue(Ansi)));
+            }
+        }
+        catch (TsqlException e)
+        {
+            SendError(e.Message);
+            return;
         }
         var vars = new Dictionary<string, object>();
         for (var i = 2; i < values.Count; i++)
@@ -193,9 +201,9 @@ sealed class TdsSession
         {
             _runner.Execute(sql, vars, results);
         }
-        catch (TsqlException e)
+        catch (Exception e)
         {
-            error = e.Message;
+            error = e is TsqlException ? e.Message : $"The stand-in failed on this batch: {e.Message}";
         }
         var w = new TokenWriter();
         foreach (var result in results)

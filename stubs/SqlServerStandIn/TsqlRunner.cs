@@ -98,7 +98,7 @@ sealed partial class TsqlRunner
             }
             catch (SqliteException e)
             {
-                throw new TsqlException(e.Message);
+                throw new TsqlException(e.Message.StartsWith("SQLite Error") ? e.Message[(e.Message.IndexOf(": '") + 3)..^2] : e.Message);
             }
             catch (Exception e) when (e is FormatException or InvalidCastException or OverflowException)
             {
@@ -435,7 +435,8 @@ sealed partial class TsqlRunner
         }
     }
 
-    public static string FormatDate(DateTime date) => date.ToString("yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture);
+    // A date without a time is kept as 'yyyy-MM-dd', so it compares equal to the same date written as a literal.
+    public static string FormatDate(DateTime date) => date.ToString(date.TimeOfDay == TimeSpan.Zero ? "yyyy-MM-dd" : "yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture);
 
     static DateTime ParseDate(object value)
     {
