@@ -368,6 +368,10 @@ sealed partial class TsqlRunner
         return result;
     }
 
+    // The text getdate() and dateadd() give back, so an expression column of them goes out as datetime.
+    [System.Text.RegularExpressions.GeneratedRegex(@"^\d{4}-\d{2}-\d{2}( \d{2}:\d{2}:\d{2}\.\d{3})?$")]
+    private static partial System.Text.RegularExpressions.Regex DateValue();
+
     static bool IsIdentifier(string name) => name.Length > 0 && name.All(c => char.IsLetterOrDigit(c) || c == '_') && !char.IsDigit(name[0]);
 
     SqliteCommand Command(List<Token> tokens, Context context)
@@ -389,8 +393,8 @@ sealed partial class TsqlRunner
 
     static ColumnType ColumnTypeOf(string declared, IEnumerable<object> values)
     {
-        var d = (declared ?? "").ToLowerInvariant();
-        if (declared is not ("INTEGER" or "REAL" or "TEXT" or "BLOB") && d.Length > 0)
+        var d = declared is null or "INTEGER" or "REAL" or "TEXT" or "BLOB" ? "" : declared.ToLowerInvariant();
+        if (d.Length > 0)
         {
             if (d.Contains("bigint")) return ColumnType.BigInt;
             if (d.Contains("int")) return ColumnType.Int;
@@ -404,6 +408,7 @@ sealed partial class TsqlRunner
         var present = values.Where(v => v != null).ToList();
         if (present.Count == 0) return d.Contains("char") || d.Contains("text") ? ColumnType.NVarChar : ColumnType.Int;
         if (present.Any(v => v is string s && s.Length > 4000)) return ColumnType.NText;
+        if (d.Length == 0 && present.All(v => v is string s && DateValue().IsMatch(s))) return ColumnType.DateTime;
         if (d.Contains("char") || d.Contains("text") || present.Any(v => v is string)) return ColumnType.NVarChar;
         if (present.Any(v => v is byte[])) return ColumnType.Image;
         if (present.Any(v => v is double)) return ColumnType.Float;
