@@ -42,7 +42,7 @@ sealed class TdsSession
                 case 0x10: SendLoginAck(); break;
                 case 0x01: Execute(Encoding.Unicode.GetString(payload, HeadersLength(payload), payload.Length - HeadersLength(payload)), null); break;
                 case 0x03: HandleRpc(payload); break;
-                case 0x0E: HandleTransaction(payload); break;
+                case 0x0E: Send(Done(0, 0, 0)); break; // begin/commit/rollback: statements run straight away
                 case 0x06: Send(Done(0, DoneAttn, 0)); break;
                 default: SendError($"TDS packet type 0x{type:X2} is not supported by the stand-in."); break;
             }
@@ -146,12 +146,6 @@ sealed class TdsSession
         w.Bytes(new byte[] { 14, 0, 0x0F, 0xA0 });
         w.Bytes(Done(0, 0, 0));
         Send(w.ToArray());
-    }
-
-    void HandleTransaction(byte[] payload)
-    {
-        // TM_BEGIN_XACT / TM_COMMIT_XACT / TM_ROLLBACK_XACT: statements run straight away, so they only get a DONE.
-        Send(Done(0, 0, 0));
     }
 
     void HandleRpc(byte[] payload)
