@@ -14,17 +14,19 @@ public sealed class IotJwtTokenProvider
     private readonly string _token;
     private readonly string _secret;
     private readonly string _deviceId;
+    private readonly Action<string>? _log;
     private readonly TimeSpan _refreshSkew = TimeSpan.FromMinutes(2);
     private string? _jwtToken;
     private DateTimeOffset _expiresAtUtc = DateTimeOffset.MinValue;
     private readonly SemaphoreSlim _refreshLock = new(1, 1);
 
-    public IotJwtTokenProvider(Uri baseUri, string token, string secret, string deviceId)
+    public IotJwtTokenProvider(Uri baseUri, string token, string secret, string deviceId, Action<string>? log = null)
     {
         _jwtEndpoint = new Uri(baseUri, "iot-token/api/jwt").ToString();
         _token = token;
         _secret = secret;
         _deviceId = deviceId;
+        _log = log;
     }
 
     public async Task<string?> GetTokenAsync()
@@ -89,20 +91,23 @@ public sealed class IotJwtTokenProvider
             var body = await response.Content.ReadAsStringAsync().ConfigureAwait(false);
             if (!response.IsSuccessStatusCode)
             {
+                _log?.Invoke($"IoT JWT request failed: {(int)response.StatusCode} {response.ReasonPhrase}");
                 return;
             }
 
             if (!TryParseJwtResponse(body, out var token, out var expiresAt))
             {
+                _log?.Invoke("IoT JWT response has no token.");
                 return;
             }
 
             _jwtToken = token;
             _expiresAtUtc = expiresAt;
         }
-        catch
+        catch (Exception ex)
         {
-            // ignore refresh errors; caller will retry on later requests
+            // caller will retry on later requests
+            _log?.Invoke("IoT JWT request failed: " + ex.Message);
         }
     }
 
