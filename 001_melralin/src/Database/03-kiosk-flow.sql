@@ -85,7 +85,7 @@ insert into kiosk_settings (debug_level, checked_color, hide_no_problems, captur
     signature_pad_available, capture_signature_on_screen, running_on_tablet_pc, time_offset, employee_id,
     camera_name, camera_zoom, camera_resolution_height, camera_resolution_width, camera_image_type_id, camera_remove_old_image)
 values (0, 'LightSkyBlue', 'N', 'Y', 'Y', 'Y', 'Y', 504, 0, 0, 502, 503, 5, '', 'N', 'N', 'N', 'N', 'N', 'N', 'N',
-    'N', 'Y', 'N', 0, 1, 'Kiosk Camera', 1.0, 600, 800, 3, 'N')
+    'N', 'Y', 'N', 0, 1, 'Logitech HD Webcam C270', 0.1, 600, 800, 3, 'N')
 insert into kiosk_outcome_areas (image_areas_id, outcome_no) values (1, 1)
 
 -- Flow 1: the patient's check-in

@@ -78,6 +78,7 @@ Namespace melralin.solutions.swWindowControls
 
         Public Enum CheckedColorEnum
             [Default] = 0
+            BackColor = 0
             Blue = 1
             Green = 2
             Orange = 3

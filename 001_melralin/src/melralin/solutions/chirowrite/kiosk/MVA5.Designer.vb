@@ -148,7 +148,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.rbDaysLater.TabIndex = 15
             Me.rbDaysLater.Text = "Days later"
             Me.rbDaysLater.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.rbDaysLater.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.rbDaysLater.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.rbDaysLater.ZColumnName = "ai_time_care"
             Me.rbDaysLater.ZControlId = 0
             Me.rbDaysLater.ZDatabaseValue = Nothing
@@ -167,7 +167,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.SwRadioButton7.TabIndex = 14
             Me.SwRadioButton7.Text = "Later that day"
             Me.SwRadioButton7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.SwRadioButton7.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.SwRadioButton7.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.SwRadioButton7.ZColumnName = "ai_time_care"
             Me.SwRadioButton7.ZControlId = 0
             Me.SwRadioButton7.ZDatabaseValue = Nothing
@@ -186,7 +186,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.SwRadioButton6.TabIndex = 13
             Me.SwRadioButton6.Text = "Next day"
             Me.SwRadioButton6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.SwRadioButton6.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.SwRadioButton6.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.SwRadioButton6.ZColumnName = "ai_time_care"
             Me.SwRadioButton6.ZControlId = 0
             Me.SwRadioButton6.ZDatabaseValue = Nothing
@@ -205,7 +205,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.SwRadioButton5.TabIndex = 12
             Me.SwRadioButton5.Text = "At time of accident"
             Me.SwRadioButton5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.SwRadioButton5.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.SwRadioButton5.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.SwRadioButton5.ZColumnName = "ai_time_care"
             Me.SwRadioButton5.ZControlId = 0
             Me.SwRadioButton5.ZDatabaseValue = Nothing
@@ -245,7 +245,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.rbMedCareNo.TabIndex = 13
             Me.rbMedCareNo.Text = "No"
             Me.rbMedCareNo.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.rbMedCareNo.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.rbMedCareNo.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.rbMedCareNo.ZColumnName = "ai_med_care"
             Me.rbMedCareNo.ZControlId = 0
             Me.rbMedCareNo.ZDatabaseValue = Nothing
@@ -264,7 +264,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.rbMedCareYes.TabIndex = 11
             Me.rbMedCareYes.Text = "Yes"
             Me.rbMedCareYes.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.rbMedCareYes.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.rbMedCareYes.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.rbMedCareYes.ZColumnName = "ai_med_care"
             Me.rbMedCareYes.ZControlId = 0
             Me.rbMedCareYes.ZDatabaseValue = Nothing
@@ -322,7 +322,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.SwRadioButton20.TabIndex = 88
             Me.SwRadioButton20.Text = "Other"
             Me.SwRadioButton20.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.SwRadioButton20.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.SwRadioButton20.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.SwRadioButton20.ZColumnName = "ai_trans"
             Me.SwRadioButton20.ZControlId = 0
             Me.SwRadioButton20.ZDatabaseValue = Nothing
@@ -341,7 +341,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.SwRadioButton18.TabIndex = 13
             Me.SwRadioButton18.Text = "Ambulance"
             Me.SwRadioButton18.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.SwRadioButton18.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.SwRadioButton18.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.SwRadioButton18.ZColumnName = "ai_trans"
             Me.SwRadioButton18.ZControlId = 0
             Me.SwRadioButton18.ZDatabaseValue = Nothing
@@ -360,7 +360,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.SwRadioButton19.TabIndex = 11
             Me.SwRadioButton19.Text = "Drove self"
             Me.SwRadioButton19.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.SwRadioButton19.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.SwRadioButton19.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.SwRadioButton19.ZColumnName = "ai_trans"
             Me.SwRadioButton19.ZControlId = 0
             Me.SwRadioButton19.ZDatabaseValue = Nothing
@@ -395,7 +395,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.rbHospital.TabIndex = 80
             Me.rbHospital.Text = "Hospital ER"
             Me.rbHospital.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.rbHospital.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.rbHospital.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.rbHospital.ZColumnName = "ai_went_to"
             Me.rbHospital.ZControlId = 0
             Me.rbHospital.ZDatabaseValue = Nothing
@@ -415,7 +415,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.rbFamDoc.TabIndex = 83
             Me.rbFamDoc.Text = "Family Doctor"
             Me.rbFamDoc.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.rbFamDoc.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.rbFamDoc.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.rbFamDoc.ZColumnName = "ai_went_to"
             Me.rbFamDoc.ZControlId = 0
             Me.rbFamDoc.ZDatabaseValue = Nothing
@@ -435,7 +435,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.rbOrtho.TabIndex = 82
             Me.rbOrtho.Text = "Orthopedic"
             Me.rbOrtho.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.rbOrtho.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.rbOrtho.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.rbOrtho.ZColumnName = "ai_went_to"
             Me.rbOrtho.ZControlId = 0
             Me.rbOrtho.ZDatabaseValue = Nothing
@@ -455,7 +455,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.rbChiro.TabIndex = 84
             Me.rbChiro.Text = "Chiropractor"
             Me.rbChiro.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.rbChiro.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.rbChiro.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.rbChiro.ZColumnName = "ai_went_to"
             Me.rbChiro.ZControlId = 0
             Me.rbChiro.ZDatabaseValue = ""
@@ -475,7 +475,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.rbNeuro.TabIndex = 81
             Me.rbNeuro.Text = "Neurologist"
             Me.rbNeuro.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.rbNeuro.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.rbNeuro.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.rbNeuro.ZColumnName = "ai_went_to"
             Me.rbNeuro.ZControlId = 0
             Me.rbNeuro.ZDatabaseValue = Nothing
@@ -518,7 +518,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.rbAdmittedHospNo.TabIndex = 13
             Me.rbAdmittedHospNo.Text = "No"
             Me.rbAdmittedHospNo.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.rbAdmittedHospNo.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.rbAdmittedHospNo.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.rbAdmittedHospNo.ZColumnName = "ai_ad_hopital"
             Me.rbAdmittedHospNo.ZControlId = 0
             Me.rbAdmittedHospNo.ZDatabaseValue = Nothing
@@ -537,7 +537,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             Me.rbAdmittedHospYes.TabIndex = 11
             Me.rbAdmittedHospYes.Text = "Yes"
             Me.rbAdmittedHospYes.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-            Me.rbAdmittedHospYes.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.zCheckedColor.BackColor
+            Me.rbAdmittedHospYes.ZCheckedColor = melralin.solutions.swWindowControls.swRadioButton.CheckedColorEnum.BackColor
             Me.rbAdmittedHospYes.ZColumnName = "ai_ad_hopital"
             Me.rbAdmittedHospYes.ZControlId = 0
             Me.rbAdmittedHospYes.ZDatabaseValue = Nothing
