@@ -3,10 +3,37 @@ using Xunit;
 
 namespace Kiosk.Watchdog.Tests;
 
-// One watchdog at a time: it takes a machine-wide named mutex.
+// One watchdog at a time: it takes a machine-wide named mutex, so test runs from several checkouts
+// take turns through a lock file.
 [CollectionDefinition("supervise", DisableParallelization = true)]
-public class SuperviseCollection
+public class SuperviseCollection : ICollectionFixture<SuperviseCollection.MachineLock>
 {
+    public sealed class MachineLock : IDisposable
+    {
+        private readonly FileStream _lock;
+
+        public MachineLock()
+        {
+            var until = DateTime.UtcNow.AddMinutes(5);
+            while (true)
+            {
+                try
+                {
+                    _lock = new FileStream("/tmp/kiosk-watchdog-tests.lock", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None);
+                    return;
+                }
+                catch (IOException) when (DateTime.UtcNow < until)
+                {
+                    Thread.Sleep(500);
+                }
+            }
+        }
+
+        public void Dispose()
+        {
+            _lock.Dispose();
+        }
+    }
 }
 
 [Collection("supervise")]
