@@ -42,7 +42,7 @@ sealed class TdsSession
                 case 0x10: SendLoginAck(); break;
                 case 0x01: Execute(Encoding.Unicode.GetString(payload, HeadersLength(payload), payload.Length - HeadersLength(payload)), null); break;
                 case 0x03: HandleRpc(payload); break;
-                case 0x0E: HandleTransaction(payload); break;
+                case 0x0E: Send(Done(0, 0, 0)); break; // begin/commit/rollback: statements run straight away
                 case 0x06: Send(Done(0, DoneAttn, 0)); break;
                 default: SendError($"TDS packet type 0x{type:X2} is not supported by the stand-in."); break;
             }
@@ -148,12 +148,6 @@ sealed class TdsSession
         Send(w.ToArray());
     }
 
-    void HandleTransaction(byte[] payload)
-    {
-        // TM_BEGIN_XACT / TM_COMMIT_XACT / TM_ROLLBACK_XACT: statements run straight away, so they only get a DONE.
-        Send(Done(0, 0, 0));
-    }
-
     void HandleRpc(byte[] payload)
     {
         var r = new TdsReader(payload, HeadersLength(payload));
@@ -171,11 +165,19 @@ sealed class TdsSession
         }
         r.UShort();
         var values = new List<(string Name, object Value)>();
-        while (!r.AtEnd && r.Peek() != 0xFF && r.Peek() != 0x80)
+        try
         {
-            var paramName = r.Unicode(r.Byte());
-            r.Byte();
-            values.Add((paramName, r.TypedValue(Ansi)));
+            while (!r.AtEnd && r.Peek() != 0xFF && r.Peek() != 0x80)
+            {
+                var paramName = r.Unicode(r.Byte());
+                r.Byte();
+                values.Add((paramName, r.TypedValue(Ansi)));
+            }
+        }
+        catch (TsqlException e)
+        {
+            SendError(e.Message);
+            return;
         }
         var vars = new Dictionary<string, object>();
         for (var i = 2; i < values.Count; i++)
@@ -193,9 +195,9 @@ sealed class TdsSession
         {
             _runner.Execute(sql, vars, results);
         }
-        catch (TsqlException e)
+        catch (Exception e)
         {
-            error = e.Message;
+            error = e is TsqlException ? e.Message : $"The stand-in failed on this batch: {e.Message}";
         }
         var w = new TokenWriter();
         foreach (var result in results)
