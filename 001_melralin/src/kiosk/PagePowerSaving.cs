@@ -407,9 +407,9 @@ namespace Kiosk
                 case "Maximum":
                     return 0;
                 case "Dynamic":
-                    return 3;
-                case "Minimum":
                     return 1;
+                case "Minimum":
+                    return 3;
                 default: //Unsupported
                     return 255;
             }
