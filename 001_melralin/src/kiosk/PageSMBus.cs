@@ -193,7 +193,7 @@ namespace Kiosk
                 }
             }
 
-            textBoxSMResult.Text = sb.ToString();
+            textBoxSMResult.Text = sb.ToString().TrimEnd(',');
         }
 
         private void buttonSMBreset_Click(object sender, EventArgs e)
@@ -267,7 +267,7 @@ namespace Kiosk
         {
             try
             {
-                if (textBoxSMBInputData.Text.Length == 0) return;
+                if (textBoxSMBInputData.Text.Length == 0) { baInData = new byte[0]; return; }
 
                 if (!DataConvert.HexStringToByteArray(textBoxSMBInputData.Text, ref baInData))
                 {
