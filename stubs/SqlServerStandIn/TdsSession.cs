@@ -260,7 +260,8 @@ sealed class TdsSession
         foreach (var column in result.Columns)
         {
             w.Int(0);
-            w.UShort(0x0001);
+            // Nullable; updatability unknown, as SQL Server sends it outside browse mode.
+            w.UShort(0x0009);
             switch (column.Type)
             {
                 case ColumnType.Int: w.Byte(0x26); w.Byte(4); break;
