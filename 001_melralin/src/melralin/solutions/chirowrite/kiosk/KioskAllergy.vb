@@ -55,7 +55,8 @@ Public Class KioskAllergy
         Sqlstring = " SELECT * FROM patient_medication_allergy WHERE patient_id = " & gnCurrentPatientId.ToString & " AND status = 'Active'  "
         rs = dbHelper.ExecuteReader(swGlobals.gDBConnection1, CommandType.Text, SQLString)
 
-        While rs.Read
+        ' The screen has five boxes: allergies past the fifth are not shown.
+        While i <= 5 AndAlso rs.Read
             Me.Controls.Item("txtMed" & i.ToString).Text = sNullToEmpty(rs("medication"))
             Me.Controls.Item("txtReaction" & i.ToString).Text = sNullToEmpty(rs("reaction"))
             i = i + 1
