@@ -10,6 +10,20 @@ Imports melralin.solutions.globals
 Imports melralin.solutions.globals.swglobals
 Imports Melralin.Solutions.swfrmWfStandard
 Imports WorxFlow.WorxFlow
+Imports System.ComponentModel
+Imports Melralin.Solutions.WorxFlow
+Imports Melralin.Solutions.Workflow
+Imports Melralin.Solutions.swAdditionalDetails
+Imports Melralin.Solutions.swGlobals
+Imports Melralin.Solutions.swImageMap
+Imports Melralin.Solutions.swfrmBase
+Imports Melralin.Solutions.swfrmStandard
+Imports Melralin.Solutions.swfrmStandardSave
+Imports Melralin.Solutions.COntrols
+Imports ImageMap.Utilities.GraphicsHelper
+Imports ImageMap.Forms.Formatting.Configuration
+Imports C1.Win.C1FlexGrid
+Imports REP.Framework
 
 
 Namespace melralin.solutions.chirowrite.kiosk
