@@ -102,6 +102,7 @@ insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_nam
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (1, 11, 11, 1, 'SignatureOnScreen', 'Please sign below to confirm your answers.', '')
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (1, 12, 12, 1, 'FinishPatient', 'Please take a seat, the doctor will see you shortly.', '')
 -- Flow 2: the details of a complaint picked on the body map
+insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (2, 20, 0, 1, 'ExistingComplaint', '1', '')
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (2, 21, 1, 1, 'ExistingComplaint', '2', '')
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (2, 22, 2, 1, 'ExistingComplaint', '3', '')
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (2, 23, 3, 1, 'ExistingComplaint', '4', '')

@@ -84,7 +84,7 @@ Namespace melralin.solutions.worxflow
             Next
 
             dsSubjectiveOptions = New DataSet
-            dsSubjectiveOptions.Tables.Add(ReadTable("select b.image_areas_id, d.option_type, c.description, b.option_type_id, b.option_id, b.sequence_no " &
+            dsSubjectiveOptions.Tables.Add(ReadTable("select b.image_areas_id, d.option_type, d.description, b.option_type_id, b.option_id, b.sequence_no " &
                 "from image_areas_options_types b, image_areas_options c, image_option_types d " &
                 "where b.option_id = c.option_id and b.option_type_id = d.option_type_id order by b.sequence_no"))
             dsSubjectiveOptions.Tables(0).TableName = "image_areas_options_types"
