@@ -103,8 +103,15 @@ namespace kiosk
             AudioDeviceSwitcher.TryAlignCaptureDevice(settings.AudioInputDeviceIndex);
             AudioDeviceSwitcher.TryAlignRenderDevice(settings.AudioOutputDeviceIndex);
 
-            var hubUri = new Uri("https://pc.service.example/hubs/iot");
-            var baseUri = new UriBuilder(hubUri.Scheme, hubUri.Host, hubUri.Port).Uri;
+            if (!Uri.TryCreate(settings.WebAppBaseUrl, UriKind.Absolute, out var serverUri))
+            {
+                RaiseSignalRStatus(SignalRState.Disabled, "SignalR: server address missing");
+                DeviceLogger.Error("SignalR disabled: WebAppBaseUrl is not an absolute address");
+                return;
+            }
+
+            var baseUri = new UriBuilder(serverUri.Scheme, serverUri.Host, serverUri.Port).Uri;
+            var hubUri = new Uri(baseUri, "hubs/iot");
             _jwtProvider = new IotJwtTokenProvider(
                 baseUri,
                 token,
@@ -113,6 +120,7 @@ namespace kiosk
                 message => DeviceLogger.Error(message));
 
             _signalR = new SignalRClient(
+                hubUri,
                 () => _jwtProvider!.GetTokenAsync(),
                 false);
 

@@ -395,9 +395,9 @@ public partial class MainWindow
         return normalized;
     }
 
-    private static Uri? BuildIotBaseUri()
+    private Uri? BuildIotBaseUri()
     {
-        if (!Uri.TryCreate("https://pc.kioskhub.example/hubs/iot", UriKind.Absolute, out var baseUri))
+        if (!Uri.TryCreate(_settings.WebAppBaseUrl, UriKind.Absolute, out var baseUri))
         {
             return null;
         }
@@ -407,7 +407,7 @@ public partial class MainWindow
 
     private IotJwtTokenProvider? EnsureScheduleJwtProvider()
     {
-        var token = _settings.IotToken?.Trim();
+        var token = DeviceIdentityResolver.NormalizeToken(_settings.IotToken);
         var secret = _settings.IotSecretKey?.Trim();
         var baseUri = BuildIotBaseUri();
 
