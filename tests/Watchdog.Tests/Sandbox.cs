@@ -107,6 +107,7 @@ internal sealed class Sandbox : IDisposable
             try
             {
                 process.Kill(true);
+                process.WaitForExit(5000);
             }
             catch
             {
