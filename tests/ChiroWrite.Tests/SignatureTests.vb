@@ -263,6 +263,23 @@ Public Class SignatureTests
     End Sub
 
     <Fact>
+    Public Sub SignatureFormsOnATabletPcTakesTheInkOfThePictureItself()
+        gCaptureSignatureOnScreen = True
+        gRunningOnTabletPC = True
+        Dim filledAt As Date = Now
+        Using run As FlowRunner = RunFlow("SignatureForms", FormStep("Y", 1))
+            run.Control(Of Button)("btnClear").PerformClick()
+            Dim ink As Microsoft.Ink.InkPicture = run.Control(Of Microsoft.Ink.InkPicture)("ipMisc1")
+            Stroke(ink, 20, 20, ink.Width - 20, ink.Height - 20)
+            Assert.Equal(1, ink.Ink.Strokes.Count)
+            run.Control(Of Button)("pbSaveSignature").PerformClick()
+
+            run.ScreenAs(Of IntroduceSection)()
+            AssertSignedForm(filledAt)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SignatureFormsOnScreenFillsSignsAndFilesTheForm()
         Dim filledAt As Date = Now
         Using run As FlowRunner = RunFlow("SignatureFormsOnScreen", FormStep("Y", 1))

@@ -99,6 +99,8 @@ Public Class SignatureForms
                 Me.ipMisc1._inkOverlay = New Microsoft.Ink.InkOverlay(Me.ipMisc1.Handle)
                 Me.ipMisc1._inkOverlay.Ink = Me.inkForm
                 Me.ipMisc1._inkOverlay.Enabled = True
+            Else
+                Me.ipMisc1.InkEnabled = True
             End If
             gBtnWfNext.Enabled = False
             btnClear.Text = "Sign Document"
@@ -974,7 +976,7 @@ Public Class SignatureForms
     Private Sub pbSaveSignature_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbSaveSignature.Click
         ' At least one stroke is required in whichever ink source LoadComplete set up. No file is
         ' written here; on-screen signatures are saved in Signature_Closing.
-        If (gRunningOnTabletPC And (ipMisc1.Ink.Strokes.Count <= 0)) Or ((Not gRunningOnTabletPC) And (ipMisc1._inkOverlay.Ink.Strokes.Count <= 0)) Then
+        If (gRunningOnTabletPC AndAlso (ipMisc1.Ink.Strokes.Count <= 0)) OrElse ((Not gRunningOnTabletPC) AndAlso (ipMisc1._inkOverlay.Ink.Strokes.Count <= 0)) Then
             MessageBox.Show("Please sign the screen before trying to move on", "Signature Validation")
             Exit Sub
         End If
