@@ -137,6 +137,8 @@ Public Class ComplaintScreensTests
             Dim flows As New List(Of String)
             OnPicker(run, Sub(picker)
                               Dim map As ImageMap = Find(Of ImageMap)(picker, "ImageMap1")
+                              Tap(map, 5, 5)
+                              Assert.Empty(Application.OpenForms.OfType(Of KioskFlow)().Where(Function(f) f.Owner Is picker))
                               Tap(map, 190, 140)
                               first = gTempInteger3
                               Assert.Equal(1, gTempInteger2)
@@ -213,6 +215,95 @@ Public Class ComplaintScreensTests
                 End While
             End Using
             Assert.Equal("601:2,605:7,609:9,613:16,617:20,621:22", String.Join(",", details))
+        End Using
+    End Sub
+
+    ' A complaint of the case's last visit, brought into the kiosk visit for review.
+    Private Sub LastVisitComplaint(ByVal imageAreasId As Integer, ByVal severity As String, ByVal painLevel As String, ByVal frequency As String)
+        _db.Execute("insert into visits (visit_id, patient_id, case_id, visit_date, visit_type_id, row_version, note_completed) values (7, 1, 1, '2026-01-05', 1, 1, 'Y')")
+        _db.Execute("insert into patient_complaints (complaint_id, patient_id, case_id, visit_id, image_areas_id, sequence_no, severity, pain_level, frequency) values (70, 1, 1, 7, " & imageAreasId & ", 1, '" & severity & "', '" & painLevel & "', '" & frequency & "')")
+    End Sub
+
+    <Fact>
+    Public Sub ExistingComplaintReviewLoadsTheLastVisitsComplaintSavesHowItIsDoingAndPaintsItsArea()
+        LastVisitComplaint(5, "Severe", "8", "Constant")
+        Using run As New FlowRunner(1)
+            Dim screen As ExistingComplaint = run.NextUntil(Of ExistingComplaint)()
+            Dim cid As Integer = CInt(_db.Scalar("select complaint_id from k_patient_complaints where visit_id = " & gnCurrentVisitId))
+            Assert.Equal("Complaint: Mid Back", Find(Of Label)(screen, "lblComplaintArea").Text)
+            Assert.False(Find(Of swPanel)(screen, "pnlLocation").Visible)
+            Assert.False(Find(Of Panel)(screen, "pnlDetailOptions").Visible)
+            Assert.True(Find(Of swRadioButton)(screen, "rbNoProblem").Visible)
+            Assert.Equal("rbFreq75,rbIntensity8,rbSevSevere", String.Join(",", AllControls(screen).OfType(Of swRadioButton)().Where(Function(r) r.Checked).Select(Function(r) r.Name).OrderBy(Function(n) n)))
+            Dim map As ImageMap = Find(Of ImageMap)(screen, "ImageMap1")
+            Assert.True(map.Left < -400)
+            Dim picture As New Bitmap(map.Width, map.Height)
+            map.DrawToBitmap(picture, New Rectangle(0, 0, map.Width, map.Height))
+            Assert.Equal(gCheckedColor1.ToArgb, picture.GetPixel(700, 220).ToArgb)
+            Assert.Equal(Color.White.ToArgb, picture.GetPixel(700, 300).ToArgb)
+
+            Find(Of swRadioButton)(screen, "rbWorse").Checked = True
+            Find(Of swRadioButton)(screen, "rbSevModerate").Checked = True
+            run.NextStep()
+
+            Assert.Equal("Worse|Moderate|8|Constant", Complaint("feeling_today", cid) & "|" & Complaint("severity", cid) & "|" & Complaint("pain_level", cid) & "|" & Complaint("frequency", cid))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExistingComplaintNoProblemsTodayDisablesTheScalesSavesTheAnswerAndShowsItAgain()
+        LastVisitComplaint(2, "Mild", "3", "Occasional")
+        Using run As New FlowRunner(1)
+            Dim screen As ExistingComplaint = run.NextUntil(Of ExistingComplaint)()
+            Dim cid As Integer = CInt(_db.Scalar("select complaint_id from k_patient_complaints where visit_id = " & gnCurrentVisitId))
+            Find(Of swRadioButton)(screen, "rbNoProblem").Checked = True
+            Assert.False(Find(Of swPanel)(screen, "pnlFrequency").Enabled Or Find(Of swPanel)(screen, "pnlSeverity").Enabled Or Find(Of swPanel)(screen, "pnlIntensity").Enabled)
+            run.NextStep()
+            Assert.Equal("No Problem|||", Complaint("feeling_today", cid) & "|" & Complaint("severity", cid) & "|" & Complaint("pain_level", cid) & "|" & Complaint("frequency", cid))
+
+            Press(run.Flow, "Back")
+            Assert.True(Find(Of swRadioButton)(run.ScreenAs(Of ExistingComplaint)(), "rbNoProblem").Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExistingComplaintReviewHidesWhatThePracticeDoesNotCaptureAndMovesTheRestUp()
+        LastVisitComplaint(2, "Mild", "3", "Occasional")
+        gCaptureDoing = False
+        gCaptureSeverity = False
+        gHideNoProblems = True
+        Try
+            Using run As New FlowRunner(1)
+                Dim screen As ExistingComplaint = run.NextUntil(Of ExistingComplaint)()
+                Dim panel As Func(Of String, swPanel) = Function(name) Find(Of swPanel)(screen, name)
+                Assert.Equal("False,False,True,False,True,False", String.Join(",", New Boolean() {panel("pnlDoing").Visible, Find(Of swLabel)(screen, "lblSeverity").Visible, panel("pnlFrequency").Visible, panel("pnlSeverity").Visible, panel("pnlIntensity").Visible, Find(Of swRadioButton)(screen, "rbNoProblem").Visible}))
+                Assert.Equal(panel("pnlDoing").Top, panel("pnlFrequency").Top)
+                Assert.Equal(panel("pnlSeverity").Top, panel("pnlIntensity").Top)
+                Assert.True(panel("pnlIntensity").Top > panel("pnlFrequency").Top)
+            End Using
+        Finally
+            KioskMain.LoadPracticeSettings()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewComplaintsOfAReturningPatientKeepAComplaintTheyDoNotConfirmRemovingAndQueueNoOutcome()
+        LastVisitComplaint(2, "Mild", "3", "Occasional")
+        Using run As New FlowRunner(1)
+            _db.Execute("insert into k_patient_complaints (complaint_id, patient_id, case_id, visit_id, image_areas_id, sequence_no, new_condition) values (40, 1, 1, " & gnCurrentVisitId & ", 1, 1, 'Y')")
+            Dim screen As NewComplaints = run.NextUntil(Of NewComplaints)()
+            Assert.Equal("Are you experiencing any new complaints today?", Find(Of Label)(screen, "lblHeaderArea").Text)
+            Dim messages As New List(Of String)
+            Answer(DialogResult.No, messages)
+            Dim box As swCheckBox = Find(Of swCheckBox)(screen, "cbComplaint1")
+            box.Checked = True
+            Assert.Equal("Remove Confirmation", messages.Single())
+            Assert.False(box.Checked)
+            Assert.Equal("Headache", Listed(screen))
+            Assert.Equal(1, _db.Scalar("select count(*) from k_patient_complaints where complaint_id = 40"))
+
+            run.NextStep()
+            Assert.Equal("Next we will ask about your allergies and medications.", run.ScreenAs(Of IntroduceSection)().Controls.Find("lblInstructions", True)(0).Text)
         End Using
     End Sub
 

@@ -353,9 +353,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             ElseIf Me.rbWorse.Checked = True Then
                 zRetVal = "'Worse'"
             ElseIf Me.rbNoProblem.Checked = True Then
-                ' No Problem is stored as null, the same as no choice. A saved null cannot tell
-                ' the two apart, and reading it back checks no button.
-                zRetVal = "null"
+                zRetVal = "'No Problem'"
             Else
                 '' NOOP;
             End If
@@ -496,7 +494,6 @@ Namespace melralin.solutions.chirowrite.kiosk
 
         Private Sub SetFeelingToday(ByVal FeelingToday As String)
 
-            ' "No Problem" is handled here although GetFeelingToday never writes that word.
             If FeelingToday = "Better" Then
                 Me.rbBetter.Checked = True
             ElseIf FeelingToday = "Same" Then

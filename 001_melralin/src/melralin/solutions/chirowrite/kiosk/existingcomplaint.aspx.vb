@@ -282,7 +282,7 @@ Partial Public Class ExistingComplaint
         Dim sPoints() As Char = ",".ToCharArray
         Dim SelectedBrush As Brush = New SolidBrush(Color.CornflowerBlue)
 
-        If SelectedCoordinatePoints.Count > 1 Then
+        If SelectedCoordinatePoints.Count > 0 Then
             While idx < SelectedCoordinatePoints.Count
                 If SelectedCoordinateShapes.Item(idx).ToString = "Poly" Then
                     PointArray = BuildPoints(SelectedCoordinatePoints.Item(idx).ToString)
