@@ -23,7 +23,7 @@ public class PDFDocument
     public PDFDocument(string path)
     {
         _path = path;
-        Pages = new PDFPages(this);
+        Pages = new PDFPages();
         CurrentPage = new PDFPage(this, 0);
         Pages.Items.Add(CurrentPage);
     }
@@ -92,13 +92,7 @@ public class PDFDocument
 
 public class PDFPages
 {
-    private readonly PDFDocument _document;
-
-    internal PDFPages(PDFDocument document) => _document = document;
-
     internal List<PDFPage> Items { get; } = new();
-
-    public int Count => Items.Count;
 
     public void Delete(PDFPage page) => Items.Remove(page);
 }
