@@ -18,35 +18,32 @@ Public Class ComplaintScreensTests
         _db.FreshDatabase()
     End Sub
 
-    ' Runs the action from inside the modal loop once a form of the type is open; after 10 s it closes the newest
-    ' form instead, so a test fails rather than waits.
-    Private Shared Sub WhenOpen(Of T As Form)(ByVal action As Action(Of T))
+    ' Runs the action from inside the modal loop once a form that fits is open. After 10 s without one it closes the
+    ' newest form if that is modal, so a test fails rather than waits.
+    Private Shared Sub WhenOpen(ByVal fits As Func(Of Form, Boolean), ByVal action As Action(Of Form))
         Dim timer As New Timer With {.Interval = 50}
         Dim started As Date = Now
         AddHandler timer.Tick,
             Sub()
-                Dim form As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                Dim form As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(fits)
                 If form Is Nothing AndAlso Now.Subtract(started).TotalSeconds < 10 Then Return
                 timer.Stop()
                 timer.Dispose()
-                If form IsNot Nothing Then action(form) Else Application.OpenForms(Application.OpenForms.Count - 1).Close()
+                If form IsNot Nothing Then
+                    action(form)
+                ElseIf Application.OpenForms.Count > 0 AndAlso Application.OpenForms(Application.OpenForms.Count - 1).Modal Then
+                    Application.OpenForms(Application.OpenForms.Count - 1).Close()
+                End If
             End Sub
         timer.Start()
     End Sub
 
     ' Answers the next message box with the button; its caption goes into shown.
     Private Shared Sub Answer(ByVal result As DialogResult, ByVal shown As List(Of String))
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick,
-            Sub()
-                Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-                If box Is Nothing Then Return
-                timer.Stop()
-                timer.Dispose()
-                shown.Add(box.Text)
-                box.DialogResult = result
-            End Sub
-        timer.Start()
+        WhenOpen(Function(f) f.GetType().Name = "MessageBoxForm", Sub(box)
+                                                                     shown.Add(box.Text)
+                                                                     box.DialogResult = result
+                                                                 End Sub)
     End Sub
 
     Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
@@ -76,7 +73,7 @@ Public Class ComplaintScreensTests
 
     ' Presses Add Complaint on NewComplaints and runs the action on the picker while it is open.
     Private Shared Sub OnPicker(ByVal run As FlowRunner, ByVal action As Action(Of SelectComplaintArea))
-        WhenOpen(Of SelectComplaintArea)(action)
+        WhenOpen(Function(f) TypeOf f Is SelectComplaintArea, Sub(f) action(DirectCast(f, SelectComplaintArea)))
         run.Control(Of swButton)("pbAddComplaint").PerformClick()
         Application.DoEvents()
     End Sub
@@ -137,7 +134,7 @@ Public Class ComplaintScreensTests
             Dim flows As New List(Of String)
             OnPicker(run, Sub(picker)
                               Dim map As ImageMap = Find(Of ImageMap)(picker, "ImageMap1")
-                              Tap(map, 5, 5)
+                              Tap(map, 300, 200)
                               Assert.Empty(Application.OpenForms.OfType(Of KioskFlow)().Where(Function(f) f.Owner Is picker))
                               Tap(map, 190, 140)
                               first = gTempInteger3
