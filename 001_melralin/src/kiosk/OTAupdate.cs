@@ -488,6 +488,10 @@ internal static class UpdateApplier
             {
                 Directory.Delete(stagingDir, true);
             }
+            else if (!string.IsNullOrWhiteSpace(stagingDir) && File.Exists(stagingDir))
+            {
+                File.Delete(stagingDir);
+            }
         }
         catch (Exception ex)
         {

@@ -90,6 +90,7 @@ internal static class WatchdogService
                     DeviceLogger.Info("Update hold ignored on first pass.");
                 }
 
+                _firstPass = false;
                 var proc = FindRunningProcess(targetExe);
                 if (proc == null)
                 {
@@ -106,8 +107,6 @@ internal static class WatchdogService
                 {
                     // Ignore wait failures and keep monitoring.
                 }
-
-                _firstPass = false;
             }
         }
         catch
