@@ -37,6 +37,11 @@ Public Class FlowRunner
         Application.DoEvents()
     End Sub
 
+    Public Sub Back()
+        DirectCast(Flow.Controls.Find("btnBack", True)(0), Button).PerformClick()
+        Application.DoEvents()
+    End Sub
+
     ' Presses Next until a screen of the class is on show.
     Public Function NextUntil(Of T As swfrmStandard)() As T
         While Screen IsNot Nothing AndAlso Not TypeOf Screen Is T

@@ -34,6 +34,8 @@ Namespace melralin.solutions.worxflow
             Text = "ChiroWrite Kiosk"
             FormBorderStyle = FormBorderStyle.None
             WindowState = FormWindowState.Maximized
+            btnNext.Name = "btnNext"
+            btnBack.Name = "btnBack"
             btnNext.Text = "Next"
             btnBack.Text = "Back"
             btnNext.SetBounds(10, 20, 130, 60)

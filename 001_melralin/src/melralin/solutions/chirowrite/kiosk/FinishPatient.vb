@@ -56,9 +56,8 @@ Public Class FinishPatient
         If gExportCheckinFile Then
             ExportCheckinToExternalSystems()
         End If
-        ' Thread.Sleep counts in milliseconds, so gFinalScreenSeconds is taken as milliseconds
-        ' here.
-        Thread.Sleep(gFinalScreenSeconds)
+        ' Thread.Sleep counts in milliseconds.
+        Thread.Sleep(gFinalScreenSeconds * 1000)
         gKioskForm.Close()
 
     End Sub
