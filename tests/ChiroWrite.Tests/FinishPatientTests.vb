@@ -19,13 +19,16 @@ Public Class FinishPatientTests
         gGenericImportEnabled = False
     End Sub
 
-    ' Runs the main flow of patient 1 to its end, with one new complaint (area 2, Neck) recorded for the kiosk visit.
+    ' Runs a flow of the finish screen alone for patient 1, with one new complaint (area 2, Neck) recorded for the
+    ' kiosk visit.
     Private Function RunToTheEnd(Optional ByVal atLeastMs As Integer = 4000) As FlowRunner
-        Dim run As New FlowRunner(1)
+        _db.Execute("insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter) values (90, 90, 1, 1, 'FinishPatient', 'Please take a seat.')")
+        Dim run As New FlowRunner(1, 90)
         _db.Execute("insert into k_patient_complaints (complaint_id, patient_id, case_id, visit_id, image_areas_id, sequence_no, location, severity, new_condition) " &
                     "values (900, 1, 1, " & gnCurrentVisitId & ", 2, 1, 'Left', 'Severe', 'Y')")
         _db.Execute("insert into k_patient_complaints_detail (complaint_id, option_id, option_type_id) values (900, 1, 2)")
-        run.NextUntil(Of FinishPatient)()
+        run.ScreenAs(Of FinishPatient)()
+        Assert.Equal("Please take a seat.", run.Control(Of swLabel)("lblFinalBody").Text)
         Assert.Equal("Thank you Pat", run.Control(Of swLabel)("lblFinalName").Text)
         Assert.Equal(0, gWfPnlNavigation.Width)
         Dim waited As New Diagnostics.Stopwatch

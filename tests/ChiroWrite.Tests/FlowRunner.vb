@@ -45,7 +45,9 @@ Public Class FlowRunner
     ' Presses Next until a screen of the class is on show.
     Public Function NextUntil(Of T As swfrmStandard)() As T
         While Screen IsNot Nothing AndAlso Not TypeOf Screen Is T
+            Dim before As swfrmStandard = Screen
             NextStep()
+            Assert.False(Screen Is before, "Next does not leave " & before.Name)
         End While
         Return ScreenAs(Of T)()
     End Function

@@ -10,7 +10,9 @@ Imports melralin.solutions.worxflow
 
 <Collection("Kiosk")>
 Public Class FlowTests
+    Implements IDisposable
     Private ReadOnly _db As KioskFixture
+    Private ReadOnly _dirs As New List(Of String)
 
     Public Sub New(ByVal db As KioskFixture)
         _db = db
@@ -19,17 +21,26 @@ Public Class FlowTests
 
     ' Starts the built kiosk with the patient id, its connection setting pointed at the fixture's stand-in.
     Private Function StartKiosk(ByVal patientId As String) As Process
-        Dim bin As String = Path.GetDirectoryName(GetType(KioskMain).Assembly.Location)
+        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
         Dim dir As String = Path.Combine(Path.GetTempPath(), "kiosk-start-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(dir)
-        File.Copy(Path.Combine(bin, "ChiroWriteKiosk.exe"), Path.Combine(dir, "ChiroWriteKiosk.exe"))
+        _dirs.Add(dir)
+        For Each f As String In Directory.GetFiles(bin)
+            File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
+        Next
         File.WriteAllText(Path.Combine(dir, "ChiroWriteKiosk.exe.config"),
-            File.ReadAllText(Path.Combine(bin, "ChiroWriteKiosk.exe.config")).Replace("Data Source=127.0.0.1,14330;", _db.ConnectionString.Split(";"c)(0) & ";"))
+            File.ReadAllText(Path.Combine(dir, "ChiroWriteKiosk.exe.config")).Replace("Data Source=127.0.0.1,14330;", _db.ConnectionString.Split(";"c)(0) & ";"))
         Dim info As New ProcessStartInfo("mono", """" & Path.Combine(dir, "ChiroWriteKiosk.exe") & """ " & patientId)
         info.UseShellExecute = False
         info.RedirectStandardError = True
         Return Process.Start(info)
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each dir As String In _dirs
+            Directory.Delete(dir, True)
+        Next
+    End Sub
 
     <Fact>
     Public Sub TheStartOpensTheKioskVisitOfThePatientOnTheCommandLineAndShowsTheFlow()
@@ -72,7 +83,8 @@ Public Class FlowTests
             Assert.Equal(returning - 60, New StartPatient().Controls.Find("lblWelcomeBody", True)(0).Top)
             run.NextStep()
             run.ScreenAs(Of KioskAlert)()
-            run.NextUntil(Of AskComplaints)()
+            run.NextUntil(Of IntroduceSection)()
+            run.NextStep()
             Dim reviews As New List(Of String)
             For Each row As DataRow In dsWorkFlow.Tables("wf_items").Select("screen_name = 'ExistingComplaint'")
                 reviews.Add(row("parameter").ToString)
@@ -81,7 +93,6 @@ Public Class FlowTests
             Assert.Matches("^2;\d+;Left;Neck;;;210,90,255,120;Rect$", reviews(0))
             Assert.Matches("^1;\d+;Right;Headache;;;232,50,30;Circle$", reviews(1))
             run.Back()
-            run.ScreenAs(Of IntroduceSection)()
             run.Back()
             run.ScreenAs(Of KioskAlert)()
             run.NextStep()

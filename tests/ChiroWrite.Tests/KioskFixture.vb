@@ -18,6 +18,7 @@ Public Class KioskFixture
     Implements IDisposable
 
     Private _server As Process
+    Private _dbFile As String
     Public ReadOnly Property ConnectionString As String
 
     Public Shared ReadOnly Property RepoRoot As String
@@ -43,8 +44,8 @@ Public Class KioskFixture
         Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         listener.Stop()
         Dim standIn As String = Directory.GetFiles(Path.Combine(RepoRoot, "stubs", "SqlServerStandIn", "bin"), "SqlServerStandIn.dll", SearchOption.AllDirectories)(0)
-        Dim dbFile As String = Path.Combine(Path.GetTempPath(), "chirowrite-test-" & port & ".db")
-        Dim info As New ProcessStartInfo("dotnet", """" & standIn & """ --port " & port & " --db """ & dbFile & """ --init """ & Path.Combine(RepoRoot, "001_melralin", "src", "Database") & """")
+        _dbFile = Path.Combine(Path.GetTempPath(), "chirowrite-test-" & port & ".db")
+        Dim info As New ProcessStartInfo("dotnet", """" & standIn & """ --port " & port & " --db """ & _dbFile & """ --init """ & Path.Combine(RepoRoot, "001_melralin", "src", "Database") & """")
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
         _server = Process.Start(info)
@@ -80,6 +81,7 @@ Public Class KioskFixture
             _server.WaitForExit()
         End If
         _server = Nothing
+        If _dbFile IsNot Nothing Then File.Delete(_dbFile)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

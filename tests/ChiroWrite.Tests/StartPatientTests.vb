@@ -10,6 +10,7 @@ Public Class StartPatientTests
 
     Public Sub New(ByVal db As KioskFixture)
         _db = db
+        _db.FreshDatabase()
     End Sub
 
     ' The outcome flows queued as steps of category 9998, in order.
@@ -37,6 +38,23 @@ Public Class StartPatientTests
             Assert.Equal("501,502", QueuedFlows())
             run.ScreenAs(Of IntroduceSection)()
             Assert.Equal("Please tell us about your accident.", gTempString1)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WorkRelatedQueuesTheWorkOutcomeAndWithoutCaptureOrConfiguredOutcomeNothingIsQueued()
+        Using run As New FlowRunner(1)
+            run.Control(Of swRadioButton)("rbWorkComp").Checked = True
+            run.NextStep()
+            Assert.Equal("503", QueuedFlows())
+        End Using
+        _db.Execute("update wf_items set parameter = replace(parameter, ';True;', ';False;') where wf_item_id = 1")
+        gKioskMVAOutcome = 0
+        Using run As New FlowRunner(1)
+            run.Control(Of swRadioButton)("rbMVA").Checked = True
+            run.NextStep()
+            Assert.Equal("", QueuedFlows())
+            run.ScreenAs(Of KioskAlert)()
         End Using
     End Sub
 End Class
