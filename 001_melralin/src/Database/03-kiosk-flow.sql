@@ -85,7 +85,7 @@ insert into kiosk_settings (debug_level, checked_color, hide_no_problems, captur
     signature_pad_available, capture_signature_on_screen, running_on_tablet_pc, time_offset, employee_id,
     camera_name, camera_zoom, camera_resolution_height, camera_resolution_width, camera_image_type_id, camera_remove_old_image)
 values (0, 'LightSkyBlue', 'N', 'Y', 'Y', 'Y', 'Y', 504, 0, 0, 502, 503, 5, '', 'N', 'N', 'N', 'N', 'N', 'N', 'N',
-    'N', 'Y', 'N', 0, 1, 'Kiosk Camera', 1.0, 600, 800, 3, 'N')
+    'N', 'Y', 'N', 0, 1, 'Logitech HD Webcam C270', 0.1, 600, 800, 3, 'N')
 insert into kiosk_outcome_areas (image_areas_id, outcome_no) values (1, 1)
 
 -- Flow 1: the patient's check-in
@@ -102,6 +102,7 @@ insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_nam
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (1, 11, 11, 1, 'SignatureOnScreen', 'Please sign below to confirm your answers.', '')
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (1, 12, 12, 1, 'FinishPatient', 'Please take a seat, the doctor will see you shortly.', '')
 -- Flow 2: the details of a complaint picked on the body map
+insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (2, 20, 0, 1, 'ExistingComplaint', '1', '')
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (2, 21, 1, 1, 'ExistingComplaint', '2', '')
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (2, 22, 2, 1, 'ExistingComplaint', '3', '')
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (2, 23, 3, 1, 'ExistingComplaint', '4', '')
