@@ -11,6 +11,7 @@ Public Class FlowRunner
 
     ' Prepares the kiosk visit of the patient and shows the flow's first screen.
     Public Sub New(ByVal patientId As Integer, Optional ByVal flowId As Integer = KioskMain.MainFlowId)
+        gRunAsKiosk = True
         gKioskOutcomeToRun.Clear()
         dsWorkFlow = New DataSet
         If Not KioskMain.PrepareVisit(patientId) Then Throw New ArgumentException("no patient " & patientId)

@@ -21,6 +21,7 @@ Namespace melralin.solutions.worxflow
                 Return
             End If
             Application.EnableVisualStyles()
+            gRunAsKiosk = True
             OpenDatabase(ConfigurationManager.ConnectionStrings("ChiroWrite").ConnectionString)
             LoadPracticeSettings()
             If Not PrepareVisit(patientId) Then
