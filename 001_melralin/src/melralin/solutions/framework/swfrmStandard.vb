@@ -86,6 +86,11 @@ Namespace melralin.solutions.swfrmStandard
                 Dim rdr As SqlDataReader = cmd.ExecuteReader()
                 table.Load(rdr)
                 rdr.Close()
+                ' The screen writes any column of its row; the database keeps its own rules.
+                For Each col As DataColumn In table.Columns
+                    col.ReadOnly = False
+                    col.AllowDBNull = True
+                Next
                 If table.Rows.Count = 0 Then
                     _newRecord = True
                     Dim row As DataRow = table.NewRow()
