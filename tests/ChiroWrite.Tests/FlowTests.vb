@@ -26,7 +26,7 @@ Public Class FlowTests
         Directory.CreateDirectory(dir)
         _dirs.Add(dir)
         For Each f As String In Directory.GetFiles(bin)
-            File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
+            If {".exe", ".dll", ".config", ".bmp"}.Contains(Path.GetExtension(f)) Then File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
         Next
         File.WriteAllText(Path.Combine(dir, "ChiroWriteKiosk.exe.config"),
             File.ReadAllText(Path.Combine(dir, "ChiroWriteKiosk.exe.config")).Replace("Data Source=127.0.0.1,14330;", _db.ConnectionString.Split(";"c)(0) & ";"))
