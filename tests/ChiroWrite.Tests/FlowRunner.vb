@@ -11,6 +11,7 @@ Public Class FlowRunner
 
     ' Prepares the kiosk visit of the patient and shows the flow's first screen.
     Public Sub New(ByVal patientId As Integer, Optional ByVal flowId As Integer = KioskMain.MainFlowId)
+        gRunAsKiosk = True
         gKioskOutcomeToRun.Clear()
         dsWorkFlow = New DataSet
         If Not KioskMain.PrepareVisit(patientId) Then Throw New ArgumentException("no patient " & patientId)
@@ -37,10 +38,17 @@ Public Class FlowRunner
         Application.DoEvents()
     End Sub
 
+    Public Sub Back()
+        DirectCast(Flow.Controls.Find("btnBack", True)(0), Button).PerformClick()
+        Application.DoEvents()
+    End Sub
+
     ' Presses Next until a screen of the class is on show.
     Public Function NextUntil(Of T As swfrmStandard)() As T
         While Screen IsNot Nothing AndAlso Not TypeOf Screen Is T
+            Dim before As swfrmStandard = Screen
             NextStep()
+            Assert.False(Screen Is before, "Next does not leave " & before.Name)
         End While
         Return ScreenAs(Of T)()
     End Function
