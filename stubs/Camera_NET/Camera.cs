@@ -139,8 +139,7 @@ public class CameraControl : UserControl
         return OutputFrame();
     }
 
-    // The camera's picture: a colour ramp over the full sensor (red left to right, green top to bottom)
-    // with a frame counter, cut to the zoom rectangle and stretched back to the output size.
+    // The camera's picture: a colour ramp over the full sensor (red rising left to right) with a frame counter, cut to the zoom rectangle and stretched back to the output size.
     private Bitmap OutputFrame()
     {
         int w = Resolution.Width, h = Resolution.Height;
@@ -149,11 +148,6 @@ public class CameraControl : UserControl
         {
             using var ramp = new LinearGradientBrush(new Rectangle(0, 0, w, h), Color.FromArgb(0, 0, 128), Color.FromArgb(255, 0, 128), 0f);
             g.FillRectangle(ramp, 0, 0, w, h);
-            for (int y = 0; y < h; y += 8)
-            {
-                using var pen = new Pen(Color.FromArgb(96, 0, y * 255 / h, 0), 8);
-                g.DrawLine(pen, 0, y + 4, w, y + 4);
-            }
             g.DrawString("Frame " + ++_frameNo, SystemFonts.DefaultFont, Brushes.White, 4, 4);
         }
         var frame = new Bitmap(w, h);

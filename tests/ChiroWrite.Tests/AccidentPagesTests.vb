@@ -40,10 +40,7 @@ Public Class AccidentPagesTests
     Private Shared Sub NextAndBack(Of T As melralin.solutions.swfrmStandard.swfrmStandard)(ByVal run As FlowRunner)
         run.NextStep()
         Assert.IsNotType(Of T)(run.Screen)
-        For Each button As Control In gWfPnlNavigation.Controls
-            If button IsNot gBtnWfNext Then DirectCast(button, Button).PerformClick()
-        Next
-        Application.DoEvents()
+        run.Back()
         run.ScreenAs(Of T)()
     End Sub
 

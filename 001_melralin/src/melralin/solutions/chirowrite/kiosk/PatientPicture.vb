@@ -64,7 +64,7 @@ Public Class PatientPicture
                 PhotoPath = CreateDirectory(melralin.solutions.globals.swglobals.gScanPath, _
                     melralin.solutions.globals.swglobals.gnCurrentPatientId.ToString) & _
                     "PatientImageFromKiosk.jpg"
-                pictureBoxScreenshot.Image.Save(PhotoPath)
+                pictureBoxScreenshot.Image.Save(PhotoPath, System.Drawing.Imaging.ImageFormat.Jpeg)
                 SavePhotoToDB(PhotoPath)
             End If
 
@@ -293,13 +293,13 @@ Public Class PatientPicture
     End Sub
 
     ''' <summary>
-    ''' Returns the combined path with a trailing backslash. Directory.CreateDirectory does nothing
+    ''' Returns the combined path with a trailing separator. Directory.CreateDirectory does nothing
     ''' if the folder already exists.
     ''' </summary>
     Private Function CreateDirectory(ByVal Path As String, ByVal DirectoryToCreate As String) As String
 
         'If directory does not exist, then create directory
-        CreateDirectory = Path & "\" & DirectoryToCreate & "\"
+        CreateDirectory = System.IO.Path.Combine(Path, DirectoryToCreate) & System.IO.Path.DirectorySeparatorChar
         System.IO.Directory.CreateDirectory(CreateDirectory)
 
     End Function
