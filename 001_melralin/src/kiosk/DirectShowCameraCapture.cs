@@ -481,7 +481,7 @@ internal sealed class DirectShowCameraCapture : ISampleGrabberCB, IDisposable
         }
     }
 
-    private static string FormatFourCc(int value)
+    internal static string FormatFourCc(int value)
     {
         if (value == 0)
         {

@@ -112,7 +112,7 @@ public partial class MainWindow : System.Windows.Window
     private static readonly SolidColorBrush CallDisconnectedBrush =
         new(Color.FromRgb(0x99, 0x1B, 0x1B));
 
-    internal static string TrimOrEmpty(string? value)
+    internal static string NormalizeText(string? value)
     {
         if (!string.IsNullOrWhiteSpace(value))
         {
@@ -122,7 +122,7 @@ public partial class MainWindow : System.Windows.Window
         return string.Empty;
     }
 
-    internal static string TrimOrFallback(string? value, string fallback)
+    internal static string NormalizeTextOrFallback(string? value, string fallback)
     {
         if (string.IsNullOrWhiteSpace(value))
         {
@@ -170,7 +170,7 @@ public partial class MainWindow : System.Windows.Window
         MarkCallActivity();
     }
 
-    private async Task UploadStoredSettingsIfNeededAsync(Uri baseUri, string token)
+    private async Task PushStoredKioskSettingsAsync(Uri baseUri, string token)
     {
         try
         {
@@ -196,7 +196,7 @@ public partial class MainWindow : System.Windows.Window
             if (synced?.UpdatedAt is { } updatedAt)
             {
                 _settings.SettingsUpdatedAtUtc = updatedAt;
-                SettingsStore.SaveIfMissing(_settings);
+                SettingsStore.SaveUser(_settings);
             }
         }
         catch (Exception)

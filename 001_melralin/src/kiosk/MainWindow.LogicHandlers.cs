@@ -489,8 +489,8 @@ public partial class MainWindow
                 var (applied, _) = await ApplyRemoteSettingsAsync(result.Settings).ConfigureAwait(false);
                 if (applied)
                 {
-                    _settings.SettingsUpdatedAtUtc = DateTimeOffset.UtcNow;
-                    SettingsStore.SaveIfMissing(_settings);
+                    _settings.SettingsUpdatedAtUtc = remoteUpdatedAt;
+                    SettingsStore.SaveUser(_settings);
                 }
                 else
                 {

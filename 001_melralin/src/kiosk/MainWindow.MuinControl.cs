@@ -87,20 +87,27 @@ public partial class MainWindow
         }
     }
 
-    private async Task<(bool Success, string? Message)> SendDoorOpenCommandAsync(Uri baseUri, string jwt)
+    private async Task<(bool success, string? error)> SendDoorOpenCommandAsync(Uri baseUri, string jwt)
     {
         using var request = new HttpRequestMessage(
             HttpMethod.Post,
             new Uri(baseUri, "iot-token/api/door-open"));
 
         request.Headers.Authorization = new AuthenticationHeaderValue("Bearer", jwt);
-        using var response = await QrHttp.SendAsync(request).ConfigureAwait(false);
-        var raw = await response.Content.ReadAsStringAsync().ConfigureAwait(false);
-
-        if (!response.IsSuccessStatusCode)
+        try
         {
-            var message = TryExtractMessage(raw) ?? "문열기 요청에 실패했습니다.";
-            return (false, message);
+            using var response = await QrHttp.SendAsync(request).ConfigureAwait(false);
+            var raw = await response.Content.ReadAsStringAsync().ConfigureAwait(false);
+
+            if (!response.IsSuccessStatusCode)
+            {
+                var message = TryExtractMessage(raw) ?? "문열기 요청에 실패했습니다.";
+                return (false, message);
+            }
+        }
+        catch (Exception ex)
+        {
+            return (false, "문열기 요청에 실패했습니다. " + ex.Message);
         }
 
         return (true, null);

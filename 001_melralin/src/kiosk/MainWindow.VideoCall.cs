@@ -86,7 +86,7 @@ public partial class MainWindow
                 {
                     UpdateStatus($"카메라 연결됨 (#{cameraIndex + 1})");
                     DeviceLogger.Info($"Camera capture started: {captureSummary}.");
-                    _cameraFourcc = FormatFourCc((int)Math.Round(capture.Get(VideoCaptureProperties.FourCC)));
+                    _cameraFourcc = DirectShowCameraCapture.FormatFourCc((int)Math.Round(capture.Get(VideoCaptureProperties.FourCC)));
                     Interlocked.Exchange(ref _cameraFormatLoggedState, 0);
                     using var frame = new Mat();
                     using var rotated = new Mat();

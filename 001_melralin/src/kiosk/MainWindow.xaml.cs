@@ -668,7 +668,7 @@ namespace kiosk
                         }).Task;
                 }
 
-                private static List<KioskDeviceOption> BuildCameraOptions()
+                internal static List<KioskDeviceOption> BuildCameraOptions()
                 {
                         var options = new List<KioskDeviceOption>();
                         try
@@ -692,7 +692,7 @@ namespace kiosk
                         return options;
                 }
 
-                private static List<KioskDeviceOption> BuildAudioOutputOptions()
+                internal static List<KioskDeviceOption> BuildAudioOutputOptions()
                 {
                         var options = new List<KioskDeviceOption>
                         {
@@ -717,7 +717,7 @@ namespace kiosk
                         return options;
                 }
 
-                private static List<KioskDeviceOption> BuildAudioInputOptions()
+                internal static List<KioskDeviceOption> BuildAudioInputOptions()
                 {
                         var options = new List<KioskDeviceOption>
                         {
