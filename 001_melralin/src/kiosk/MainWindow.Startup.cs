@@ -373,8 +373,21 @@ public partial class MainWindow
             SetCallButtonState(CallButtonState.Connected);
             UpdateCallStatus("통화가 연결되었습니다.");
         }));
-        _userAgent.ClientCallFailed += (_, error) => Dispatcher.BeginInvoke(new Action(() => HandleCallEnded("통화 실패: " + error)));
-        _userAgent.OnCallHungup += () => Dispatcher.BeginInvoke(new Action(() => HandleCallEnded("통화가 종료되었습니다.")));
+        // A call this kiosk ended itself (EndCall) is already Disconnected when these arrive.
+        _userAgent.ClientCallFailed += (_, error) => Dispatcher.BeginInvoke(new Action(() =>
+        {
+            if (_currentCallState is CallButtonState.Connecting or CallButtonState.Connected)
+            {
+                HandleCallEnded("통화 실패: " + error);
+            }
+        }));
+        _userAgent.OnCallHungup += () => Dispatcher.BeginInvoke(new Action(() =>
+        {
+            if (_currentCallState is CallButtonState.Connecting or CallButtonState.Connected)
+            {
+                HandleCallEnded("통화가 종료되었습니다.");
+            }
+        }));
         _userAgent.OnDtmfTone += OnSipDtmfTone;
     }
 
