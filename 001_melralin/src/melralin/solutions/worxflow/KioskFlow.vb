@@ -33,6 +33,8 @@ Namespace melralin.solutions.worxflow
             _lastName = lastName
             Text = "ChiroWrite Kiosk"
             FormBorderStyle = FormBorderStyle.None
+            StartPosition = FormStartPosition.Manual
+            Bounds = Screen.PrimaryScreen.Bounds
             WindowState = FormWindowState.Maximized
             btnNext.Name = "btnNext"
             btnBack.Name = "btnBack"
