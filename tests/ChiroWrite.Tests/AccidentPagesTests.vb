@@ -228,6 +228,7 @@ Public Class AccidentPagesTests
         Using run As FlowRunner = RunTo(Of MVA6)()
             Check(run, "SwCheckBox88", "SwCheckBox90")
             run.Control(Of swTextBox)("txtLossSleep").Text = "4"
+            run.Control(Of swTextBox)("txtGainWeight").Text = "a few"
             NextAndBack(Of MVA6)(run)
             Assert.Equal("Y|Generally run down|4", String.Join("|", Saved("ls_general_fatigue"), Saved("ls_general_run_down"), Saved("ls_general_loss_sleep")))
             Assert.Null(Saved("ls_general_nervous"))

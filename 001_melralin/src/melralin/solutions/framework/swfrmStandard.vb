@@ -206,7 +206,7 @@ Namespace melralin.solutions.swfrmStandard
         End Sub
 
         ' What a control puts in its column. Radio buttons of one column give the checked one's
-        ' value, or null when none is checked.
+        ' value, or null when none is checked; a Number text box that holds no number gives null.
         Private Function ControlValue(ByVal c As Control, ByVal column As String, ByVal row As DataRow) As Object
             If TypeOf c Is swRadioButton Then
                 If DirectCast(c, swRadioButton).Checked Then Return ButtonValue(c)
@@ -220,7 +220,7 @@ Namespace melralin.solutions.swfrmStandard
                 Dim dtp As swDateTimePicker = DirectCast(c, swDateTimePicker)
                 If dtp.ShowCheckBox AndAlso Not dtp.Checked Then Return DBNull.Value
                 Return dtp.Value.Date
-            ElseIf c.Text = "" Then
+            ElseIf c.Text = "" OrElse (TypeOf c Is swTextBox AndAlso DirectCast(c, swTextBox).ZDataType = "Number" AndAlso Not IsNumeric(c.Text)) Then
                 Return DBNull.Value
             End If
             Return c.Text
