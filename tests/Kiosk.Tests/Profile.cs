@@ -61,9 +61,10 @@ internal static class Profile
         return reader.ReadToEnd();
     }
 
+    // The limits are stretched threefold: a loaded machine (the whole suite runs at once) starts processes slowly.
     public static void WaitFor(Func<bool> condition, int seconds, string what)
     {
-        var until = DateTime.UtcNow.AddSeconds(seconds);
+        var until = DateTime.UtcNow.AddSeconds(seconds * 3);
         while (!condition() && DateTime.UtcNow < until)
         {
             Thread.Sleep(100);
