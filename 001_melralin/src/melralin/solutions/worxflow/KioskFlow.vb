@@ -1,6 +1,7 @@
 ' The kiosk flow host: shows the steps of one flow (rows of wf_items) one screen at a time in
-' its content area, beside the navigation panel with Next and Back. Flow 1 is the patient's
-' main flow; SelectComplaintArea opens flow 2 for the complaint it adds. A negated outcome id
+' its content area, beside the navigation panel (a screen may narrow or hide it) and above the bar
+' with Next and Back. Flow 1 is the patient's main flow; SelectComplaintArea opens flow 2 for the
+' complaint it adds. A negated outcome id
 ' queued in gKioskOutcomeToRun runs the steps of that flow next, as rows of category 9998.
 Imports System.Data.SqlClient
 Imports melralin.solutions.globals
@@ -22,6 +23,7 @@ Namespace melralin.solutions.worxflow
         Private _screen As swfrmStandard.swfrmStandard
 
         Private ReadOnly pnlNavigation As New Panel
+        Private ReadOnly pnlButtons As New Panel
         Private ReadOnly pnlContent As New Panel
         Private WithEvents btnNext As New Button
         Private WithEvents btnBack As New Button
@@ -40,15 +42,18 @@ Namespace melralin.solutions.worxflow
             btnBack.Name = "btnBack"
             btnNext.Text = "Next"
             btnBack.Text = "Back"
-            btnNext.SetBounds(10, 20, 130, 60)
-            btnBack.SetBounds(10, 100, 130, 60)
+            btnNext.SetBounds(150, 10, 130, 60)
+            btnBack.SetBounds(10, 10, 130, 60)
+            pnlButtons.Dock = DockStyle.Bottom
+            pnlButtons.Height = 80
             pnlNavigation.Dock = DockStyle.Left
             pnlNavigation.Width = NavigationWidth
-            pnlNavigation.Controls.Add(btnNext)
-            pnlNavigation.Controls.Add(btnBack)
+            pnlButtons.Controls.Add(btnNext)
+            pnlButtons.Controls.Add(btnBack)
             pnlContent.Dock = DockStyle.Fill
             Controls.Add(pnlContent)
             Controls.Add(pnlNavigation)
+            Controls.Add(pnlButtons)
 
             _items = FlowSteps(flowId)
             ' The main flow's steps are the ones the screens see in dsWorkFlow.

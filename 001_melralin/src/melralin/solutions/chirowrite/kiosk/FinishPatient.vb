@@ -17,6 +17,8 @@ Public Class FinishPatient
 
         'Add any initialization after the InitializeComponent() call
         gWfPnlNavigation.Width = 0
+        ' The screen ends the kiosk itself once the visit is saved.
+        gBtnWfNext.Enabled = False
         ' Without a configured image, the designer's picture box is left as it is.
         If Not gKioskFinalImage Is Nothing Then
             picFinal.Image = gKioskFinalImage
