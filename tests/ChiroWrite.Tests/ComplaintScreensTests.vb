@@ -39,7 +39,7 @@ Public Class ComplaintScreensTests
     End Sub
 
     ' Answers the next message box with the button; its caption goes into shown.
-    Private Shared Sub Answer(ByVal result As DialogResult, ByVal shown As List(Of String))
+    Friend Shared Sub Answer(ByVal result As DialogResult, ByVal shown As List(Of String))
         WhenOpen(Function(f) f.GetType().Name = "MessageBoxForm", Sub(box)
                                                                      shown.Add(box.Text)
                                                                      box.DialogResult = result

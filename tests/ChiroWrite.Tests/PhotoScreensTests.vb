@@ -69,10 +69,13 @@ Public Class PhotoScreensTests
     End Sub
 
     <Fact>
-    Public Sub NoCameraOfTheSettingsNameMeansNoPictureAndNothingSaved()
+    Public Sub NoCameraOfTheSettingsNameShowsAMessageAndNothingIsSaved()
         gCameraName = "Front Desk Camera"
+        Dim shown As New List(Of String)
         Using run As New FlowRunner(1)
+            ComplaintScreensTests.Answer(DialogResult.OK, shown)
             run.NextUntil(Of PatientPicture)()
+            Assert.Single(shown)
             Assert.Null(run.Control(Of PictureBox)("pictureBoxScreenshot").Image)
             run.NextStep()
             Assert.IsNotType(Of PatientPicture)(run.Screen)

@@ -34,15 +34,14 @@ Public Class PatientPicture
             Return False
         End If
 
-        ' If devices exist but none has the configured name, no camera is set and True is still
-        ' returned.
         While ndevice < _CameraChoice.Devices.Count
             If _CameraChoice.Devices(ndevice).Name = melralin.solutions.globals.swglobals.gCameraName Then
                 SetCamera((_CameraChoice.Devices(ndevice).Mon), Nothing)
+                Return True
             End If
             ndevice += 1
         End While
-        Return True
+        Return False
 
     End Function
 
