@@ -19,6 +19,8 @@ Public Class SectionAndAlertTests
             run.NextUntil(Of IntroduceSection)()
             Assert.Equal("Next we will ask about your complaints.", run.Control(Of swLabel)("lblInstructions").Text)
             Assert.Equal(0, gWfPnlNavigation.Width)
+            ' Next stays in sight for the patient to press.
+            Assert.True(gBtnWfNext.Parent.ClientRectangle.Contains(gBtnWfNext.Bounds))
             run.NextStep()
             run.ScreenAs(Of AskComplaints)()
             Assert.True(gWfPnlNavigation.Width > 0)
