@@ -45,7 +45,7 @@ public class PDFDocument
         {
             throw new NotSupportedException("The PDFTech stand-in loads one PDF, into a document with no page.");
         }
-        Reader = new PdfReader(path);
+        Reader = new PdfReader(File.ReadAllBytes(path));
         _output = new MemoryStream();
         Stamper = new PdfStamper(Reader, _output);
         AcroForm = new PDFAcroForm(this);

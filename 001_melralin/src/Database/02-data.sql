@@ -95,7 +95,9 @@ insert into reactions (reaction_id, description, status) values (3, 'Nausea', 'A
 insert into reactions (reaction_id, description, status) values (4, 'Swelling', 'Active')
 insert into reactions (reaction_id, description, status) values (5, 'Difficulty breathing', 'Active')
 
--- Form 1 for the sign-a-form screens
+-- Forms 1 and 2 for the sign-a-form screens (001_melralin/src/Forms/consent.pdf and privacy.pdf)
 insert into form_groups_details (form_id, instructions, signature_pos_x, signature_pos_y, image_type_id)
 values (1, 'Please read the consent form and sign it.', 100, 700, 3)
+insert into form_groups_details (form_id, instructions, signature_pos_x, signature_pos_y, image_type_id)
+values (2, 'Please read our privacy notice and sign it.', 100, 700, 3)
 GO

@@ -41,8 +41,9 @@ create table dbo.kiosk_outcome_areas (
     outcome_no int not null
 )
 -- The steps of each flow: the screen (class name), the text it gets in gTempString1 ({status}, {first_name},
--- {last_name}, {patient_id}, or a column of the rows it repeats for), and what it repeats for ('alerts': each
--- active alert; 'complaints': each complaint brought over from the last visit). An outcome runs the flow of its id.
+-- {last_name}, {patient_id}, {case_id}, {app_path}: the exe's folder, or a column of the rows it repeats for), and
+-- what it repeats for ('alerts': each active alert; 'complaints': each complaint brought over from the last visit).
+-- An outcome runs the flow of its id.
 create table dbo.wf_items (
     wf_id int not null,
     wf_item_id int not null primary key,
@@ -100,7 +101,9 @@ insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_nam
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (1, 9, 9, 1, 'KioskMedication', '1', '')
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (1, 10, 10, 1, 'PatientPicture', '', '')
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (1, 11, 11, 1, 'SignatureOnScreen', 'Please sign below to confirm your answers.', '')
-insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (1, 12, 12, 1, 'FinishPatient', 'Please take a seat, the doctor will see you shortly.', '')
+insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (1, 13, 12, 1, 'SignatureFormsOnScreen', '{patient_id};Please read the consent form and sign it.;{app_path}\consent.pdf;1;Consent to treatment;Y;{case_id}', '')
+insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (1, 14, 13, 1, 'SignatureForms', '{patient_id};Please read our privacy notice and sign it.;{app_path}\privacy.pdf;2;Privacy notice;N;{case_id}', '')
+insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (1, 12, 14, 1, 'FinishPatient', 'Please take a seat, the doctor will see you shortly.', '')
 -- Flow 2: the details of a complaint picked on the body map
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (2, 20, 0, 1, 'ExistingComplaint', '1', '')
 insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (2, 21, 1, 1, 'ExistingComplaint', '2', '')

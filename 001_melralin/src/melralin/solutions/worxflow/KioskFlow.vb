@@ -220,7 +220,8 @@ Namespace melralin.solutions.worxflow
             End If
             Return text.Replace("{status}", If(KioskMain.IsNewPatient, "New", "Existing")) _
                 .Replace("{first_name}", _firstName).Replace("{last_name}", _lastName) _
-                .Replace("{patient_id}", gnCurrentPatientId.ToString)
+                .Replace("{patient_id}", gnCurrentPatientId.ToString).Replace("{case_id}", gnCurrentCaseId.ToString) _
+                .Replace("{app_path}", Application.StartupPath)
         End Function
 
     End Class
