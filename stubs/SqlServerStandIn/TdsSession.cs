@@ -8,9 +8,8 @@ namespace SqlServerStandIn;
 sealed class TdsSession
 {
     const int PacketSize = 4096;
-    const ushort DoneMore = 0x01, DoneError = 0x02, DoneCount = 0x10, DoneAttn = 0x20;
+    const ushort DoneMore = 0x01, DoneError = 0x02, DoneCount = 0x10;
     static readonly byte[] Collation = { 0x09, 0x04, 0xD0, 0x00, 0x34 };
-    static readonly Encoding Ansi = CodePagesEncoding();
 
     readonly NetworkStream _stream;
     readonly TsqlRunner _runner;
@@ -19,12 +18,6 @@ sealed class TdsSession
     {
         _stream = client.GetStream();
         _runner = runner;
-    }
-
-    static Encoding CodePagesEncoding()
-    {
-        Encoding.RegisterProvider(CodePagesEncodingProvider.Instance);
-        return Encoding.GetEncoding(1252);
     }
 
     public void Run()
@@ -42,8 +35,6 @@ sealed class TdsSession
                 case 0x10: SendLoginAck(); break;
                 case 0x01: Execute(Encoding.Unicode.GetString(payload, HeadersLength(payload), payload.Length - HeadersLength(payload)), null); break;
                 case 0x03: HandleRpc(payload); break;
-                case 0x0E: Send(Done(0, 0, 0)); break; // begin/commit/rollback: statements run straight away
-                case 0x06: Send(Done(0, DoneAttn, 0)); break;
                 default: SendError($"TDS packet type 0x{type:X2} is not supported by the stand-in."); break;
             }
         }
@@ -171,7 +162,7 @@ sealed class TdsSession
             {
                 var paramName = r.Unicode(r.Byte());
                 r.Byte();
-                values.Add((paramName, r.TypedValue(Ansi)));
+                values.Add((paramName, r.TypedValue()));
             }
         }
         catch (TsqlException e)
@@ -266,7 +257,6 @@ sealed class TdsSession
             {
                 case ColumnType.Int: w.Byte(0x26); w.Byte(4); break;
                 case ColumnType.BigInt: w.Byte(0x26); w.Byte(8); break;
-                case ColumnType.Bit: w.Byte(0x68); w.Byte(1); break;
                 case ColumnType.Float: w.Byte(0x6D); w.Byte(8); break;
                 case ColumnType.Decimal: w.Byte(0x6A); w.Byte(17); w.Byte(38); w.Byte(4); break;
                 case ColumnType.DateTime: w.Byte(0x6F); w.Byte(8); break;
@@ -308,7 +298,6 @@ sealed class TdsSession
         {
             case ColumnType.Int: w.Byte(4); w.Int((int)(long)value); break;
             case ColumnType.BigInt: w.Byte(8); w.Long((long)value); break;
-            case ColumnType.Bit: w.Byte(1); w.Byte((byte)((long)value != 0 ? 1 : 0)); break;
             case ColumnType.Float: w.Byte(8); w.Bytes(BitConverter.GetBytes((double)value)); break;
             case ColumnType.Decimal:
                 var bits = decimal.GetBits(decimal.Round((decimal)value * 10000m));
@@ -399,63 +388,25 @@ sealed class TdsReader
 
     public string Unicode(int chars) => Encoding.Unicode.GetString(Bytes(chars * 2));
 
-    // Reads a parameter's TYPE_INFO and value and returns it as a value SQLite can bind.
-    public object TypedValue(Encoding ansi)
+    // Reads a parameter's TYPE_INFO and value and returns it as a value SQLite can bind: the kiosk sends
+    // integers (INTN), datetimes (DATETIMN), strings (NVARCHAR, PLP past 4000 chars) and images.
+    public object TypedValue()
     {
         var type = Byte();
         switch (type)
         {
-            case 0x26: case 0x68: case 0x6D: case 0x6F: case 0x6E: case 0x24:
+            case 0x26: case 0x6F:
                 Byte();
                 return FixedValue(type, Byte());
-            case 0x6A: case 0x6C:
-                Byte();
-                Byte();
-                var scale = Byte();
-                var length = Byte();
-                if (length == 0)
-                {
-                    return null;
-                }
-                var positive = Byte() == 1;
-                var magnitude = new System.Numerics.BigInteger(Bytes(length - 1), isUnsigned: true);
-                var number = (double)magnitude / Math.Pow(10, scale);
-                return positive ? number : -number;
-            case 0x28:
-                return DateValue(Byte(), 0);
-            case 0x29: case 0x2A: case 0x2B:
-                var timeScale = Byte();
-                return DateValue(Byte(), timeScale, type);
-            case 0xA5: case 0xA7: case 0xAD: case 0xAF: case 0xE7: case 0xEF:
+            case 0xE7:
                 var maxLength = UShort();
-                var isText = type is 0xA7 or 0xAF or 0xE7 or 0xEF;
-                if (isText)
-                {
-                    Bytes(5);
-                }
+                Bytes(5);
                 var raw = maxLength == 0xFFFF ? Plp() : ShortValue();
-                return raw == null ? null : !isText ? raw : type is 0xE7 or 0xEF ? Encoding.Unicode.GetString(raw) : ansi.GetString(raw);
-            case 0x22: case 0x23: case 0x63:
+                return raw == null ? null : Encoding.Unicode.GetString(raw);
+            case 0x22:
                 Int();
-                if (type != 0x22)
-                {
-                    Bytes(5);
-                }
                 var size = Int();
-                if (size == -1)
-                {
-                    return null;
-                }
-                var bytes = Bytes(size);
-                return type == 0x22 ? bytes : type == 0x63 ? Encoding.Unicode.GetString(bytes) : ansi.GetString(bytes);
-            case 0x30: return (long)Byte();
-            case 0x34: return (long)(short)UShort();
-            case 0x38: return (long)Int();
-            case 0x7F: return BitConverter.ToInt64(Bytes(8), 0);
-            case 0x32: return (long)Byte();
-            case 0x3E: return BitConverter.ToDouble(Bytes(8), 0);
-            case 0x3D: return FixedValue(0x6F, 8);
-            case 0x1F: return null;
+                return size == -1 ? null : Bytes(size);
             default:
                 throw new TsqlException($"Parameter type 0x{type:X2} is not supported by the stand-in.");
         }
@@ -468,45 +419,12 @@ sealed class TdsReader
             return null;
         }
         var b = Bytes(length);
-        switch (type)
+        if (type == 0x26)
         {
-            case 0x26: case 0x68:
-                return length switch { 1 => (long)b[0], 2 => (long)BitConverter.ToInt16(b, 0), 4 => (long)BitConverter.ToInt32(b, 0), _ => BitConverter.ToInt64(b, 0) };
-            case 0x6D:
-                return length == 4 ? BitConverter.ToSingle(b, 0) : BitConverter.ToDouble(b, 0);
-            case 0x6E:
-                var money = length == 4 ? BitConverter.ToInt32(b, 0) : ((long)BitConverter.ToInt32(b, 0) << 32) | BitConverter.ToUInt32(b, 4);
-                return money / 10000.0;
-            case 0x6F:
-                var date = length == 4
-                    ? new DateTime(1900, 1, 1).AddDays(BitConverter.ToUInt16(b, 0)).AddMinutes(BitConverter.ToUInt16(b, 2))
-                    : new DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(b, 0)).AddTicks((long)Math.Round(BitConverter.ToUInt32(b, 4) * (TimeSpan.TicksPerSecond / 300.0)));
-                return TsqlRunner.FormatDate(date);
-            default:
-                return new Guid(b).ToString();
+            return length == 4 ? (long)BitConverter.ToInt32(b, 0) : BitConverter.ToInt64(b, 0);
         }
-    }
-
-    object DateValue(int length, int scale, byte type = 0x28)
-    {
-        if (length == 0)
-        {
-            return null;
-        }
-        var b = Bytes(length);
-        var timeLength = type == 0x28 ? 0 : type == 0x2B ? length - 5 : type == 0x2A ? length - 3 : length;
-        long ticks = 0;
-        for (var i = timeLength - 1; i >= 0; i--)
-        {
-            ticks = (ticks << 8) | b[i];
-        }
-        ticks = (long)(ticks * Math.Pow(10, 7 - scale));
-        if (type == 0x29)
-        {
-            return new TimeSpan(ticks).ToString();
-        }
-        var days = b[timeLength] | (b[timeLength + 1] << 8) | (b[timeLength + 2] << 16);
-        return TsqlRunner.FormatDate(new DateTime(1, 1, 1).AddDays(days).AddTicks(ticks));
+        var date = new DateTime(1900, 1, 1).AddDays(BitConverter.ToInt32(b, 0)).AddTicks((long)Math.Round(BitConverter.ToUInt32(b, 4) * (TimeSpan.TicksPerSecond / 300.0)));
+        return TsqlRunner.FormatDate(date);
     }
 
     byte[] ShortValue()

@@ -1,33 +1,29 @@
 // Stand-in for SQL Server's T-SQL parser: splits a batch into statements (T-SQL needs no semicolons), reads its
-// control flow, and rewrites the T-SQL spellings SQLite lacks (dbo., isnull, len, dateadd parts, TOP, CONVERT,
-// the database's own scalar functions such as dbo.offsetdate, and SQL Server column types in CREATE TABLE).
+// control flow, and rewrites the T-SQL spellings SQLite lacks (dbo., dateadd parts, the database's own scalar
+// functions such as dbo.offsetdate, and SQL Server column types in CREATE TABLE).
 using System.Text;
 
 namespace SqlServerStandIn;
 
-enum TokenKind { Word, Variable, String, Number, Blob, Symbol }
+enum TokenKind { Word, Variable, String, Number, Symbol }
 
 sealed record Token(TokenKind Kind, string Text)
 {
-    public string Bare => Kind == TokenKind.Word && Text.StartsWith('[') ? Text[1..^1] : Text;
-
-    public bool Is(string word) => Kind == TokenKind.Word && string.Equals(Bare, word, StringComparison.OrdinalIgnoreCase);
+    public bool Is(string word) => Kind == TokenKind.Word && string.Equals(Text, word, StringComparison.OrdinalIgnoreCase);
 }
 
 abstract record Stmt;
 sealed record SqlStmt(List<Token> Tokens) : Stmt;
 sealed record BlockStmt(List<Stmt> Statements) : Stmt;
 sealed record IfStmt(List<Token> Condition, Stmt Then, Stmt Else) : Stmt;
-sealed record DeclareStmt(List<(string Name, List<Token> Init)> Variables) : Stmt;
-sealed record SetStmt(string Name, List<Token> Expression) : Stmt;
+sealed record DeclareStmt(List<string> Variables) : Stmt;
 sealed record OptionStmt(string Name, Token Value) : Stmt;
 sealed record CreateFunctionStmt(string Name, List<string> Parameters, List<Token> Body, List<Token> Source) : Stmt;
-sealed record ReturnStmt : Stmt;
 sealed record NoOpStmt : Stmt;
 
 sealed partial class TsqlRunner
 {
-    static readonly string[] CharTypes = { "varchar", "nvarchar", "char", "nchar", "text", "ntext" };
+    static readonly string[] CharTypes = { "varchar", "nvarchar" };
 
     public static List<Token> Tokenize(string sql)
     {
@@ -50,9 +46,9 @@ sealed partial class TsqlRunner
                 var end = sql.IndexOf("*/", i + 2, StringComparison.Ordinal);
                 i = end < 0 ? sql.Length : end + 2;
             }
-            else if (c == '\'' || ((c == 'N' || c == 'n') && next == '\''))
+            else if (c == '\'')
             {
-                i += c == '\'' ? 1 : 2;
+                i++;
                 var text = new StringBuilder();
                 while (i < sql.Length && !(sql[i] == '\'' && (i + 1 >= sql.Length || sql[i + 1] != '\'')))
                 {
@@ -66,48 +62,29 @@ sealed partial class TsqlRunner
                 i++;
                 tokens.Add(new Token(TokenKind.String, text.ToString()));
             }
-            else if (c == '[' || c == '"')
-            {
-                var end = sql.IndexOf(c == '[' ? ']' : '"', i + 1);
-                end = end < 0 ? sql.Length - 1 : end;
-                tokens.Add(new Token(TokenKind.Word, "[" + sql[(i + 1)..end] + "]"));
-                i = end + 1;
-            }
             else if (c == '@')
             {
                 var start = i;
                 i++;
-                while (i < sql.Length && (char.IsLetterOrDigit(sql[i]) || sql[i] is '_' or '@' or '#' or '$')) i++;
+                while (i < sql.Length && (char.IsLetterOrDigit(sql[i]) || sql[i] == '_')) i++;
                 tokens.Add(new Token(TokenKind.Variable, sql[(start + 1)..i].ToLowerInvariant()));
-            }
-            else if (c == '0' && (next == 'x' || next == 'X'))
-            {
-                var start = i + 2;
-                i = start;
-                while (i < sql.Length && Uri.IsHexDigit(sql[i])) i++;
-                tokens.Add(new Token(TokenKind.Blob, sql[start..i]));
             }
             else if (char.IsDigit(c) || (c == '.' && char.IsDigit(next)))
             {
                 var start = i;
                 while (i < sql.Length && (char.IsDigit(sql[i]) || sql[i] == '.')) i++;
-                if (i < sql.Length && sql[i] is 'e' or 'E' && i + 1 < sql.Length && (char.IsDigit(sql[i + 1]) || sql[i + 1] is '-' or '+'))
-                {
-                    i += 2;
-                    while (i < sql.Length && char.IsDigit(sql[i])) i++;
-                }
                 tokens.Add(new Token(TokenKind.Number, sql[start..i]));
             }
-            else if (char.IsLetter(c) || c is '_' or '#')
+            else if (char.IsLetter(c) || c == '_')
             {
                 var start = i;
-                while (i < sql.Length && (char.IsLetterOrDigit(sql[i]) || sql[i] is '_' or '#' or '$')) i++;
+                while (i < sql.Length && (char.IsLetterOrDigit(sql[i]) || sql[i] == '_')) i++;
                 tokens.Add(new Token(TokenKind.Word, sql[start..i]));
             }
             else
             {
                 var two = sql.Substring(i, Math.Min(2, sql.Length - i));
-                var symbol = two is "<>" or "!=" or "<=" or ">=" or "||" or "!<" or "!>" ? two : c.ToString();
+                var symbol = two is "<>" or "!=" or "<=" or ">=" ? two : c.ToString();
                 tokens.Add(new Token(TokenKind.Symbol, symbol));
                 i += symbol.Length;
             }
@@ -128,7 +105,6 @@ sealed partial class TsqlRunner
             {
                 TokenKind.String => "'" + token.Text.Replace("'", "''") + "'",
                 TokenKind.Variable => "@" + token.Text,
-                TokenKind.Blob => "X'" + token.Text + "'",
                 _ => token.Text,
             });
         }
@@ -173,37 +149,14 @@ sealed partial class TsqlRunner
             {
                 i++;
             }
-            else if (token.Is("with") && isCall && i + 2 < tokens.Count && tokens[i + 2].Is("nolock"))
-            {
-                i = Arguments(tokens, i + 1).Close;
-            }
-            else if (token.Is("current_timestamp"))
-            {
-                result.AddRange(Tokenize("getdate()"));
-            }
-            else if (isCall && (token.Is("isnull") || token.Is("len") || token.Is("substring")))
-            {
-                result.Add(new Token(TokenKind.Word, token.Is("isnull") ? "ifnull" : token.Is("len") ? "length" : "substr"));
-            }
-            else if (isCall && (token.Is("dateadd") || token.Is("datediff") || token.Is("datepart")) && i + 2 < tokens.Count && tokens[i + 2].Kind == TokenKind.Word)
+            else if (isCall && token.Is("dateadd") && i + 2 < tokens.Count && tokens[i + 2].Kind == TokenKind.Word)
             {
                 result.Add(token);
                 result.Add(next);
-                result.Add(new Token(TokenKind.String, tokens[i + 2].Bare));
+                result.Add(new Token(TokenKind.String, tokens[i + 2].Text));
                 i += 2;
             }
-            else if (isCall && token.Is("convert"))
-            {
-                var (close, args) = Arguments(tokens, i + 1);
-                var inner = new List<Token> { new(TokenKind.Word, "cast"), next };
-                inner.AddRange(args[1]);
-                inner.Add(new Token(TokenKind.Word, "as"));
-                inner.AddRange(args[0].Where(t => !t.Is("max")));
-                inner.Add(tokens[close]);
-                result.AddRange(Rewrite(inner, depth));
-                i = close;
-            }
-            else if (isCall && _functions.TryGetValue(token.Bare, out var function) && depth < 10)
+            else if (isCall && _functions.TryGetValue(token.Text, out var function) && depth < 10)
             {
                 var (close, args) = Arguments(tokens, i + 1);
                 if (args.Count == 1 && args[0].Count == 0)
@@ -247,15 +200,6 @@ sealed partial class TsqlRunner
         for (var i = 0; i < tokens.Count; i++)
         {
             var token = tokens[i];
-            if (token.Is("clustered") || token.Is("nonclustered"))
-            {
-                continue;
-            }
-            if (token.Is("identity") && i + 1 < tokens.Count && tokens[i + 1].Text == "(")
-            {
-                i = Arguments(tokens, i + 1).Close;
-                continue;
-            }
             if (token.Is("dbo") && i + 1 < tokens.Count && tokens[i + 1].Text == ".")
             {
                 i++;
@@ -279,22 +223,6 @@ sealed partial class TsqlRunner
         return result;
     }
 
-    // SELECT [DISTINCT] TOP n ... becomes SELECT ... LIMIT n.
-    static List<Token> MoveTopToLimit(List<Token> tokens)
-    {
-        var at = tokens.Count > 1 && tokens[1].Is("distinct") ? 2 : 1;
-        if (!tokens[0].Is("select") || tokens.Count <= at + 1 || !tokens[at].Is("top"))
-        {
-            return tokens;
-        }
-        var parens = tokens[at + 1].Text == "(";
-        var count = tokens[at + (parens ? 2 : 1)];
-        var result = tokens.Take(at).Concat(tokens.Skip(at + (parens ? 4 : 2))).ToList();
-        result.Add(new Token(TokenKind.Word, "limit"));
-        result.Add(count);
-        return result;
-    }
-
     sealed class Parser
     {
         readonly List<Token> _t;
@@ -304,7 +232,7 @@ sealed partial class TsqlRunner
 
         Token Peek(int offset = 0) => _p + offset < _t.Count ? _t[_p + offset] : null;
 
-        static bool IsStart(Token token) => token.Kind == TokenKind.Word && StatementStarts.Contains(token.Bare) || token.Text == ";" && token.Kind == TokenKind.Symbol;
+        static bool IsStart(Token token) => token.Kind == TokenKind.Word && StatementStarts.Contains(token.Text) || token.Text == ";" && token.Kind == TokenKind.Symbol;
 
         public List<Stmt> ParseAll()
         {
@@ -341,12 +269,6 @@ sealed partial class TsqlRunner
             }
             if (token.Is("begin"))
             {
-                if (Peek(1) != null && (Peek(1).Is("tran") || Peek(1).Is("transaction")))
-                {
-                    _p += 2;
-                    SkipName();
-                    return new NoOpStmt();
-                }
                 _p++;
                 var statements = new List<Stmt>();
                 while (Peek() != null && !Peek().Is("end"))
@@ -360,20 +282,10 @@ sealed partial class TsqlRunner
                 Expect("end");
                 return new BlockStmt(statements);
             }
-            if (token.Is("commit") || token.Is("rollback"))
-            {
-                _p++;
-                if (Peek() != null && (Peek().Is("tran") || Peek().Is("transaction") || Peek().Is("work")))
-                {
-                    _p++;
-                }
-                SkipName();
-                return new NoOpStmt();
-            }
             if (token.Is("if"))
             {
                 _p++;
-                var condition = Expression(false);
+                var condition = Expression();
                 var then = ParseStatement();
                 while (Peek() != null && Peek().Text == ";" && Peek(1) != null && Peek(1).Is("else"))
                 {
@@ -390,7 +302,7 @@ sealed partial class TsqlRunner
             if (token.Is("declare"))
             {
                 _p++;
-                var variables = new List<(string, List<Token>)>();
+                var variables = new List<string>();
                 while (true)
                 {
                     var name = Peek();
@@ -400,13 +312,7 @@ sealed partial class TsqlRunner
                     }
                     _p++;
                     TypeName();
-                    List<Token> init = null;
-                    if (Peek()?.Text == "=")
-                    {
-                        _p++;
-                        init = Expression(true);
-                    }
-                    variables.Add((name.Text, init));
+                    variables.Add(name.Text);
                     if (Peek()?.Text != ",")
                     {
                         break;
@@ -418,50 +324,18 @@ sealed partial class TsqlRunner
             if (token.Is("set"))
             {
                 _p++;
-                if (Peek()?.Kind == TokenKind.Variable)
-                {
-                    var name = Peek().Text;
-                    _p++;
-                    Expect("=");
-                    return new SetStmt(name, Expression(false));
-                }
-                var option = Expression(false);
-                return option.Count == 2 ? new OptionStmt(option[0].Bare.ToLowerInvariant(), option[1]) : new NoOpStmt();
+                var option = Expression();
+                return option.Count == 2 ? new OptionStmt(option[0].Text.ToLowerInvariant(), option[1]) : new NoOpStmt();
             }
             if (token.Is("create") && Peek(1) != null && Peek(1).Is("function"))
             {
                 return CreateFunction();
             }
-            if (token.Is("print") || token.Is("use"))
-            {
-                _p++;
-                Expression(false);
-                return new NoOpStmt();
-            }
-            if (token.Is("go"))
-            {
-                _p++;
-                return new NoOpStmt();
-            }
-            if (token.Is("return"))
-            {
-                _p++;
-                return new ReturnStmt();
-            }
-            if (token.Is("select") || token.Is("insert") || token.Is("update") || token.Is("delete") || token.Is("with")
-                || token.Is("create") || token.Is("drop") || token.Is("alter") || token.Is("truncate"))
+            if (token.Is("select") || token.Is("insert") || token.Is("update") || token.Is("delete") || token.Is("create"))
             {
                 return new SqlStmt(Statement());
             }
             throw new TsqlException($"Incorrect syntax near '{token.Text}'.");
-        }
-
-        void SkipName()
-        {
-            if (Peek() != null && !IsStart(Peek()) && Peek().Kind is TokenKind.Word or TokenKind.Variable)
-            {
-                _p++;
-            }
         }
 
         void TypeName()
@@ -477,15 +351,15 @@ sealed partial class TsqlRunner
             }
         }
 
-        // Tokens of a condition or expression: up to the next statement keyword (or comma) outside parentheses.
-        List<Token> Expression(bool stopAtComma)
+        // Tokens of a condition or expression: up to the next statement keyword outside parentheses.
+        List<Token> Expression()
         {
             var result = new List<Token>();
             int depth = 0, cases = 0;
             while (Peek() != null)
             {
                 var token = Peek();
-                if (depth == 0 && cases == 0 && (IsStart(token) || (stopAtComma && token.Text == ",")))
+                if (depth == 0 && cases == 0 && IsStart(token))
                 {
                     break;
                 }
@@ -526,7 +400,7 @@ sealed partial class TsqlRunner
                 if (depth == 0 && cases == 0)
                 {
                     var previous = result[^1];
-                    if (token.Is("select") && (insertSource || previous.Is("union") || previous.Is("all") || previous.Is("except") || previous.Is("intersect")))
+                    if (token.Is("select") && (insertSource || previous.Is("union") || previous.Is("all")))
                     {
                         insertSource = false;
                     }
@@ -558,7 +432,7 @@ sealed partial class TsqlRunner
             {
                 _p += 2;
             }
-            var name = Peek().Bare;
+            var name = Peek().Text;
             _p++;
             var parameters = new List<string>();
             var (close, args) = Arguments(_t, _p);
@@ -572,7 +446,7 @@ sealed partial class TsqlRunner
             Expect("as");
             Expect("begin");
             Expect("return");
-            var body = Expression(false);
+            var body = Expression();
             Expect("end");
             return new CreateFunctionStmt(name, parameters, body, _t.GetRange(start, _p - start));
         }

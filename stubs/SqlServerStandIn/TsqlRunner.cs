@@ -1,5 +1,5 @@
 // Stand-in for SQL Server's query engine: runs the T-SQL the kiosk sends (several statements a batch, DECLARE,
-// SET and SELECT @v =, IF [NOT] EXISTS, BEGIN/END, ELSE, CREATE FUNCTION, sysobjects/syscolumns) on SQLite,
+// SELECT @v =, SET ROWCOUNT, IF [NOT] EXISTS, BEGIN/END, ELSE, CREATE FUNCTION, sysobjects/syscolumns) on SQLite,
 // rewriting what SQLite spells otherwise. Datetimes are kept as text 'yyyy-MM-dd HH:mm:ss.fff'.
 using System.Globalization;
 using System.Text;
@@ -7,7 +7,7 @@ using Microsoft.Data.Sqlite;
 
 namespace SqlServerStandIn;
 
-enum ColumnType { Int, BigInt, Bit, Float, Decimal, DateTime, NVarChar, NText, Image }
+enum ColumnType { Int, BigInt, Float, Decimal, DateTime, NVarChar, NText, Image }
 
 sealed record ResultColumn(string Name, ColumnType Type, string Table);
 
@@ -30,8 +30,7 @@ sealed partial class TsqlRunner
 {
     static readonly HashSet<string> StatementStarts = new(StringComparer.OrdinalIgnoreCase)
     {
-        "select", "insert", "update", "delete", "if", "else", "begin", "end", "declare", "set", "while", "return",
-        "print", "create", "drop", "alter", "exec", "execute", "commit", "rollback", "go", "use", "truncate",
+        "select", "insert", "update", "delete", "if", "else", "begin", "end", "declare", "set", "create",
     };
 
     readonly object _lock = new();
@@ -44,7 +43,6 @@ sealed partial class TsqlRunner
     {
         public Dictionary<string, object> Vars;
         public List<StatementResult> Results;
-        public bool FmtOnly;
         public int RowCount;
     }
 
@@ -54,14 +52,10 @@ sealed partial class TsqlRunner
         _db.Open();
         _db.CreateFunction("getdate", () => FormatDate(DateTime.Now), isDeterministic: false);
         _db.CreateFunction<object, object, object, object>("dateadd", (part, n, date) => date is null or DBNull ? null : FormatDate(DateAdd((string)part, Convert.ToDouble(n, CultureInfo.InvariantCulture), ParseDate(date))));
-        _db.CreateFunction<object, object, object, object>("datediff", (part, a, b) => a is null or DBNull || b is null or DBNull ? null : DateDiff((string)part, ParseDate(a), ParseDate(b)));
-        _db.CreateFunction<object, object>("year", d => d is null or DBNull ? null : ParseDate(d).Year);
-        _db.CreateFunction<object, object>("month", d => d is null or DBNull ? null : ParseDate(d).Month);
-        _db.CreateFunction<object, object>("day", d => d is null or DBNull ? null : ParseDate(d).Day);
         Run("create table if not exists standin_functions (name text primary key, source text)");
-        Run("create temp view sysobjects as select name as id, name, case type when 'table' then 'U' else 'V' end as xtype, " +
-            "case type when 'table' then 'U' else 'V' end as type from main.sqlite_master where type in ('table', 'view') and name not like 'sqlite%' and name <> 'standin_functions'");
-        Run("create temp view syscolumns as select m.name as id, p.name as name, p.cid + 1 as colid, p.type as type_name " +
+        Run("create temp view sysobjects as select name as id, name from main.sqlite_master " +
+            "where type in ('table', 'view') and name not like 'sqlite%' and name <> 'standin_functions'");
+        Run("create temp view syscolumns as select m.name as id, p.name as name " +
             "from main.sqlite_master m join pragma_table_info(m.name) p where m.type = 'table'");
         using var cmd = _db.CreateCommand();
         cmd.CommandText = "select source from standin_functions";
@@ -124,29 +118,17 @@ sealed partial class TsqlRunner
                 var chosen = Convert.ToInt64(Scalar(Concat("select case when", branch.Condition, "then 1 else 0 end"), context)) == 1 ? branch.Then : branch.Else;
                 return chosen == null || RunStatement(chosen, context);
             case DeclareStmt declare:
-                foreach (var (name, init) in declare.Variables)
+                foreach (var name in declare.Variables)
                 {
-                    context.Vars[name] = init == null ? null : Scalar(Concat("select", init, null), context);
+                    context.Vars[name] = null;
                 }
-                return true;
-            case SetStmt set:
-                if (!context.Vars.ContainsKey(set.Name))
-                {
-                    throw new TsqlException($"Must declare the scalar variable \"@{set.Name}\".");
-                }
-                context.Vars[set.Name] = Scalar(Concat("select", set.Expression, null), context);
-                return true;
-            case OptionStmt { Name: "fmtonly" } option:
-                context.FmtOnly = option.Value.Is("on");
                 return true;
             case OptionStmt { Name: "rowcount" } option:
-                context.RowCount = option.Value.Kind == TokenKind.Variable ? Convert.ToInt32(context.Vars[option.Value.Text]) : int.Parse(option.Value.Text);
+                context.RowCount = int.Parse(option.Value.Text);
                 return true;
             case CreateFunctionStmt create:
                 DefineFunction(create, persist: true);
                 return true;
-            case ReturnStmt:
-                return false;
             case SqlStmt sql:
                 RunSql(sql.Tokens, context);
                 return true;
@@ -169,15 +151,8 @@ sealed partial class TsqlRunner
     object Scalar(List<Token> selectTokens, Context context)
     {
         var result = Query(selectTokens, context);
-        return result.Rows.Count == 0 ? null : VariableValue(result.Rows[0][0]);
+        return result.Rows.Count == 0 ? null : result.Rows[0][0];
     }
-
-    static object VariableValue(object value) => value switch
-    {
-        DateTime date => FormatDate(date),
-        decimal number => (double)number,
-        _ => value,
-    };
 
     void DefineFunction(CreateFunctionStmt create, bool persist)
     {
@@ -195,39 +170,26 @@ sealed partial class TsqlRunner
     void RunSql(List<Token> tokens, Context context)
     {
         var first = tokens[0];
-        if (first.Is("select") || first.Is("with"))
+        if (first.Is("select"))
         {
-            var start = 1;
-            while (start < tokens.Count && (tokens[start].Is("distinct") || tokens[start].Is("all")))
+            if (tokens.Count > 2 && tokens[1].Kind == TokenKind.Variable && tokens[2].Text == "=")
             {
-                start++;
-            }
-            if (start + 1 < tokens.Count && tokens[start].Kind == TokenKind.Variable && tokens[start + 1].Text == "=")
-            {
-                AssignSelect(tokens, start, context);
+                AssignSelect(tokens, 1, context);
                 return;
             }
             var result = Query(tokens, context);
-            if (context.FmtOnly || (context.RowCount > 0 && result.Rows.Count > context.RowCount))
+            if (context.RowCount > 0 && result.Rows.Count > context.RowCount)
             {
-                result.Rows.RemoveRange(context.FmtOnly ? 0 : context.RowCount, result.Rows.Count - (context.FmtOnly ? 0 : context.RowCount));
+                result.Rows.RemoveRange(context.RowCount, result.Rows.Count - context.RowCount);
             }
             context.Results.Add(result);
             return;
-        }
-        if (context.FmtOnly)
-        {
-            return;
-        }
-        if (first.Is("truncate"))
-        {
-            tokens = Concat("delete from", tokens.Skip(2).ToList(), null);
         }
         if (first.Is("update"))
         {
             tokens = UpdateFrom(tokens);
         }
-        var isDdl = first.Is("create") || first.Is("drop") || first.Is("alter");
+        var isDdl = first.Is("create");
         using var cmd = Command(isDdl ? RewriteDdl(tokens) : tokens, context);
         var count = cmd.ExecuteNonQuery();
         if (!isDdl)
@@ -264,17 +226,10 @@ sealed partial class TsqlRunner
         var kept = new List<List<Token>>();
         foreach (var item in items)
         {
-            var alias = item.Count > 1 ? item[^1] : null;
-            if (item.Count == 1 && item[0].Bare.Equals(target.Bare, StringComparison.OrdinalIgnoreCase))
+            if (item.Count != 1 || !item[0].Text.Equals(target.Text, StringComparison.OrdinalIgnoreCase))
             {
-                continue;
+                kept.Add(item);
             }
-            if (alias != null && alias.Bare.Equals(target.Bare, StringComparison.OrdinalIgnoreCase) && item.Count <= 3)
-            {
-                head.InsertRange(1, new[] { item[0], new Token(TokenKind.Word, "as") });
-                continue;
-            }
-            kept.Add(item);
         }
         if (kept.Count > 0)
         {
@@ -329,14 +284,13 @@ sealed partial class TsqlRunner
         {
             for (var n = 0; n < names.Count; n++)
             {
-                context.Vars[names[n]] = VariableValue(row[n]);
+                context.Vars[names[n]] = row[n];
             }
         }
     }
 
     StatementResult Query(List<Token> tokens, Context context)
     {
-        tokens = MoveTopToLimit(tokens);
         using var cmd = Command(tokens, context);
         using var reader = cmd.ExecuteReader();
         var declared = new string[reader.FieldCount];
@@ -396,20 +350,16 @@ sealed partial class TsqlRunner
         var d = declared is null or "INTEGER" or "REAL" or "TEXT" or "BLOB" ? "" : declared.ToLowerInvariant();
         if (d.Length > 0)
         {
-            if (d.Contains("bigint")) return ColumnType.BigInt;
             if (d.Contains("int")) return ColumnType.Int;
-            if (d == "bit") return ColumnType.Bit;
-            if (d.Contains("date") || d.Contains("time")) return ColumnType.DateTime;
-            if (d.Contains("float") || d.Contains("real") || d.Contains("double")) return ColumnType.Float;
-            if (d.Contains("decimal") || d.Contains("numeric") || d.Contains("money")) return ColumnType.Decimal;
-            if (d.Contains("binary") || d.Contains("image") || d.Contains("blob")) return ColumnType.Image;
-            if (d is "text" or "ntext") return ColumnType.NText;
+            if (d.Contains("date")) return ColumnType.DateTime;
+            if (d.Contains("decimal")) return ColumnType.Decimal;
+            if (d.Contains("image")) return ColumnType.Image;
         }
         var present = values.Where(v => v != null).ToList();
-        if (present.Count == 0) return d.Contains("char") || d.Contains("text") ? ColumnType.NVarChar : ColumnType.Int;
+        if (present.Count == 0) return d.Contains("char") ? ColumnType.NVarChar : ColumnType.Int;
         if (present.Any(v => v is string s && s.Length > 4000)) return ColumnType.NText;
         if (d.Length == 0 && present.All(v => v is string s && DateValue().IsMatch(s))) return ColumnType.DateTime;
-        if (d.Contains("char") || d.Contains("text") || present.Any(v => v is string)) return ColumnType.NVarChar;
+        if (d.Contains("char") || present.Any(v => v is string)) return ColumnType.NVarChar;
         if (present.Any(v => v is byte[])) return ColumnType.Image;
         if (present.Any(v => v is double)) return ColumnType.Float;
         return present.All(v => (long)v is >= int.MinValue and <= int.MaxValue) ? ColumnType.Int : ColumnType.BigInt;
@@ -426,7 +376,6 @@ sealed partial class TsqlRunner
         {
             case ColumnType.Int:
             case ColumnType.BigInt:
-            case ColumnType.Bit:
                 if (value is string s && !long.TryParse(s, NumberStyles.Integer, inv, out _))
                 {
                     throw new TsqlException($"Conversion failed when converting the nvarchar value '{s}' to data type int.");
@@ -454,25 +403,7 @@ sealed partial class TsqlRunner
 
     static DateTime DateAdd(string part, double n, DateTime date) => part.ToLowerInvariant() switch
     {
-        "year" or "yy" or "yyyy" => date.AddYears((int)n),
-        "month" or "mm" or "m" => date.AddMonths((int)n),
-        "day" or "dd" or "d" or "dayofyear" or "dy" or "y" or "weekday" or "dw" => date.AddDays(n),
-        "week" or "wk" or "ww" => date.AddDays(7 * n),
         "hour" or "hh" => date.AddHours(n),
-        "minute" or "mi" or "n" => date.AddMinutes(n),
-        "second" or "ss" or "s" => date.AddSeconds(n),
-        "millisecond" or "ms" => date.AddMilliseconds(n),
         _ => throw new TsqlException($"'{part}' is not a recognized dateadd option."),
-    };
-
-    static long DateDiff(string part, DateTime a, DateTime b) => part.ToLowerInvariant() switch
-    {
-        "year" or "yy" or "yyyy" => b.Year - a.Year,
-        "month" or "mm" or "m" => (b.Year - a.Year) * 12 + b.Month - a.Month,
-        "day" or "dd" or "d" => (long)(b.Date - a.Date).TotalDays,
-        "hour" or "hh" => (long)(b.Date.AddHours(b.Hour) - a.Date.AddHours(a.Hour)).TotalHours,
-        "minute" or "mi" or "n" => (long)(new DateTime(b.Year, b.Month, b.Day, b.Hour, b.Minute, 0) - new DateTime(a.Year, a.Month, a.Day, a.Hour, a.Minute, 0)).TotalMinutes,
-        "second" or "ss" or "s" => (long)(b.AddTicks(-(b.Ticks % TimeSpan.TicksPerSecond)) - a.AddTicks(-(a.Ticks % TimeSpan.TicksPerSecond))).TotalSeconds,
-        _ => throw new TsqlException($"'{part}' is not a recognized datediff option."),
     };
 }
