@@ -21,13 +21,6 @@ public sealed class DsDevice
     public static DsDevice[] GetDevicesOfCat(Guid category) => Array.Empty<DsDevice>();
 }
 
-internal static class FourCcGuid
-{
-    // Media subtypes built from a FOURCC in the usual {XXXXXXXX-0000-0010-8000-00AA00389B71} form.
-    public static Guid From(string fourCc) =>
-        new(BitConverter.ToInt32(System.Text.Encoding.ASCII.GetBytes(fourCc)), 0x0000, 0x0010, 0x80, 0x00, 0x00, 0xAA, 0x00, 0x38, 0x9B, 0x71);
-}
-
 public static class FilterCategory
 {
     public static readonly Guid VideoInputDevice = new("6e0f3a41-2b7c-4d55-9a1e-0c4b5f7d2a01");
@@ -35,13 +28,13 @@ public static class FilterCategory
 
 public static class MediaType
 {
-    public static readonly Guid Video = FourCcGuid.From("vids");
+    public static readonly Guid Video = new("6e0f3a41-2b7c-4d55-9a1e-0c4b5f7d2a07");
 }
 
 public static class MediaSubType
 {
-    public static readonly Guid MJPG = FourCcGuid.From("MJPG");
-    public static readonly Guid YUY2 = FourCcGuid.From("YUY2");
+    public static readonly Guid MJPG = new("6e0f3a41-2b7c-4d55-9a1e-0c4b5f7d2a08");
+    public static readonly Guid YUY2 = new("6e0f3a41-2b7c-4d55-9a1e-0c4b5f7d2a09");
     public static readonly Guid RGB24 = new("6e0f3a41-2b7c-4d55-9a1e-0c4b5f7d2a02");
 }
 
@@ -68,17 +61,10 @@ public class AMMediaType
 [StructLayout(LayoutKind.Sequential)]
 public struct BitmapInfoHeader
 {
-    public int Size;
     public int Width;
     public int Height;
-    public short Planes;
     public short BitCount;
     public int Compression;
-    public int ImageSize;
-    public int XPelsPerMeter;
-    public int YPelsPerMeter;
-    public int ClrUsed;
-    public int ClrImportant;
 }
 
 [StructLayout(LayoutKind.Sequential)]
