@@ -23,33 +23,30 @@ public class C1FlexGrid : DataGridView
 
     public bool AllowEditing
     {
-        get => !ReadOnly;
         set => ReadOnly = !value;
     }
 
     // The last column fills the grid's width.
     public bool ExtendLastCol
     {
-        get => _extendLastCol;
         set
         {
-            _extendLastCol = value;
             if (Columns.Count > 0)
                 Columns[Columns.Count - 1].AutoSizeMode = value ? DataGridViewAutoSizeColumnMode.Fill : DataGridViewAutoSizeColumnMode.NotSet;
         }
     }
-    private bool _extendLastCol;
 
     // Grid styles as the Designer keeps them; this stand-in keeps its own look.
-    public string StyleInfo { get; set; }
+    public string StyleInfo
+    {
+        set { }
+    }
 
     // "count,...,Columns:0{Name:"A";Caption:"B";}1{...}": the column count, then each column's name and caption.
     public string ColumnInfo
     {
-        get => _columnInfo;
         set
         {
-            _columnInfo = value;
             Columns.Clear();
             if (string.IsNullOrEmpty(value)) return;
             int count = int.Parse(value.Split(',')[0]);
@@ -70,29 +67,15 @@ public class C1FlexGrid : DataGridView
                     else if (item.StartsWith("Caption")) Columns[col].HeaderText = text;
                 }
             }
-            ExtendLastCol = _extendLastCol;
         }
     }
-    private string _columnInfo;
 
     public new RowCollection Rows => _rows;
 
     // The selected row, counting the fixed row as 0; -1 when none is selected.
-    public int Row
-    {
-        get => CurrentCellAddress.Y < 0 ? -1 : CurrentCellAddress.Y + 1;
-        set => CurrentCell = value < 1 ? null : base.Rows[value - 1].Cells[0];
-    }
+    public int Row => CurrentCellAddress.Y < 0 ? -1 : CurrentCellAddress.Y + 1;
 
-    public new object this[int row, int col]
-    {
-        get => row == 0 ? Columns[col].HeaderText : base.Rows[row - 1].Cells[col].Value;
-        set
-        {
-            if (row == 0) Columns[col].HeaderText = Convert.ToString(value);
-            else base.Rows[row - 1].Cells[col].Value = value;
-        }
-    }
+    public new object this[int row, int col] => row == 0 ? Columns[col].HeaderText : base.Rows[row - 1].Cells[col].Value;
 
     internal DataGridViewRowCollection GridRows => base.Rows;
 }
@@ -106,7 +89,6 @@ public class RowCollection
     // Rows including the fixed row.
     public int Count
     {
-        get => _grid.GridRows.Count + 1;
         set
         {
             int wanted = Math.Max(value - 1, 0);
@@ -117,27 +99,20 @@ public class RowCollection
 
     public int DefaultSize
     {
-        get => _grid.RowTemplate.Height;
         set => _grid.RowTemplate.Height = value;
     }
 
-    public Row Add() => new Row(_grid, _grid.GridRows.Add() + 1);
+    public Row Add() => new Row(_grid.GridRows[_grid.GridRows.Add()]);
 }
 
 public class Row
 {
-    private readonly C1FlexGrid _grid;
-    private readonly int _index;
+    private readonly DataGridViewRow _row;
 
-    internal Row(C1FlexGrid grid, int index)
-    {
-        _grid = grid;
-        _index = index;
-    }
+    internal Row(DataGridViewRow row) => _row = row;
 
     public object this[int col]
     {
-        get => _grid[_index, col];
-        set => _grid[_index, col] = value;
+        set => _row.Cells[col].Value = value;
     }
 }

@@ -30,20 +30,21 @@ Public Class AllergyMedicationTests
         Using run As New FlowRunner(1)
             run.NextUntil(Of KioskAllergy)()
             Assert.Equal("Aspirin|Rash|", run.Control(Of swTextBox)("txtMed1").Text & "|" & run.Control(Of swTextBox)("txtReaction1").Text & "|" & run.Control(Of swTextBox)("txtMed2").Text)
-            Dim medications As C1FlexGrid = run.Control(Of C1FlexGrid)("fgMedication")
-            Dim reactions As C1FlexGrid = run.Control(Of C1FlexGrid)("fgReaction")
-            Assert.Equal(7, medications.Rows.Count)
-            Assert.Equal(6, reactions.Rows.Count)
+            ' The grids as the patient sees them: data rows only, the caption row is the header.
+            Dim medications As DataGridView = run.Control(Of C1FlexGrid)("fgMedication")
+            Dim reactions As DataGridView = run.Control(Of C1FlexGrid)("fgReaction")
+            Assert.Equal(6, medications.Rows.Count)
+            Assert.Equal(5, reactions.Rows.Count)
 
             Tap(run.Control(Of swTextBox)("txtMed2"))
             Assert.True(medications.Visible)
             Assert.Equal(New Point(66, 192), medications.Location)
-            medications.Row = 5
+            medications.CurrentCell = medications.Rows(4).Cells(0)
             Tap(medications)
             Assert.False(medications.Visible)
             Tap(run.Control(Of swTextBox)("txtReaction2"))
             Assert.True(reactions.Visible)
-            reactions.Row = 2
+            reactions.CurrentCell = reactions.Rows(1).Cells(0)
             Tap(reactions)
             Assert.Equal("Penicillin|Hives", run.Control(Of swTextBox)("txtMed2").Text & "|" & run.Control(Of swTextBox)("txtReaction2").Text)
             run.Control(Of swTextBox)("txtMed1").Text = ""
