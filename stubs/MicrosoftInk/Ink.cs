@@ -34,11 +34,7 @@ public class InkPicture : PictureBox, ISupportInitialize
         _collector = new InkCollector(this);
     }
 
-    public Ink Ink
-    {
-        get => _collector.Ink;
-        set => _collector.Ink = value;
-    }
+    public Ink Ink => _collector.Ink;
 
     public bool InkEnabled
     {

@@ -163,12 +163,9 @@ public class PDFAcroForm
     public ICollection<string> RadioGroups =>
         Form.Fields.Keys.Cast<string>().Where(k => Form.GetFieldType(k) == AcroFields.FIELD_TYPE_RADIOBUTTON).ToList();
 
-    private bool _flatten;
-
     public bool FlattenFormFields
     {
-        get => _flatten;
-        set => _document.Stamper.FormFlattening = _flatten = value;
+        set => _document.Stamper.FormFlattening = value;
     }
 }
 
@@ -203,7 +200,6 @@ public class PDFEdit : PDFCustomAnnotation
 
     public string Text
     {
-        get => Document.Stamper.AcroFields.GetField(Name);
         set => Document.Stamper.AcroFields.SetField(Name, value);
     }
 }

@@ -1,9 +1,8 @@
 // Stand-in for the VSPDF viewer ActiveX control (AxVSPDFViewerX.AxVSPDFViewer), a PDF renderer that is
 // not rebuilt. A plain WinForms control with only the members the kiosk calls: it holds the loaded
 // file's bytes, shows the file's name instead of its pages, saves the bytes back and accepts scrolling.
-// The activation code is stored as given and checked by nothing here.
+// The activation code is taken and checked by nothing here.
 using System.ComponentModel;
-using System.Drawing;
 using System.IO;
 using System.Windows.Forms;
 
@@ -20,18 +19,17 @@ namespace AxVSPDFViewerX
     public class AxVSPDFViewer : Control, ISupportInitialize
     {
         private byte[] _document;
-        private string _activationCode;
-        private Point _scroll;
 
         public AxHost.State OcxState { get; set; }
 
-        public void setActivationCode(string code, string email) => _activationCode = code;
+        public void setActivationCode(string code, string email)
+        {
+        }
 
         public void Load(string path, object password)
         {
             _document = File.ReadAllBytes(path);
             Text = Path.GetFileName(path);
-            _scroll = Point.Empty;
             Invalidate();
         }
 
@@ -50,7 +48,9 @@ namespace AxVSPDFViewerX
             Invalidate();
         }
 
-        public void scroll(int x, int y) => _scroll.Offset(x, y);
+        public void scroll(int x, int y)
+        {
+        }
 
         void ISupportInitialize.BeginInit()
         {
