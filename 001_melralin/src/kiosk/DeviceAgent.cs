@@ -110,8 +110,8 @@ namespace kiosk
                 return;
             }
 
-            var baseUri = new UriBuilder(serverUri.Scheme, serverUri.Host, serverUri.Port).Uri;
-            var hubUri = new Uri(baseUri, "hubs/iot");
+            var hubUri = new Uri(serverUri, "/hubs/iot");
+            var baseUri = new UriBuilder(hubUri.Scheme, hubUri.Host, hubUri.Port).Uri;
             _jwtProvider = new IotJwtTokenProvider(
                 baseUri,
                 token,

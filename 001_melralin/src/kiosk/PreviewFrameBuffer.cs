@@ -73,7 +73,7 @@ namespace kiosk
         public async Task<bool> WaitForFrameAsync(TimeSpan timeout)
         {
             var start = Stopwatch.GetTimestamp();
-            while (Stopwatch.GetElapsedTime(start) < timeout)
+            while ((Stopwatch.GetTimestamp() - start) < timeout.Ticks * (Stopwatch.Frequency / TimeSpan.TicksPerSecond))
             {
                 lock (_sync)
                 {
