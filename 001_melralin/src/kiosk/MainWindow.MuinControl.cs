@@ -94,13 +94,20 @@ public partial class MainWindow
             new Uri(baseUri, "iot-token/api/door-open"));
 
         request.Headers.Authorization = new AuthenticationHeaderValue("Bearer", jwt);
-        using var response = await QrHttp.SendAsync(request).ConfigureAwait(false);
-        var raw = await response.Content.ReadAsStringAsync().ConfigureAwait(false);
-
-        if (!response.IsSuccessStatusCode)
+        try
         {
-            var message = TryExtractMessage(raw) ?? "문열기 요청에 실패했습니다.";
-            return (false, message);
+            using var response = await QrHttp.SendAsync(request).ConfigureAwait(false);
+            var raw = await response.Content.ReadAsStringAsync().ConfigureAwait(false);
+
+            if (!response.IsSuccessStatusCode)
+            {
+                var message = TryExtractMessage(raw) ?? "문열기 요청에 실패했습니다.";
+                return (false, message);
+            }
+        }
+        catch (Exception ex)
+        {
+            return (false, "문열기 요청에 실패했습니다. " + ex.Message);
         }
 
         return (true, null);
