@@ -73,7 +73,7 @@ namespace kiosk
         public async Task<bool> WaitForFrameAsync(TimeSpan timeout)
         {
             var start = Stopwatch.GetTimestamp();
-            while ((Stopwatch.GetTimestamp() - start) < timeout.Ticks * (Stopwatch.Frequency / TimeSpan.TicksPerSecond))
+            while (Stopwatch.GetElapsedTime(start) < timeout)
             {
                 lock (_sync)
                 {
