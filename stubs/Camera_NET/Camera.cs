@@ -13,7 +13,7 @@ namespace Camera_NET;
 
 public class Resolution
 {
-    public Resolution(int width, int height)
+    internal Resolution(int width, int height)
     {
         Width = width;
         Height = height;
@@ -40,7 +40,7 @@ public class Camera
 public class CameraChoice
 {
     // The one camera of the stand-in; the name is that of the camera the demo screen asks for.
-    public const string StandInCameraName = "Logitech HD Webcam C270";
+    private const string StandInCameraName = "Logitech HD Webcam C270";
 
     public List<CameraDevice> Devices { get; } = new List<CameraDevice>();
 
@@ -173,31 +173,27 @@ public class CameraControl : UserControl
     }
 }
 
-// The stand-in camera's device moniker: it only names the camera.
+// The stand-in camera's device moniker: it only marks the camera; nothing asks it anything.
 internal class StandInMoniker : IMoniker
 {
-    public void GetDisplayName(IBindCtx pbc, IMoniker pmkToLeft, out string ppszDisplayName) => ppszDisplayName = CameraChoice.StandInCameraName;
-    public void GetClassID(out Guid pClassID) => pClassID = Guid.Empty;
-    public int IsDirty() => 1;
+    public void GetDisplayName(IBindCtx pbc, IMoniker pmkToLeft, out string ppszDisplayName) => throw new NotSupportedException();
+    public void GetClassID(out Guid pClassID) => throw new NotSupportedException();
+    public int IsDirty() => throw new NotSupportedException();
     public void Load(IStream pStm) => throw new NotSupportedException();
     public void Save(IStream pStm, bool fClearDirty) => throw new NotSupportedException();
-    public void GetSizeMax(out long pcbSize) => pcbSize = 0;
+    public void GetSizeMax(out long pcbSize) => throw new NotSupportedException();
     public void BindToObject(IBindCtx pbc, IMoniker pmkToLeft, ref Guid riidResult, out object ppvResult) => throw new NotSupportedException();
     public void BindToStorage(IBindCtx pbc, IMoniker pmkToLeft, ref Guid riid, out object ppvObj) => throw new NotSupportedException();
-    public void Reduce(IBindCtx pbc, int dwReduceHowFar, ref IMoniker ppmkToLeft, out IMoniker ppmkReduced) => ppmkReduced = this;
+    public void Reduce(IBindCtx pbc, int dwReduceHowFar, ref IMoniker ppmkToLeft, out IMoniker ppmkReduced) => throw new NotSupportedException();
     public void ComposeWith(IMoniker pmkRight, bool fOnlyIfNotGeneric, out IMoniker ppmkComposite) => throw new NotSupportedException();
-    public void Enum(bool fForward, out IEnumMoniker ppenumMoniker) => ppenumMoniker = null;
-    public int IsEqual(IMoniker pmkOtherMoniker) => pmkOtherMoniker is StandInMoniker ? 0 : 1;
-    public void Hash(out int pdwHash) => pdwHash = 1;
-    public int IsRunning(IBindCtx pbc, IMoniker pmkToLeft, IMoniker pmkNewlyRunning) => 0;
-    public void GetTimeOfLastChange(IBindCtx pbc, IMoniker pmkToLeft, out FILETIME pFileTime) => pFileTime = default;
+    public void Enum(bool fForward, out IEnumMoniker ppenumMoniker) => throw new NotSupportedException();
+    public int IsEqual(IMoniker pmkOtherMoniker) => throw new NotSupportedException();
+    public void Hash(out int pdwHash) => throw new NotSupportedException();
+    public int IsRunning(IBindCtx pbc, IMoniker pmkToLeft, IMoniker pmkNewlyRunning) => throw new NotSupportedException();
+    public void GetTimeOfLastChange(IBindCtx pbc, IMoniker pmkToLeft, out FILETIME pFileTime) => throw new NotSupportedException();
     public void Inverse(out IMoniker ppmk) => throw new NotSupportedException();
     public void CommonPrefixWith(IMoniker pmkOther, out IMoniker ppmkPrefix) => throw new NotSupportedException();
     public void RelativePathTo(IMoniker pmkOther, out IMoniker ppmkRelPath) => throw new NotSupportedException();
     public void ParseDisplayName(IBindCtx pbc, IMoniker pmkToLeft, string pszDisplayName, out int pchEaten, out IMoniker ppmkOut) => throw new NotSupportedException();
-    public int IsSystemMoniker(out int pdwMksys)
-    {
-        pdwMksys = 0;
-        return 1;
-    }
+    public int IsSystemMoniker(out int pdwMksys) => throw new NotSupportedException();
 }
