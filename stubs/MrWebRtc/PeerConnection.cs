@@ -1,8 +1,8 @@
 // Stand-in for the WebRTC peer connection of the mrwebrtc native library (Microsoft.MixedReality.WebRTC), which is
 // Windows-only and not served. A plain stand-in that lets the kiosk's live-view code run, with no media on the
 // network: it makes and checks offers and answers (their m-lines and mids), hands out one host candidate per m-line,
-// takes the far end's candidates, takes the video frames it is given and sends none, and ends with Close. There is
-// no viewer on the other side: no audio comes in and the viewer never leaves.
+// takes the far end's candidates, counts the video frames it is given, and ends with Close. The viewer's side is
+// ReceiveRemoteAudio and ReceiveRemoteHangup.
 using System.Text;
 
 namespace Microsoft.MixedReality.WebRTC;
@@ -31,18 +31,22 @@ public sealed class PeerConnection : IDisposable
 
     public event Action<PeerConnectionState>? StateChanged;
 
-    /// <summary>(sampleRate, channels, 16-bit samples) of the far end's audio; the stand-in has no far end.</summary>
-    public event Action<int, int, short[]>? RemoteAudioFrameReady
-    {
-        add { }
-        remove { }
-    }
+    /// <summary>(sampleRate, channels, 16-bit samples) of the far end's audio.</summary>
+    public event Action<int, int, short[]>? RemoteAudioFrameReady;
 
-    private PeerConnectionState State { get; set; } = PeerConnectionState.New;
+    public PeerConnectionState State { get; private set; } = PeerConnectionState.New;
+    public int AudioInputDeviceIndex { get; private set; } = -1;
+    public int AudioOutputDeviceIndex { get; private set; } = -1;
+    public long VideoFramesSent { get; private set; }
 
     public void AddVideoTrack() => _localMedia.Add(("video", _localMedia.Count.ToString()));
 
-    public void AddAudioTrack(int inputDeviceIndex, int outputDeviceIndex) => _localMedia.Add(("audio", _localMedia.Count.ToString()));
+    public void AddAudioTrack(int inputDeviceIndex, int outputDeviceIndex)
+    {
+        AudioInputDeviceIndex = inputDeviceIndex;
+        AudioOutputDeviceIndex = outputDeviceIndex;
+        _localMedia.Add(("audio", _localMedia.Count.ToString()));
+    }
 
     public void CreateOffer()
     {
@@ -112,10 +116,26 @@ public sealed class PeerConnection : IDisposable
         TryConnect();
     }
 
-    /// <summary>Takes one BGR24 frame for the video track; nothing is sent.</summary>
+    /// <summary>Takes one BGR24 frame for the video track; sent only while connected.</summary>
     public void SendVideoFrame(byte[] bgr, int width, int height)
     {
+        if (State == PeerConnectionState.Connected && width > 0 && height > 0 && bgr.Length >= width * height * 3)
+        {
+            VideoFramesSent++;
+        }
     }
+
+    /// <summary>The viewer sent audio.</summary>
+    public void ReceiveRemoteAudio(int sampleRate, int channels, short[] samples)
+    {
+        if (State == PeerConnectionState.Connected)
+        {
+            RemoteAudioFrameReady?.Invoke(sampleRate, channels, samples);
+        }
+    }
+
+    /// <summary>The viewer left.</summary>
+    public void ReceiveRemoteHangup() => Close();
 
     public void Close()
     {

@@ -1,7 +1,7 @@
 // Stand-in for SIPSorcery (a SIP and VoIP stack), which is not served. A plain stand-in that lets the kiosk's call
 // code run: it does not speak SIP on the network. A call to a SIP URI is placed, rings, is answered at once and
-// starts its media session; Hangup or Cancel ends it. There is no far end (the staff's phone): no DTMF tone
-// comes in and the far end never hangs up.
+// starts its media session; Hangup or Cancel ends it. The far end (the staff's phone) is
+// SIPUserAgent.ReceiveRemoteDtmf / ReceiveRemoteHangup, which raise OnDtmfTone and OnCallHungup.
 using SIPSorcery.Net;
 using SIPSorceryMedia.Abstractions;
 
@@ -9,9 +9,20 @@ namespace SIPSorcery.SIP
 {
     public sealed class SIPURI
     {
-        private readonly string _text;
+        private SIPURI(string scheme, string? user, string host, int? port, string? parameters)
+        {
+            Scheme = scheme;
+            User = user;
+            Host = host;
+            Port = port;
+            Parameters = parameters;
+        }
 
-        private SIPURI(string text) => _text = text;
+        public string Scheme { get; }
+        public string? User { get; }
+        public string Host { get; }
+        public int? Port { get; }
+        public string? Parameters { get; }
 
         /// <summary>Parses sip:[user@]host[:port][;params] (or sips:).</summary>
         public static bool TryParse(string? value, out SIPURI uri)
@@ -36,46 +47,61 @@ namespace SIPSorcery.SIP
             }
 
             var rest = text[(colon + 1)..];
+            string? parameters = null;
             var semi = rest.IndexOf(';');
-            var parameters = semi >= 0 ? rest[semi..] : string.Empty;
-            var host = semi >= 0 ? rest[..semi] : rest;
-            var at = host.LastIndexOf('@');
-            if (at == 0)
+            if (semi >= 0)
             {
-                return false;
+                parameters = rest[(semi + 1)..];
+                rest = rest[..semi];
             }
 
-            var user = host[..(at + 1)];
-            host = host[(at + 1)..];
-            var port = string.Empty;
-            var portSep = host.LastIndexOf(':');
+            string? user = null;
+            var at = rest.LastIndexOf('@');
+            if (at >= 0)
+            {
+                user = rest[..at];
+                rest = rest[(at + 1)..];
+                if (user.Length == 0)
+                {
+                    return false;
+                }
+            }
+
+            int? port = null;
+            var portSep = rest.LastIndexOf(':');
             if (portSep >= 0)
             {
-                if (!int.TryParse(host[(portSep + 1)..], out var p) || p < 1 || p > 65535)
+                if (!int.TryParse(rest[(portSep + 1)..], out var p) || p < 1 || p > 65535)
                 {
                     return false;
                 }
 
-                port = ":" + p;
-                host = host[..portSep];
+                port = p;
+                rest = rest[..portSep];
             }
 
-            if (host.Length == 0 || host.Contains(':'))
+            if (rest.Length == 0 || rest.Contains('@') || rest.Contains(':'))
             {
                 return false;
             }
 
-            uri = new SIPURI($"{scheme}:{user}{host}{port}{parameters}");
+            uri = new SIPURI(scheme, user, rest, port, parameters);
             return true;
         }
 
-        public override string ToString() => _text;
+        public override string ToString()
+        {
+            var user = User is null ? string.Empty : User + "@";
+            var port = Port is null ? string.Empty : ":" + Port;
+            var parameters = Parameters is null ? string.Empty : ";" + Parameters;
+            return $"{Scheme}:{user}{Host}{port}{parameters}";
+        }
     }
 
     /// <summary>The SIP transport layer. The stand-in opens no socket.</summary>
     public sealed class SIPTransport
     {
-        internal bool IsShutdown { get; private set; }
+        public bool IsShutdown { get; private set; }
 
         public void Shutdown() => IsShutdown = true;
     }
@@ -86,30 +112,25 @@ namespace SIPSorcery.SIP.App
     public class SIPUserAgent
     {
         private readonly SIPTransport _transport;
-        private RTPSession? _mediaSession;
-        private string _remoteUri = string.Empty;
+        private IMediaSession? _mediaSession;
 
         public SIPUserAgent(SIPTransport transport)
         {
             _transport = transport;
         }
 
+        public event Action<string>? ClientCallRinging;
         public event Action<string>? ClientCallAnswered;
         public event Action<string, string>? ClientCallFailed;
         public event Action? OnCallHungup;
-
-        // Raised by the far end's keys; the stand-in has no far end.
-        public event Action<byte, int>? OnDtmfTone
-        {
-            add { }
-            remove { }
-        }
+        public event Action<byte, int>? OnDtmfTone;
 
         public bool IsCalling { get; private set; }
         public bool IsRinging { get; private set; }
         public bool IsCallActive { get; private set; }
+        public string? RemoteUri { get; private set; }
 
-        public async Task<bool> Call(string dst, string username, string password, RTPSession mediaSession)
+        public async Task<bool> Call(string dst, string username, string password, IMediaSession mediaSession)
         {
             if (IsCalling || IsCallActive || _transport.IsShutdown)
             {
@@ -122,7 +143,7 @@ namespace SIPSorcery.SIP.App
                 return false;
             }
 
-            _remoteUri = uri.ToString();
+            RemoteUri = uri.ToString();
             _mediaSession = mediaSession;
             IsCalling = true;
             await Task.Yield();
@@ -132,6 +153,7 @@ namespace SIPSorcery.SIP.App
             }
 
             IsRinging = true;
+            ClientCallRinging?.Invoke(RemoteUri);
             await Task.Yield();
             if (!IsCalling)
             {
@@ -142,7 +164,7 @@ namespace SIPSorcery.SIP.App
             IsCalling = false;
             IsCallActive = true;
             await mediaSession.Start().ConfigureAwait(false);
-            ClientCallAnswered?.Invoke(_remoteUri);
+            ClientCallAnswered?.Invoke(RemoteUri);
             return true;
         }
 
@@ -156,7 +178,7 @@ namespace SIPSorcery.SIP.App
             IsCalling = false;
             IsRinging = false;
             _mediaSession?.Close("cancelled");
-            ClientCallFailed?.Invoke(_remoteUri, "Call cancelled.");
+            ClientCallFailed?.Invoke(RemoteUri ?? string.Empty, "Call cancelled.");
         }
 
         public void Hangup()
@@ -170,17 +192,41 @@ namespace SIPSorcery.SIP.App
             _mediaSession?.Close("hangup");
             OnCallHungup?.Invoke();
         }
+
+        /// <summary>The far end pressed a key during the call.</summary>
+        public void ReceiveRemoteDtmf(byte tone, int duration)
+        {
+            if (IsCallActive)
+            {
+                OnDtmfTone?.Invoke(tone, duration);
+            }
+        }
+
+        /// <summary>The far end hung up.</summary>
+        public void ReceiveRemoteHangup() => Hangup();
     }
 }
 
 namespace SIPSorcery.Net
 {
-    public class RTPSession : IDisposable
+    public interface IMediaSession
+    {
+        bool IsClosed { get; }
+        Task Start();
+        void Close(string reason);
+    }
+
+    public class RTPSession : IMediaSession, IDisposable
     {
         public bool AcceptRtpFromAny { get; set; }
-        protected bool IsClosed { get; private set; }
+        public bool IsStarted { get; private set; }
+        public bool IsClosed { get; private set; }
 
-        public virtual Task Start() => Task.CompletedTask;
+        public virtual Task Start()
+        {
+            IsStarted = true;
+            return Task.CompletedTask;
+        }
 
         public virtual void Close(string reason)
         {
@@ -206,12 +252,13 @@ namespace SIPSorcery.Media
     }
 
     /// <summary>G.711 mu-law (PCMU, 8 kHz mono).</summary>
-    public class AudioEncoder
+    public class AudioEncoder : IAudioEncoder
     {
         private const int Bias = 0x84;
         private const int Clip = 32635;
 
-        internal List<AudioFormat> SupportedFormats { get; } = new() { new AudioFormat("PCMU", 8000) };
+        public List<AudioFormat> SupportedFormats { get; } = new() { new AudioFormat(0, "PCMU", 8000, 1) };
+
         public byte[] EncodeAudio(short[] pcm, AudioFormat format)
         {
             var encoded = new byte[pcm.Length];
@@ -250,35 +297,35 @@ namespace SIPSorcery.Media
 
     public class VoIPMediaSession : RTPSession
     {
-        private readonly MediaEndPoints _media;
-
         public VoIPMediaSession(MediaEndPoints mediaEndPoint)
         {
-            _media = mediaEndPoint;
+            Media = mediaEndPoint;
         }
 
         public event Action<List<AudioFormat>>? OnAudioFormatsNegotiated;
+
+        public MediaEndPoints Media { get; }
 
         /// <summary>Formats that both the source and the sink offer, in the source's order.</summary>
         public override async Task Start()
         {
             await base.Start().ConfigureAwait(false);
-            var formats = _media.AudioSource?.GetAudioSourceFormats() ?? new List<AudioFormat>();
-            var sinkFormats = _media.AudioSink?.GetAudioSinkFormats();
+            var formats = Media.AudioSource?.GetAudioSourceFormats() ?? new List<AudioFormat>();
+            var sinkFormats = Media.AudioSink?.GetAudioSinkFormats();
             if (sinkFormats != null)
             {
                 formats = formats.Where(f => sinkFormats.Any(s => string.Equals(s.FormatName, f.FormatName, StringComparison.OrdinalIgnoreCase) && s.ClockRate == f.ClockRate)).ToList();
             }
 
             OnAudioFormatsNegotiated?.Invoke(formats);
-            if (_media.AudioSource != null)
+            if (Media.AudioSource != null)
             {
-                await _media.AudioSource.StartAudio().ConfigureAwait(false);
+                await Media.AudioSource.StartAudio().ConfigureAwait(false);
             }
 
-            if (_media.AudioSink != null)
+            if (Media.AudioSink != null)
             {
-                await _media.AudioSink.StartAudioSink().ConfigureAwait(false);
+                await Media.AudioSink.StartAudioSink().ConfigureAwait(false);
             }
         }
 
@@ -290,8 +337,8 @@ namespace SIPSorcery.Media
             }
 
             base.Close(reason);
-            _media.AudioSource?.CloseAudio();
-            _media.AudioSink?.CloseAudioSink();
+            Media.AudioSource?.CloseAudio();
+            Media.AudioSink?.CloseAudioSink();
         }
     }
 }
