@@ -35,18 +35,11 @@ public sealed class PeerConnection : IDisposable
     public event Action<int, int, short[]>? RemoteAudioFrameReady;
 
     public PeerConnectionState State { get; private set; } = PeerConnectionState.New;
-    public int AudioInputDeviceIndex { get; private set; } = -1;
-    public int AudioOutputDeviceIndex { get; private set; } = -1;
     public long VideoFramesSent { get; private set; }
 
     public void AddVideoTrack() => _localMedia.Add(("video", _localMedia.Count.ToString()));
 
-    public void AddAudioTrack(int inputDeviceIndex, int outputDeviceIndex)
-    {
-        AudioInputDeviceIndex = inputDeviceIndex;
-        AudioOutputDeviceIndex = outputDeviceIndex;
-        _localMedia.Add(("audio", _localMedia.Count.ToString()));
-    }
+    public void AddAudioTrack(int inputDeviceIndex, int outputDeviceIndex) => _localMedia.Add(("audio", _localMedia.Count.ToString()));
 
     public void CreateOffer()
     {

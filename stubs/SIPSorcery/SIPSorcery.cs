@@ -9,20 +9,9 @@ namespace SIPSorcery.SIP
 {
     public sealed class SIPURI
     {
-        private SIPURI(string scheme, string? user, string host, int? port, string? parameters)
-        {
-            Scheme = scheme;
-            User = user;
-            Host = host;
-            Port = port;
-            Parameters = parameters;
-        }
+        private readonly string _text;
 
-        public string Scheme { get; }
-        public string? User { get; }
-        public string Host { get; }
-        public int? Port { get; }
-        public string? Parameters { get; }
+        private SIPURI(string text) => _text = text;
 
         /// <summary>Parses sip:[user@]host[:port][;params] (or sips:).</summary>
         public static bool TryParse(string? value, out SIPURI uri)
@@ -47,61 +36,46 @@ namespace SIPSorcery.SIP
             }
 
             var rest = text[(colon + 1)..];
-            string? parameters = null;
             var semi = rest.IndexOf(';');
-            if (semi >= 0)
-            {
-                parameters = rest[(semi + 1)..];
-                rest = rest[..semi];
-            }
-
-            string? user = null;
-            var at = rest.LastIndexOf('@');
-            if (at >= 0)
-            {
-                user = rest[..at];
-                rest = rest[(at + 1)..];
-                if (user.Length == 0)
-                {
-                    return false;
-                }
-            }
-
-            int? port = null;
-            var portSep = rest.LastIndexOf(':');
-            if (portSep >= 0)
-            {
-                if (!int.TryParse(rest[(portSep + 1)..], out var p) || p < 1 || p > 65535)
-                {
-                    return false;
-                }
-
-                port = p;
-                rest = rest[..portSep];
-            }
-
-            if (rest.Length == 0 || rest.Contains('@') || rest.Contains(':'))
+            var parameters = semi >= 0 ? rest[semi..] : string.Empty;
+            var host = semi >= 0 ? rest[..semi] : rest;
+            var at = host.LastIndexOf('@');
+            if (at == 0)
             {
                 return false;
             }
 
-            uri = new SIPURI(scheme, user, rest, port, parameters);
+            var user = host[..(at + 1)];
+            host = host[(at + 1)..];
+            var port = string.Empty;
+            var portSep = host.LastIndexOf(':');
+            if (portSep >= 0)
+            {
+                if (!int.TryParse(host[(portSep + 1)..], out var p) || p < 1 || p > 65535)
+                {
+                    return false;
+                }
+
+                port = ":" + p;
+                host = host[..portSep];
+            }
+
+            if (host.Length == 0 || host.Contains(':'))
+            {
+                return false;
+            }
+
+            uri = new SIPURI($"{scheme}:{user}{host}{port}{parameters}");
             return true;
         }
 
-        public override string ToString()
-        {
-            var user = User is null ? string.Empty : User + "@";
-            var port = Port is null ? string.Empty : ":" + Port;
-            var parameters = Parameters is null ? string.Empty : ";" + Parameters;
-            return $"{Scheme}:{user}{Host}{port}{parameters}";
-        }
+        public override string ToString() => _text;
     }
 
     /// <summary>The SIP transport layer. The stand-in opens no socket.</summary>
     public sealed class SIPTransport
     {
-        public bool IsShutdown { get; private set; }
+        internal bool IsShutdown { get; private set; }
 
         public void Shutdown() => IsShutdown = true;
     }
@@ -112,14 +86,14 @@ namespace SIPSorcery.SIP.App
     public class SIPUserAgent
     {
         private readonly SIPTransport _transport;
-        private IMediaSession? _mediaSession;
+        private RTPSession? _mediaSession;
+        private string _remoteUri = string.Empty;
 
         public SIPUserAgent(SIPTransport transport)
         {
             _transport = transport;
         }
 
-        public event Action<string>? ClientCallRinging;
         public event Action<string>? ClientCallAnswered;
         public event Action<string, string>? ClientCallFailed;
         public event Action? OnCallHungup;
@@ -128,9 +102,8 @@ namespace SIPSorcery.SIP.App
         public bool IsCalling { get; private set; }
         public bool IsRinging { get; private set; }
         public bool IsCallActive { get; private set; }
-        public string? RemoteUri { get; private set; }
 
-        public async Task<bool> Call(string dst, string username, string password, IMediaSession mediaSession)
+        public async Task<bool> Call(string dst, string username, string password, RTPSession mediaSession)
         {
             if (IsCalling || IsCallActive || _transport.IsShutdown)
             {
@@ -143,7 +116,7 @@ namespace SIPSorcery.SIP.App
                 return false;
             }
 
-            RemoteUri = uri.ToString();
+            _remoteUri = uri.ToString();
             _mediaSession = mediaSession;
             IsCalling = true;
             await Task.Yield();
@@ -153,7 +126,6 @@ namespace SIPSorcery.SIP.App
             }
 
             IsRinging = true;
-            ClientCallRinging?.Invoke(RemoteUri);
             await Task.Yield();
             if (!IsCalling)
             {
@@ -164,7 +136,7 @@ namespace SIPSorcery.SIP.App
             IsCalling = false;
             IsCallActive = true;
             await mediaSession.Start().ConfigureAwait(false);
-            ClientCallAnswered?.Invoke(RemoteUri);
+            ClientCallAnswered?.Invoke(_remoteUri);
             return true;
         }
 
@@ -178,7 +150,7 @@ namespace SIPSorcery.SIP.App
             IsCalling = false;
             IsRinging = false;
             _mediaSession?.Close("cancelled");
-            ClientCallFailed?.Invoke(RemoteUri ?? string.Empty, "Call cancelled.");
+            ClientCallFailed?.Invoke(_remoteUri, "Call cancelled.");
         }
 
         public void Hangup()
@@ -209,24 +181,12 @@ namespace SIPSorcery.SIP.App
 
 namespace SIPSorcery.Net
 {
-    public interface IMediaSession
-    {
-        bool IsClosed { get; }
-        Task Start();
-        void Close(string reason);
-    }
-
-    public class RTPSession : IMediaSession, IDisposable
+    public class RTPSession : IDisposable
     {
         public bool AcceptRtpFromAny { get; set; }
-        public bool IsStarted { get; private set; }
-        public bool IsClosed { get; private set; }
+        protected bool IsClosed { get; private set; }
 
-        public virtual Task Start()
-        {
-            IsStarted = true;
-            return Task.CompletedTask;
-        }
+        public virtual Task Start() => Task.CompletedTask;
 
         public virtual void Close(string reason)
         {
@@ -252,13 +212,12 @@ namespace SIPSorcery.Media
     }
 
     /// <summary>G.711 mu-law (PCMU, 8 kHz mono).</summary>
-    public class AudioEncoder : IAudioEncoder
+    public class AudioEncoder
     {
         private const int Bias = 0x84;
         private const int Clip = 32635;
 
-        public List<AudioFormat> SupportedFormats { get; } = new() { new AudioFormat(0, "PCMU", 8000, 1) };
-
+        internal List<AudioFormat> SupportedFormats { get; } = new() { new AudioFormat("PCMU", 8000) };
         public byte[] EncodeAudio(short[] pcm, AudioFormat format)
         {
             var encoded = new byte[pcm.Length];
@@ -297,35 +256,35 @@ namespace SIPSorcery.Media
 
     public class VoIPMediaSession : RTPSession
     {
+        private readonly MediaEndPoints _media;
+
         public VoIPMediaSession(MediaEndPoints mediaEndPoint)
         {
-            Media = mediaEndPoint;
+            _media = mediaEndPoint;
         }
 
         public event Action<List<AudioFormat>>? OnAudioFormatsNegotiated;
-
-        public MediaEndPoints Media { get; }
 
         /// <summary>Formats that both the source and the sink offer, in the source's order.</summary>
         public override async Task Start()
         {
             await base.Start().ConfigureAwait(false);
-            var formats = Media.AudioSource?.GetAudioSourceFormats() ?? new List<AudioFormat>();
-            var sinkFormats = Media.AudioSink?.GetAudioSinkFormats();
+            var formats = _media.AudioSource?.GetAudioSourceFormats() ?? new List<AudioFormat>();
+            var sinkFormats = _media.AudioSink?.GetAudioSinkFormats();
             if (sinkFormats != null)
             {
                 formats = formats.Where(f => sinkFormats.Any(s => string.Equals(s.FormatName, f.FormatName, StringComparison.OrdinalIgnoreCase) && s.ClockRate == f.ClockRate)).ToList();
             }
 
             OnAudioFormatsNegotiated?.Invoke(formats);
-            if (Media.AudioSource != null)
+            if (_media.AudioSource != null)
             {
-                await Media.AudioSource.StartAudio().ConfigureAwait(false);
+                await _media.AudioSource.StartAudio().ConfigureAwait(false);
             }
 
-            if (Media.AudioSink != null)
+            if (_media.AudioSink != null)
             {
-                await Media.AudioSink.StartAudioSink().ConfigureAwait(false);
+                await _media.AudioSink.StartAudioSink().ConfigureAwait(false);
             }
         }
 
@@ -337,8 +296,8 @@ namespace SIPSorcery.Media
             }
 
             base.Close(reason);
-            Media.AudioSource?.CloseAudio();
-            Media.AudioSink?.CloseAudioSink();
+            _media.AudioSource?.CloseAudio();
+            _media.AudioSink?.CloseAudioSink();
         }
     }
 }
