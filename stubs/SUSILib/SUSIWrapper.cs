@@ -3,10 +3,10 @@ namespace SUSILib;
 
 public static class SUSIWrapper
 {
-    public const uint ErrorInvalidParameter = 2;
-    public const uint ErrorNoDevice = 3;
-    public const uint ErrorNotSupported = 4;
-    public const uint ErrorNotReady = 5;
+    internal const uint ErrorInvalidParameter = 2;
+    internal const uint ErrorNoDevice = 3;
+    internal const uint ErrorNotSupported = 4;
+    internal const uint ErrorNotReady = 5;
 
     private static uint _lastError;
 
