@@ -3,7 +3,6 @@
 -- into the regular tables of the same name without k_ (column by column, from syscolumns).
 
 create table dbo.system_settings (
-    system_settings_id int not null primary key,
     scan_path nvarchar(255) null,
     eclipse_path nvarchar(255) null,
     ezbis_export_path nvarchar(255) null,
@@ -366,7 +365,6 @@ create table dbo.kiosk_medication (
     kiosk_allergy_status nvarchar(10) null
 )
 create table dbo.reactions (
-    reaction_id int not null primary key,
     description nvarchar(50) null,
     status nvarchar(10) null
 )

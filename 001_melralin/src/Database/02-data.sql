@@ -1,7 +1,7 @@
 -- ChiroWrite database: the rows the kiosk screens need (practice settings, lookup lists, a sample patient with a case).
 
-insert into system_settings (system_settings_id, scan_path, eclipse_path, ezbis_export_path, linkrunner_export_path, inphase_export_path, generic_export_path, genius_export_path)
-values (1, 'scans', 'export', 'export', 'export', 'export', 'export', 'export')
+insert into system_settings (scan_path, eclipse_path, ezbis_export_path, linkrunner_export_path, inphase_export_path, generic_export_path, genius_export_path)
+values ('scans', 'export', 'export', 'export', 'export', 'export', 'export')
 
 insert into offices (office_id, name, phone1) values (1, 'Main Street Chiropractic', '555-0100')
 insert into insurance (insurance_id, name, phone1) values (1, 'Acme Health', '555-0111')
@@ -13,10 +13,7 @@ values (1, 'Pat', 'Sample', '12 Oak Lane', 'Springfield', 'IL', '62701', '1980-0
 insert into cases (case_id, patient_id, office_id, provider_id, insurance_id, insur_policy_no, insur_group_no, insur_claim_no, insur_name, eclipse_case_no)
 values (1, 1, 1, 1, 1, 'POL123', 'GRP9', 'CLM77', 'Pat Sample', 7)
 
--- Alert types: the negative ones are the alerts the kiosk itself creates
-insert into alert_types (alert_type_id, message_type) values (-3, 'Medical History')
-insert into alert_types (alert_type_id, message_type) values (-2, 'Family History')
-insert into alert_types (alert_type_id, message_type) values (-1, 'New Complaints')
+-- Alert types of the alerts KioskAlert shows (the main flow repeats it for the alerts of a positive type)
 insert into alert_types (alert_type_id, message_type) values (1, 'Reminder')
 insert into patient_alerts (alert_id, patient_id, alert_type_id, description, message_text, status, occurs, row_version, create_dt)
 values (1, 1, 1, 'Insurance', 'Please bring your new insurance card to the front desk.', 'Active', 'Next Time', 1, '2026-01-05')
@@ -89,11 +86,11 @@ insert into kiosk_medication (kiosk_medication_id, medication_id, status, kiosk_
 insert into kiosk_medication (kiosk_medication_id, medication_id, status, kiosk_allergy_status) values (7, 7, 'Active', 'InActive')
 insert into kiosk_medication (kiosk_medication_id, medication_id, status, kiosk_allergy_status) values (8, 8, 'Active', 'InActive')
 
-insert into reactions (reaction_id, description, status) values (1, 'Rash', 'Active')
-insert into reactions (reaction_id, description, status) values (2, 'Hives', 'Active')
-insert into reactions (reaction_id, description, status) values (3, 'Nausea', 'Active')
-insert into reactions (reaction_id, description, status) values (4, 'Swelling', 'Active')
-insert into reactions (reaction_id, description, status) values (5, 'Difficulty breathing', 'Active')
+insert into reactions (description, status) values ('Rash', 'Active')
+insert into reactions (description, status) values ('Hives', 'Active')
+insert into reactions (description, status) values ('Nausea', 'Active')
+insert into reactions (description, status) values ('Swelling', 'Active')
+insert into reactions (description, status) values ('Difficulty breathing', 'Active')
 
 -- Forms 1 and 2 for the sign-a-form screens (001_melralin/src/Forms/consent.pdf and privacy.pdf)
 insert into form_groups_details (form_id, instructions, signature_pos_x, signature_pos_y, image_type_id)
