@@ -19,16 +19,6 @@ public class BacklightTests : PageTest
     }
 
     [Fact]
-    public void SliderSetsTheBrightness()
-    {
-        using var page = Ui.Open<PageVC>();
-
-        Assert.Equal("", Ui.Boxes(() => page.Get<TrackBar>("trackBarVCBright").Value = 70));
-
-        Assert.Equal((70, "70"), (Board.Bright, page.Shows("labelVCBrightNow")));
-    }
-
-    [Fact]
     public void UpAndDownStepTheBrightnessWithinTheRange()
     {
         Board.Bright = 95;

@@ -81,8 +81,7 @@ public class IicTests : PageTest
         Assert.Equal(("12", "1"), (page.Shows("textBoxMultiIICInputData"), page.Shows("textBoxMultiIICWriteNum")));
 
         var key = new KeyPressEventArgs('g');
-        page.GetType().GetMethod("textBoxMultiIICInputData_KeyPress", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic)
-            .Invoke(page, new object[] { null, key });
+        page.Run("textBoxMultiIICInputData_KeyPress", key);
         Assert.True(key.Handled);
     }
 

@@ -48,8 +48,8 @@ internal static class Ui
         return string.Join("\n", shown);
     }
 
-    public static string Run(this UserControl page, string handler) =>
-        Boxes(() => page.GetType().GetMethod(handler, Members).Invoke(page, new object[] { null, EventArgs.Empty }));
+    public static string Run(this UserControl page, string handler, EventArgs args = null) =>
+        Boxes(() => page.GetType().GetMethod(handler, Members).Invoke(page, new object[] { null, args ?? EventArgs.Empty }));
 
     public static T Get<T>(this UserControl page, string name) => (T)page.GetType().GetField(name, Members).GetValue(page);
 
