@@ -1,26 +1,16 @@
 ' The framework's window controls. Each is the WinForms control of the same kind with the
 ' binding properties the screens' designers set: a control whose ZColumnName names a column of
 ' its form's table (ZTableName empty means the form's) shows and saves that column.
-Imports System.ComponentModel
 
 Namespace melralin.solutions
-    ' Colours a checked radio button or check box takes; every colour enum shares these values.
+    ' Colours a checked radio button or check box takes, by the values of ControlCheckedColor;
+    ' each enum holds the members the screens set.
     Public Enum ZColors
-        [Default] = 0
-        Blue = 1
-        Green = 2
         Orange = 3
-        Purple = 4
-        Red = 5
     End Enum
 
     Public Enum swColorType
-        [Default] = 0
-        Blue = 1
         Green = 2
-        Orange = 3
-        Purple = 4
-        Red = 5
     End Enum
 End Namespace
 
@@ -32,14 +22,10 @@ Namespace melralin.solutions.swWindowControls
         Green = 2
         Orange = 3
         Purple = 4
-        Red = 5
     End Enum
 
     Public Enum swPanelType
-        None = 0
-        Subtle_Border = 1
         Inner = 2
-        SubForm = 3
     End Enum
 
     ' What a checked button shows: its colour once bInitialized, its own back colour before and
@@ -58,7 +44,6 @@ Namespace melralin.solutions.swWindowControls
                 Case ControlCheckedColor.Green : Return System.Drawing.Color.LightGreen
                 Case ControlCheckedColor.Orange : Return System.Drawing.Color.Orange
                 Case ControlCheckedColor.Purple : Return System.Drawing.Color.Plum
-                Case ControlCheckedColor.Red : Return System.Drawing.Color.LightCoral
                 Case Else : Return melralin.solutions.globals.swglobals.gCheckedColor1
             End Select
         End Function
@@ -68,26 +53,15 @@ Namespace melralin.solutions.swWindowControls
         Inherits RadioButton
 
         Public Enum CheckColor
-            [Default] = 0
-            Blue = 1
-            Green = 2
-            Orange = 3
             Purple = 4
-            Red = 5
         End Enum
 
         Public Enum CheckedColorEnum
             [Default] = 0
             BackColor = 0
-            Blue = 1
-            Green = 2
-            Orange = 3
-            Purple = 4
-            Red = 5
         End Enum
 
         Public Enum Families
-            None = 0
             Family1 = 1
             Family2 = 2
         End Enum
@@ -134,21 +108,11 @@ Namespace melralin.solutions.swWindowControls
         Inherits CheckBox
 
         Public Enum CheckColor
-            [Default] = 0
-            Blue = 1
-            Green = 2
-            Orange = 3
             Purple = 4
-            Red = 5
         End Enum
 
         Public Enum enumCheckedValueColor
-            [Default] = 0
-            Blue = 1
             Green = 2
-            Orange = 3
-            Purple = 4
-            Red = 5
         End Enum
 
         Private _coloring As New CheckedColoring
@@ -192,16 +156,10 @@ Namespace melralin.solutions.swWindowControls
         Inherits Panel
 
         Public Enum PanelTypeEnum
-            None = 0
             Subtle_Border = 1
-            Inner = 2
-            SubForm = 3
         End Enum
 
         Public Enum PanelTypes
-            None = 0
-            Subtle_Border = 1
-            Inner = 2
             SubForm = 3
         End Enum
 

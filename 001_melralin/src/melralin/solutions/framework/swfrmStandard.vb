@@ -18,7 +18,6 @@ Namespace melralin.solutions.swfrmStandard
         Public Property ColorCheckedControls As Boolean
         Public Property bInkOverlayEnable As Boolean = True
         Public inkForm As New Microsoft.Ink.Ink
-        Public ReadOnly ErrorMessages As New List(Of String)
 
         ' Whether LoadRecord found no row and made a new one.
         Private _newRecord As Boolean
@@ -51,7 +50,6 @@ Namespace melralin.solutions.swfrmStandard
         End Function
 
         Public Sub AddErrorMessage(ByVal message As String)
-            ErrorMessages.Add(message)
             LogErrorToFile(Me.Name & ": " & message)
         End Sub
 

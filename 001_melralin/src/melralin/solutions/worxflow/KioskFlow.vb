@@ -14,7 +14,6 @@ Namespace melralin.solutions.worxflow
         Public Const OutcomeCategory As Integer = 9998
         Private Const NavigationWidth As Integer = 150
 
-        Private ReadOnly _flowId As Integer
         Private ReadOnly _firstName As String
         Private ReadOnly _lastName As String
         Private ReadOnly _items As DataTable
@@ -30,7 +29,6 @@ Namespace melralin.solutions.worxflow
 
         Public Sub New(ByVal flowId As Integer, ByVal firstName As String, ByVal lastName As String)
             MyBase.New()
-            _flowId = flowId
             _firstName = firstName
             _lastName = lastName
             Text = "ChiroWrite Kiosk"
