@@ -80,10 +80,7 @@ Namespace melralin.solutions.swfrmStandard
             If HasTable() Then
                 Dim cmd As New SqlCommand("select * from " & ZTableName & " where visit_id = @visit", gDBConnection1)
                 cmd.Parameters.AddWithValue("@visit", gnCurrentVisitId)
-                Dim table As New DataTable(ZTableName)
-                Dim rdr As SqlDataReader = cmd.ExecuteReader()
-                table.Load(rdr)
-                rdr.Close()
+                Dim table As DataTable = ReadTable(cmd, ZTableName)
                 ' The screen writes any column of its row; the database keeps its own rules.
                 For Each col As DataColumn In table.Columns
                     col.ReadOnly = False

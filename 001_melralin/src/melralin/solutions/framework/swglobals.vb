@@ -107,6 +107,15 @@ Namespace melralin.solutions.globals
             Return age
         End Function
 
+        ' The rows a command reads, as a table of the name.
+        Public Function ReadTable(ByVal cmd As SqlCommand, Optional ByVal tableName As String = "") As DataTable
+            Dim table As New DataTable(tableName)
+            Dim rdr As SqlDataReader = cmd.ExecuteReader()
+            table.Load(rdr)
+            rdr.Close()
+            Return table
+        End Function
+
         ' The next free id of a table: one past the highest, 1 for an empty table.
         Public Function GetKey(ByVal table As String, ByVal column As String) As Integer
             Dim cmd As New SqlCommand("select max(" & column & ") from " & table, gDBConnection2)

@@ -69,10 +69,7 @@ Namespace melralin.solutions.worxflow
         Private Shared Function FlowSteps(ByVal flowId As Integer) As DataTable
             Dim cmd As New SqlCommand("select wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for from wf_items where wf_id = @wf order by sequence_no", gDBConnection1)
             cmd.Parameters.AddWithValue("@wf", flowId)
-            Dim table As New DataTable("wf_items")
-            Dim rdr As SqlDataReader = cmd.ExecuteReader()
-            table.Load(rdr)
-            rdr.Close()
+            Dim table As DataTable = swglobals.ReadTable(cmd, "wf_items")
             table.AcceptChanges()
             Return table
         End Function
@@ -186,14 +183,7 @@ Namespace melralin.solutions.worxflow
                 Case Else
                     sql = "select 1 where 1 = 0"
             End Select
-            Dim cmd As New SqlCommand(sql, gDBConnection1)
-            cmd.Parameters.AddWithValue("@p", gnCurrentPatientId)
-            cmd.Parameters.AddWithValue("@c", gnCurrentCaseId)
-            cmd.Parameters.AddWithValue("@v", gnCurrentVisitId)
-            Dim data As New DataTable
-            Dim rdr As SqlDataReader = cmd.ExecuteReader()
-            data.Load(rdr)
-            rdr.Close()
+            Dim data As DataTable = KioskMain.ReadTable(sql, gnCurrentPatientId)
             Dim position As Integer = index
             For Each dataRow As DataRow In data.Rows
                 Dim row As DataRow = _items.NewRow()

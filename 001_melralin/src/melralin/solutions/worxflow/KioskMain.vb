@@ -125,16 +125,13 @@ Namespace melralin.solutions.worxflow
             Return sNullToEmpty(value).Trim.ToUpper = "Y"
         End Function
 
-        ' The rows of a query; @p is the patient id given, @c the current case.
-        Private Function ReadTable(ByVal sql As String, Optional ByVal patientId As Integer = 0) As DataTable
+        ' The rows of a query; @p is the patient id given, @c the current case, @v the kiosk visit.
+        Friend Function ReadTable(ByVal sql As String, Optional ByVal patientId As Integer = 0) As DataTable
             Dim cmd As New SqlCommand(sql, gDBConnection1)
             cmd.Parameters.AddWithValue("@p", patientId)
             cmd.Parameters.AddWithValue("@c", gnCurrentCaseId)
-            Dim table As New DataTable
-            Dim rdr As SqlDataReader = cmd.ExecuteReader()
-            table.Load(rdr)
-            rdr.Close()
-            Return table
+            cmd.Parameters.AddWithValue("@v", gnCurrentVisitId)
+            Return swglobals.ReadTable(cmd)
         End Function
 
     End Module
