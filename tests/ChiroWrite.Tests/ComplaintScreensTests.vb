@@ -6,6 +6,7 @@ Imports System.Reflection
 Imports melralin.solutions.chirowrite.kiosk
 Imports melralin.solutions.globals
 Imports melralin.solutions.ImageMap.Controls
+Imports melralin.solutions.swfrmStandard
 Imports melralin.solutions.swWindowControls
 Imports melralin.solutions.worxflow
 
@@ -46,15 +47,6 @@ Public Class ComplaintScreensTests
                                                                  End Sub)
     End Sub
 
-    Private Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
-        For Each c As Control In parent.Controls
-            Yield c
-            For Each child As Control In AllControls(c)
-                Yield child
-            Next
-        Next
-    End Function
-
     Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
         Return DirectCast(parent.Controls.Find(name, True)(0), T)
     End Function
@@ -67,7 +59,7 @@ Public Class ComplaintScreensTests
 
     ' Presses a flow's Next (or Back) button.
     Private Shared Sub Press(ByVal flow As KioskFlow, Optional ByVal text As String = "Next")
-        AllControls(flow).OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
+        swfrmStandard.AllControls(flow).OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
         Application.DoEvents()
     End Sub
 
@@ -190,9 +182,9 @@ Public Class ComplaintScreensTests
                               Tap(map, 700, 300)
                               flow = ComplaintFlow(picker)
                               s = flow.CurrentScreen
-                              seen.Add(String.Join(",", AllControls(s).OfType(Of swRadioButton)().Where(Function(r) r.Checked).Select(Function(r) r.Name).OrderBy(Function(n) n)) & "|" & Find(Of swDateTimePicker)(s, "dtpOnset").Value.ToString("yyyy-MM-dd"))
+                              seen.Add(String.Join(",", swfrmStandard.AllControls(s).OfType(Of swRadioButton)().Where(Function(r) r.Checked).Select(Function(r) r.Name).OrderBy(Function(n) n)) & "|" & Find(Of swDateTimePicker)(s, "dtpOnset").Value.ToString("yyyy-MM-dd"))
                               Press(flow)
-                              seen.Add(String.Join(",", AllControls(flow.CurrentScreen).OfType(Of swCheckBox)().Where(Function(c) c.Checked).Select(Function(c) c.Text).OrderBy(Function(t) t)))
+                              seen.Add(String.Join(",", swfrmStandard.AllControls(flow.CurrentScreen).OfType(Of swCheckBox)().Where(Function(c) c.Checked).Select(Function(c) c.Text).OrderBy(Function(t) t)))
                               flow.Close()
                               Find(Of Button)(picker, "btnCancel").PerformClick()
                           End Sub)
@@ -231,7 +223,7 @@ Public Class ComplaintScreensTests
             Assert.False(Find(Of swPanel)(screen, "pnlLocation").Visible)
             Assert.False(Find(Of Panel)(screen, "pnlDetailOptions").Visible)
             Assert.True(Find(Of swRadioButton)(screen, "rbNoProblem").Visible)
-            Assert.Equal("rbFreq75,rbIntensity8,rbSevSevere", String.Join(",", AllControls(screen).OfType(Of swRadioButton)().Where(Function(r) r.Checked).Select(Function(r) r.Name).OrderBy(Function(n) n)))
+            Assert.Equal("rbFreq75,rbIntensity8,rbSevSevere", String.Join(",", swfrmStandard.AllControls(screen).OfType(Of swRadioButton)().Where(Function(r) r.Checked).Select(Function(r) r.Name).OrderBy(Function(n) n)))
             Dim map As ImageMap = Find(Of ImageMap)(screen, "ImageMap1")
             Assert.True(map.Left < -400)
             Dim picture As New Bitmap(map.Width, map.Height)

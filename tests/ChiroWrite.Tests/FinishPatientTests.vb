@@ -22,8 +22,7 @@ Public Class FinishPatientTests
     ' Runs a flow of the finish screen alone for patient 1, with one new complaint (area 2, Neck) recorded for the
     ' kiosk visit.
     Private Function RunToTheEnd(Optional ByVal atLeastMs As Integer = 4000) As FlowRunner
-        _db.Execute("insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter) values (90, 90, 1, 1, 'FinishPatient', 'Please take a seat.')")
-        Dim run As New FlowRunner(1, 90)
+        Dim run As FlowRunner = FlowRunner.OfSteps(_db, 90, "FinishPatient", "Please take a seat.")
         _db.Execute("insert into k_patient_complaints (complaint_id, patient_id, case_id, visit_id, image_areas_id, sequence_no, location, severity, new_condition) " &
                     "values (900, 1, 1, " & gnCurrentVisitId & ", 2, 1, 'Left', 'Severe', 'Y')")
         _db.Execute("insert into k_patient_complaints_detail (complaint_id, option_id, option_type_id) values (900, 1, 2)")

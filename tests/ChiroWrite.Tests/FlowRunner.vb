@@ -21,6 +21,15 @@ Public Class FlowRunner
         Application.DoEvents()
     End Sub
 
+    ' Adds a flow of the steps (screen, parameter pairs) and runs it for patient 1.
+    Public Shared Function OfSteps(ByVal db As KioskFixture, ByVal flowId As Integer, ByVal ParamArray steps As String()) As FlowRunner
+        For i As Integer = 0 To steps.Length - 1 Step 2
+            db.Execute("insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (" &
+                flowId & ", " & (flowId + i) & ", " & i & ", 1, '" & steps(i) & "', '" & steps(i + 1).Replace("'", "''") & "', '')")
+        Next
+        Return New FlowRunner(1, flowId)
+    End Function
+
     Public ReadOnly Property Screen As swfrmStandard
         Get
             Return Flow.CurrentScreen

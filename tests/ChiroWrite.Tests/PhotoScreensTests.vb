@@ -85,8 +85,7 @@ Public Class PhotoScreensTests
 
     <Fact>
     Public Sub DemoPictureCaptureShowsItsCameraAt800x600ZoomedToTheLowerRightQuarter()
-        _db.Execute("insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (9, 901, 1, 1, 'DemoPictureCapture', '', '')")
-        Using run As New FlowRunner(1, 9)
+        Using run As FlowRunner = FlowRunner.OfSteps(_db, 95, "DemoPictureCapture", "")
             run.ScreenAs(Of DemoPictureCapture)()
             Dim camera As Camera_NET.CameraControl = run.Control(Of Camera_NET.CameraControl)("cameraControl")
             Assert.True(camera.CameraCreated)

@@ -39,13 +39,7 @@ Public Class SignatureTests
 
     ' A flow of the given steps (screen, parameter), then an IntroduceSection step; runs it for patient 1.
     Private Function RunFlow(ByVal ParamArray steps As String()) As FlowRunner
-        Dim all As New List(Of String)(steps)
-        all.AddRange({"IntroduceSection", "Thank you."})
-        For i As Integer = 0 To all.Count - 1 Step 2
-            _db.Execute("insert into wf_items (wf_id, wf_item_id, sequence_no, wf_category_id, screen_name, parameter, repeat_for) values (" &
-                TestFlow & ", " & (TestFlow + i) & ", " & i & ", 1, '" & all(i) & "', '" & all(i + 1).Replace("'", "''") & "', '')")
-        Next
-        Return New FlowRunner(1, TestFlow)
+        Return FlowRunner.OfSteps(_db, TestFlow, steps.Concat({"IntroduceSection", "Thank you."}).ToArray())
     End Function
 
     ' A form's parameter: patient, instructions, template, form 1, description, on summary, case.

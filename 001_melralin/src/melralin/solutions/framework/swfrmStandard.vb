@@ -141,7 +141,7 @@ Namespace melralin.solutions.swfrmStandard
             If row.Table.Columns.Contains(column) Then row(column) = value
         End Sub
 
-        Protected Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Public Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
             For Each c As Control In parent.Controls
                 Yield c
                 For Each child As Control In AllControls(c)
