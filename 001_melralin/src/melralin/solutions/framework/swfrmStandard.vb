@@ -18,7 +18,6 @@ Namespace melralin.solutions.swfrmStandard
         Public Property ColorCheckedControls As Boolean
         Public Property bInkOverlayEnable As Boolean = True
         Public inkForm As New Microsoft.Ink.Ink
-        Public ReadOnly ErrorMessages As New List(Of String)
 
         ' Whether LoadRecord found no row and made a new one.
         Private _newRecord As Boolean
@@ -51,7 +50,6 @@ Namespace melralin.solutions.swfrmStandard
         End Function
 
         Public Sub AddErrorMessage(ByVal message As String)
-            ErrorMessages.Add(message)
             LogErrorToFile(Me.Name & ": " & message)
         End Sub
 
@@ -82,10 +80,7 @@ Namespace melralin.solutions.swfrmStandard
             If HasTable() Then
                 Dim cmd As New SqlCommand("select * from " & ZTableName & " where visit_id = @visit", gDBConnection1)
                 cmd.Parameters.AddWithValue("@visit", gnCurrentVisitId)
-                Dim table As New DataTable(ZTableName)
-                Dim rdr As SqlDataReader = cmd.ExecuteReader()
-                table.Load(rdr)
-                rdr.Close()
+                Dim table As DataTable = ReadTable(cmd, ZTableName)
                 ' The screen writes any column of its row; the database keeps its own rules.
                 For Each col As DataColumn In table.Columns
                     col.ReadOnly = False
@@ -146,7 +141,7 @@ Namespace melralin.solutions.swfrmStandard
             If row.Table.Columns.Contains(column) Then row(column) = value
         End Sub
 
-        Protected Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Public Shared Iterator Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
             For Each c As Control In parent.Controls
                 Yield c
                 For Each child As Control In AllControls(c)
