@@ -137,7 +137,7 @@ sealed partial class TsqlRunner
         throw new TsqlException("Incorrect syntax: missing ')'.");
     }
 
-    List<Token> Rewrite(List<Token> tokens, int depth = 0)
+    List<Token> Rewrite(List<Token> tokens)
     {
         var result = new List<Token>();
         for (var i = 0; i < tokens.Count; i++)
@@ -156,13 +156,9 @@ sealed partial class TsqlRunner
                 result.Add(new Token(TokenKind.String, tokens[i + 2].Text));
                 i += 2;
             }
-            else if (isCall && _functions.TryGetValue(token.Text, out var function) && depth < 10)
+            else if (isCall && _functions.TryGetValue(token.Text, out var function))
             {
                 var (close, args) = Arguments(tokens, i + 1);
-                if (args.Count == 1 && args[0].Count == 0)
-                {
-                    args.Clear();
-                }
                 if (args.Count != function.Parameters.Count)
                 {
                     throw new TsqlException($"An insufficient number of arguments were supplied for the function {function.Name}.");
@@ -181,7 +177,7 @@ sealed partial class TsqlRunner
                     body.Add(new Token(TokenKind.Symbol, ")"));
                 }
                 body.Add(new Token(TokenKind.Symbol, ")"));
-                result.AddRange(Rewrite(body, depth + 1));
+                result.AddRange(Rewrite(body));
                 i = close;
             }
             else
@@ -287,10 +283,6 @@ sealed partial class TsqlRunner
                 _p++;
                 var condition = Expression();
                 var then = ParseStatement();
-                while (Peek() != null && Peek().Text == ";" && Peek(1) != null && Peek(1).Is("else"))
-                {
-                    _p++;
-                }
                 Stmt otherwise = null;
                 if (Peek() != null && Peek().Is("else"))
                 {
@@ -355,36 +347,22 @@ sealed partial class TsqlRunner
         List<Token> Expression()
         {
             var result = new List<Token>();
-            int depth = 0, cases = 0;
+            var depth = 0;
             while (Peek() != null)
             {
                 var token = Peek();
-                if (depth == 0 && cases == 0 && IsStart(token))
+                if (depth == 0 && IsStart(token))
                 {
                     break;
                 }
-                Track(token, ref depth, ref cases);
+                depth += Nesting(token);
                 result.Add(token);
                 _p++;
             }
             return result;
         }
 
-        static void Track(Token token, ref int depth, ref int cases)
-        {
-            if (token.Kind == TokenKind.Symbol)
-            {
-                depth += token.Text == "(" ? 1 : token.Text == ")" ? -1 : 0;
-            }
-            else if (token.Is("case"))
-            {
-                cases++;
-            }
-            else if (token.Is("end") && cases > 0)
-            {
-                cases--;
-            }
-        }
+        static int Nesting(Token token) => token.Kind != TokenKind.Symbol ? 0 : token.Text == "(" ? 1 : token.Text == ")" ? -1 : 0;
 
         // One SELECT/INSERT/UPDATE/DELETE/DDL statement: INSERT ... SELECT, UPDATE ... SET and UNION stay in it.
         List<Token> Statement()
@@ -393,11 +371,11 @@ sealed partial class TsqlRunner
             var result = new List<Token> { first };
             _p++;
             bool insertSource = first.Is("insert"), updateSet = first.Is("update");
-            int depth = 0, cases = 0;
+            var depth = 0;
             while (Peek() != null)
             {
                 var token = Peek();
-                if (depth == 0 && cases == 0)
+                if (depth == 0)
                 {
                     var previous = result[^1];
                     if (token.Is("select") && (insertSource || previous.Is("union") || previous.Is("all")))
@@ -417,7 +395,7 @@ sealed partial class TsqlRunner
                         insertSource = false;
                     }
                 }
-                Track(token, ref depth, ref cases);
+                depth += Nesting(token);
                 result.Add(token);
                 _p++;
             }
