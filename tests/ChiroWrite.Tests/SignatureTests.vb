@@ -89,6 +89,14 @@ Public Class SignatureTests
         Stroke(pad, w \ 6, h * 3 \ 4, w \ 3, h \ 2, w \ 2, h * 7 \ 8)
     End Sub
 
+    ' A stroke corner to corner on the screen's ink picture, then Save; gives the ink picture.
+    Private Shared Function SignOnScreen(ByVal run As FlowRunner) As Control
+        Dim ink As Control = run.Control(Of Control)("ipMisc1")
+        Stroke(ink, 20, 20, ink.Width - 20, ink.Height - 20)
+        run.Control(Of Button)("pbSaveSignature").PerformClick()
+        Return ink
+    End Function
+
     Private Const OkX As Integer = 205, OkY As Integer = 10, ClearX As Integer = 30, ClearY As Integer = 10
 
     Private Function Biometrics(ByVal column As String) As Object
@@ -200,9 +208,7 @@ Public Class SignatureTests
         Using run As FlowRunner = RunFlow("SignatureOnScreen", "Please sign below")
             run.ScreenAs(Of SignatureOnScreen)()
             Assert.False(gBtnWfNext.Enabled)
-            Dim ink As Control = run.Control(Of Control)("ipMisc1")
-            Stroke(ink, 20, 20, ink.Width - 20, ink.Height - 20)
-            run.Control(Of Button)("pbSaveSignature").PerformClick()
+            Dim ink As Control = SignOnScreen(run)
 
             run.ScreenAs(Of IntroduceSection)()
             Using image As New Bitmap(New MemoryStream(DirectCast(Biometrics("signature_image"), Byte())))
@@ -246,9 +252,7 @@ Public Class SignatureTests
             Assert.False(gBtnWfNext.Enabled)
             run.Control(Of Button)("btnClear").PerformClick()
             Assert.True(run.Control(Of Panel)("pnlOnScreenSignature").Visible)
-            Dim ink As Control = run.Control(Of Control)("ipMisc1")
-            Stroke(ink, 20, 20, ink.Width - 20, ink.Height - 20)
-            run.Control(Of Button)("pbSaveSignature").PerformClick()
+            SignOnScreen(run)
 
             run.ScreenAs(Of IntroduceSection)()
             AssertSignedForm(filledAt)
@@ -279,9 +283,7 @@ Public Class SignatureTests
         Using run As FlowRunner = RunFlow("SignatureFormsOnScreen", FormStep("Y", 1))
             run.ScreenAs(Of SignatureFormsOnScreen)()
             run.Control(Of Button)("btnSign").PerformClick()
-            Dim ink As Control = run.Control(Of Control)("ipMisc1")
-            Stroke(ink, 20, 20, ink.Width - 20, ink.Height - 20)
-            run.Control(Of Button)("pbSaveSignature").PerformClick()
+            SignOnScreen(run)
 
             run.ScreenAs(Of IntroduceSection)()
             AssertSignedForm(filledAt)
@@ -292,9 +294,7 @@ Public Class SignatureTests
     Public Sub AFormWithoutCaseLeavesTheCaseFieldsEmptyAndIsNotOnTheSummary()
         Using run As FlowRunner = RunFlow("SignatureFormsOnScreen", FormStep("N", 0))
             run.Control(Of Button)("btnSign").PerformClick()
-            Dim ink As Control = run.Control(Of Control)("ipMisc1")
-            Stroke(ink, 20, 20, ink.Width - 20, ink.Height - 20)
-            run.Control(Of Button)("pbSaveSignature").PerformClick()
+            SignOnScreen(run)
 
             Dim f As SignedForm = ReadSignedForm()
             Assert.Null(f.OnSummary)
