@@ -151,6 +151,32 @@ Public Class AccidentPagesTests
     End Sub
 
     <Fact>
+    Public Sub Mva4SavesSeatBeltAirbagAndPreparedness()
+        Using run As FlowRunner = RunTo(Of MVA4)()
+            Check(run, "rbBeltYes", "rbBagNo", "rbExpectedBrace")
+            NextAndBack(Of MVA4)(run)
+            Assert.Equal("Yes|No|Expected And Braced", String.Join("|", Saved("mv_seatbelt"), Saved("mv_airbag_deployed"), Saved("mv_prepare_for_accident")))
+            Assert.True(Checked(run, "rbBagNo"))
+            Assert.False(Checked(run, "rbBagYes"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Mva4_1SavesTheBodyPartsHit()
+        Using run As FlowRunner = RunTo(Of MVA4_1)()
+            Check(run, "cbaBIHead", "cbBILeftknee")
+            NextAndBack(Of MVA4_1)(run)
+            Assert.Equal("Y|Y", Saved("mv_bi_head") & "|" & Saved("mv_bi_lKnee"))
+            Assert.Null(Saved("mv_bi_rknee"))
+            Assert.True(Checked(run, "cbBILeftknee"))
+
+            run.Control(Of swCheckBox)("cbBILeftknee").Checked = False
+            run.NextStep()
+            Assert.Null(Saved("mv_bi_lKnee"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Mva5FollowUpQuestionsOpenWithYesAndAreClearedWithNo()
         Using run As FlowRunner = RunTo(Of MVA5)()
             Assert.False(run.Control(Of swPanel)("pnlWhen").Enabled)
