@@ -257,6 +257,7 @@ sealed class TdsSession
             {
                 case ColumnType.Int: w.Byte(0x26); w.Byte(4); break;
                 case ColumnType.BigInt: w.Byte(0x26); w.Byte(8); break;
+                case ColumnType.Float: w.Byte(0x6D); w.Byte(8); break;
                 case ColumnType.Decimal: w.Byte(0x6A); w.Byte(17); w.Byte(38); w.Byte(4); break;
                 case ColumnType.DateTime: w.Byte(0x6F); w.Byte(8); break;
                 case ColumnType.NVarChar: w.Byte(0xE7); w.UShort(8000); w.Bytes(Collation); break;
@@ -297,6 +298,7 @@ sealed class TdsSession
         {
             case ColumnType.Int: w.Byte(4); w.Int((int)(long)value); break;
             case ColumnType.BigInt: w.Byte(8); w.Long((long)value); break;
+            case ColumnType.Float: w.Byte(8); w.Bytes(BitConverter.GetBytes((double)value)); break;
             case ColumnType.Decimal:
                 var bits = decimal.GetBits(decimal.Round((decimal)value * 10000m));
                 w.Byte(17);

@@ -7,7 +7,7 @@ using Microsoft.Data.Sqlite;
 
 namespace SqlServerStandIn;
 
-enum ColumnType { Int, BigInt, Decimal, DateTime, NVarChar, NText, Image }
+enum ColumnType { Int, BigInt, Float, Decimal, DateTime, NVarChar, NText, Image }
 
 sealed record ResultColumn(string Name, ColumnType Type, string Table);
 
@@ -361,6 +361,7 @@ sealed partial class TsqlRunner
         if (d.Length == 0 && present.All(v => v is string s && DateValue().IsMatch(s))) return ColumnType.DateTime;
         if (d.Contains("char") || present.Any(v => v is string)) return ColumnType.NVarChar;
         if (present.Any(v => v is byte[])) return ColumnType.Image;
+        if (present.Any(v => v is double)) return ColumnType.Float;
         return present.All(v => (long)v is >= int.MinValue and <= int.MaxValue) ? ColumnType.Int : ColumnType.BigInt;
     }
 
@@ -380,10 +381,11 @@ sealed partial class TsqlRunner
                     throw new TsqlException($"Conversion failed when converting the nvarchar value '{s}' to data type int.");
                 }
                 return value is double dbl ? (long)dbl : Convert.ToInt64(value, inv);
+            case ColumnType.Float: return Convert.ToDouble(value, inv);
             case ColumnType.Decimal: return Convert.ToDecimal(value, inv);
             case ColumnType.DateTime: return ParseDate(value);
             case ColumnType.Image: return value as byte[] ?? Encoding.UTF8.GetBytes(Convert.ToString(value, inv));
-            default: return Convert.ToString(value, inv);
+            default: return value is byte[] bytes ? Convert.ToHexString(bytes) : value is double f ? f.ToString("R", inv) : Convert.ToString(value, inv);
         }
     }
 
