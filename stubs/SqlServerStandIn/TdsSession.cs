@@ -389,7 +389,7 @@ sealed class TdsReader
     public string Unicode(int chars) => Encoding.Unicode.GetString(Bytes(chars * 2));
 
     // Reads a parameter's TYPE_INFO and value and returns it as a value SQLite can bind: the kiosk sends
-    // integers (INTN), datetimes (DATETIMN), strings (NVARCHAR, PLP past 4000 chars) and images.
+    // integers (INTN), datetimes (DATETIMN), strings (NVARCHAR, PLP past 4000 chars) and images (IMAGE, VARBINARY).
     public object TypedValue()
     {
         var type = Byte();
@@ -398,11 +398,14 @@ sealed class TdsReader
             case 0x26: case 0x6F:
                 Byte();
                 return FixedValue(type, Byte());
-            case 0xE7:
+            case 0xA5: case 0xE7:
                 var maxLength = UShort();
-                Bytes(5);
+                if (type == 0xE7)
+                {
+                    Bytes(5);
+                }
                 var raw = maxLength == 0xFFFF ? Plp() : ShortValue();
-                return raw == null ? null : Encoding.Unicode.GetString(raw);
+                return raw == null || type == 0xA5 ? raw : Encoding.Unicode.GetString(raw);
             case 0x22:
                 Int();
                 var size = Int();
