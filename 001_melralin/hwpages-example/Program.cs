@@ -28,6 +28,8 @@ public static class Program
     {
         var tab = new TabPage(title);
         page.Size = new Size(624, 420);
+        // Mono draws no caption on the pages' 20 px buttons at the default 8.25 pt; 8 pt fits.
+        page.Font = new Font(page.Font.FontFamily, 8f);
         tab.Controls.Add(page);
         tabs.TabPages.Add(tab);
     }
