@@ -14,16 +14,19 @@ Public Class SignatureTests
 
     Private Const TestFlow As Integer = 900
     Private ReadOnly _db As KioskFixture
-    Private ReadOnly _scans As String
+    Private ReadOnly _work As String
+    Private ReadOnly _cwd As String = Environment.CurrentDirectory
     Private ReadOnly _template As String
 
+    ' The shipped scan path, scans, is relative: it lies in the working folder, here a folder of the test's own.
     Public Sub New(ByVal db As KioskFixture)
         _db = db
-        _scans = Path.Combine(Path.GetTempPath(), "chirowrite-scans-" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(_scans)
-        _template = _scans & "\consent.pdf"
-        MakeTemplate(Path.Combine(_scans, "consent.pdf"))
-        _db.Execute("update system_settings set scan_path = '" & _scans & "'; delete from patient_images")
+        _work = Path.Combine(Path.GetTempPath(), "chirowrite-work-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(_work)
+        Environment.CurrentDirectory = _work
+        _template = _work & "\consent.pdf"
+        MakeTemplate(Path.Combine(_work, "consent.pdf"))
+        _db.Execute("delete from patient_images")
         ' The pad screens read the pad's bitmaps beside the exe, here the test host's.
         For Each bmp In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.bmp")
             Dim target As String = Path.Combine(Application.StartupPath, Path.GetFileName(bmp))
@@ -32,9 +35,10 @@ Public Class SignatureTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        _db.Execute("update system_settings set scan_path = 'scans'; delete from wf_items where wf_id = " & TestFlow)
+        _db.Execute("delete from wf_items where wf_id = " & TestFlow)
         KioskMain.LoadPracticeSettings()
-        Directory.Delete(_scans, True)
+        Environment.CurrentDirectory = _cwd
+        Directory.Delete(_work, True)
     End Sub
 
     ' A flow of the given steps (screen, parameter), then an IntroduceSection step; runs it for patient 1.
@@ -131,11 +135,11 @@ Public Class SignatureTests
         Return f
     End Function
 
-    ' The filled, signed and flattened form stands under scan_path\<patient id>\ with a patient_images row,
-    ' and the temp copy the viewer showed is gone.
+    ' The filled, signed and flattened form stands under the scan path in the patient's folder (scans/1/) with a
+    ' patient_images row, and the temp copy the viewer showed is gone.
     Private Sub AssertSignedForm(ByVal filledAt As Date)
         Dim f As SignedForm = ReadSignedForm()
-        Assert.StartsWith(_scans & "\1\consent_" & filledAt.ToString("yyyy_MM_dd"), f.Path)
+        Assert.StartsWith(Path.Combine("scans", "1", "consent_" & filledAt.ToString("yyyy_MM_dd")), f.Path)
         Assert.Equal("Consent", f.Description)
         Assert.Equal("Y", f.OnSummary)
         Assert.Equal(2, f.Pages)
@@ -149,7 +153,7 @@ Public Class SignatureTests
         Dim filled As String = "(" & Today.ToShortDateString & " " & filledAt.ToShortTimeString & ")"
         Dim aMinuteLater As String = "(" & Today.ToShortDateString & " " & filledAt.AddMinutes(1).ToShortTimeString & ")"
         Assert.True(text.Contains(filled) OrElse text.Contains(aMinuteLater), text)
-        Assert.Equal({IO.Path.GetFileName(f.Path.Replace("\", "/"))}, Directory.GetFiles(IO.Path.Combine(_scans, "1")).Select(AddressOf IO.Path.GetFileName))
+        Assert.Equal({IO.Path.GetFileName(f.Path)}, Directory.GetFiles(IO.Path.Combine("scans", "1")).Select(AddressOf IO.Path.GetFileName))
     End Sub
 
     <Fact>

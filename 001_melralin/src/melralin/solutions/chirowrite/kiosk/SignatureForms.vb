@@ -459,11 +459,11 @@ Public Class SignatureForms
     End Sub
 
     ''' <summary>
-    ''' Returns the path with a trailing backslash so a file name can be appended directly. An
+    ''' Returns the path with a trailing separator so a file name can be appended directly. An
     ''' existing directory is left as it is.
     ''' </summary>
     Private Function CreateDirectory(ByVal Path As String, ByVal DirectoryToCreate As String) As String
-        Dim filePath As String = Path & "\" & DirectoryToCreate & "\"
+        Dim filePath As String = IO.Path.Combine(Path, DirectoryToCreate) & IO.Path.DirectorySeparatorChar
         Directory.CreateDirectory(filePath)
         Return filePath
     End Function

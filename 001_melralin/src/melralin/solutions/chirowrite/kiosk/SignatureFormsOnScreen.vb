@@ -409,13 +409,13 @@ Public Class SignatureFormsOnScreen
         viewer.Load(tempFileName, Nothing)
     End Sub
     ''' <summary>
-    ''' Returns Path\DirectoryToCreate\ with a trailing backslash so callers can append a file name.
+    ''' Returns Path and DirectoryToCreate combined, with a trailing separator so callers can append a file name.
     ''' Creating a folder that already exists is not an error.
     ''' </summary>
     Private Function CreateDirectory(ByVal Path As String, ByVal DirectoryToCreate As String) As String
 
         Dim sPath As String
-        sPath = Path & "\" & DirectoryToCreate & "\"
+        sPath = IO.Path.Combine(Path, DirectoryToCreate) & IO.Path.DirectorySeparatorChar
 
         Directory.CreateDirectory(sPath)
 
