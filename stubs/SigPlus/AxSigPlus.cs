@@ -1,7 +1,8 @@
 // Stand-in for the Topaz SigPlus signature pad ActiveX control (AxSIGPLUSLib.AxSigPlus), a device that
 // cannot be had here. A plain WinForms control with only the members the kiosk calls: the mouse on it
 // is the pen of a 240x64 LCD pad, the client area mapping onto the LCD's pixels. The pen is read only
-// while the tablet is open (TabletState 1). PenDown and PenUp are raised as the event mask allows.
+// while the tablet is open (TabletState 1); as a real pad's pen does not go through the form, opening
+// brings the control to the front of its parent's controls. PenDown and PenUp are raised as the event mask allows.
 // Hotspot and signature-window calls work on the points drawn; LCD drawing calls are accepted and
 // draw nothing. SigString and the bitmap buffer give what was drawn inside the signature window.
 using System;
@@ -25,6 +26,7 @@ public class AxSigPlus : Control, ISupportInitialize
     private List<Point> _stroke;
     private int _eventMask;
     private byte[] _bitmapBuffer;
+    private int _tabletState;
 
     public event EventHandler PenDown;
     public event EventHandler PenUp;
@@ -36,7 +38,18 @@ public class AxSigPlus : Control, ISupportInitialize
     public int TabletYStop { get; set; }
     public int TabletLogicalXSize { get; set; }
     public int TabletLogicalYSize { get; set; }
-    public int TabletState { get; set; }
+    public int TabletState
+    {
+        get => _tabletState;
+        set
+        {
+            _tabletState = value;
+            if (value == 1)
+            {
+                BringToFront();
+            }
+        }
+    }
     public int LCDCaptureMode { get; set; }
     public int SigCompressionMode { get; set; }
     public int EncryptionMode { get; set; }

@@ -70,17 +70,28 @@ Public Class SignatureTests
         End Using
     End Sub
 
-    Private Shared Sub Mouse(ByVal c As Control, ByVal action As String, ByVal x As Integer, ByVal y As Integer)
-        GetType(Control).GetMethod("OnMouse" & action, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    ' The mouse at a place of the shown screen, as the window system routes it: the window on top there, found from
+    ' the flow's form down, gets the message (WM_MOUSEMOVE, WM_LBUTTONDOWN or WM_LBUTTONUP).
+    Private Shared Sub Mouse(ByVal form As Control, ByVal msg As Integer, ByVal place As Point)
+        Dim target As Control = Nothing, child As Control = form
+        While child IsNot Nothing
+            target = child
+            child = target.GetChildAtPoint(target.PointToClient(place), GetChildAtPointSkip.Invisible)
+        End While
+        Dim at As Point = target.PointToClient(place)
+        Dim m As Message = Message.Create(target.Handle, msg, New IntPtr(If(msg = &H202, 0, 1)), New IntPtr(at.Y << 16 Or at.X And &HFFFF))
+        GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {m})
     End Sub
 
-    ' A stroke through the points (x, y pairs).
+    ' A stroke through the points (x, y pairs) of the control c, at their places on the shown screen.
     Private Shared Sub Stroke(ByVal c As Control, ByVal ParamArray xy As Integer())
-        Mouse(c, "Down", xy(0), xy(1))
-        For i As Integer = 2 To xy.Length - 1 Step 2
-            Mouse(c, "Move", xy(i), xy(i + 1))
+        Dim form As Control = c.TopLevelControl
+        Dim places As Point() = Enumerable.Range(0, xy.Length \ 2).Select(Function(i) c.PointToScreen(New Point(xy(2 * i), xy(2 * i + 1)))).ToArray()
+        Mouse(form, &H201, places(0))
+        For Each place As Point In places.Skip(1)
+            Mouse(form, &H200, place)
         Next
-        Mouse(c, "Up", xy(xy.Length - 2), xy(xy.Length - 1))
+        Mouse(form, &H202, places.Last)
     End Sub
 
     ' The pen on the 240x64 pad at LCD pixel (x, y).
