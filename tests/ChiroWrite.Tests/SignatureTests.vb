@@ -14,16 +14,19 @@ Public Class SignatureTests
 
     Private Const TestFlow As Integer = 900
     Private ReadOnly _db As KioskFixture
-    Private ReadOnly _scans As String
+    Private ReadOnly _work As String
+    Private ReadOnly _cwd As String = Environment.CurrentDirectory
     Private ReadOnly _template As String
 
+    ' The shipped scan path, scans, is relative: it lies in the working folder, here a folder of the test's own.
     Public Sub New(ByVal db As KioskFixture)
         _db = db
-        _scans = Path.Combine(Path.GetTempPath(), "chirowrite-scans-" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(_scans)
-        _template = _scans & "\consent.pdf"
-        MakeTemplate(Path.Combine(_scans, "consent.pdf"))
-        _db.Execute("update system_settings set scan_path = '" & _scans & "'; delete from patient_images")
+        _work = Path.Combine(Path.GetTempPath(), "chirowrite-work-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(_work)
+        Environment.CurrentDirectory = _work
+        _template = _work & "\consent.pdf"
+        MakeTemplate(Path.Combine(_work, "consent.pdf"))
+        _db.Execute("delete from patient_images")
         ' The pad screens read the pad's bitmaps beside the exe, here the test host's.
         For Each bmp In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "*.bmp")
             Dim target As String = Path.Combine(Application.StartupPath, Path.GetFileName(bmp))
@@ -32,9 +35,10 @@ Public Class SignatureTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        _db.Execute("update system_settings set scan_path = 'scans'; delete from wf_items where wf_id = " & TestFlow)
+        _db.Execute("delete from wf_items where wf_id = " & TestFlow)
         KioskMain.LoadPracticeSettings()
-        Directory.Delete(_scans, True)
+        Environment.CurrentDirectory = _cwd
+        Directory.Delete(_work, True)
     End Sub
 
     ' A flow of the given steps (screen, parameter), then an IntroduceSection step; runs it for patient 1.
@@ -66,17 +70,28 @@ Public Class SignatureTests
         End Using
     End Sub
 
-    Private Shared Sub Mouse(ByVal c As Control, ByVal action As String, ByVal x As Integer, ByVal y As Integer)
-        GetType(Control).GetMethod("OnMouse" & action, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+    ' The mouse at a place of the shown screen, as the window system routes it: the window on top there, found from
+    ' the flow's form down, gets the message (WM_MOUSEMOVE, WM_LBUTTONDOWN or WM_LBUTTONUP).
+    Private Shared Sub Mouse(ByVal form As Control, ByVal msg As Integer, ByVal place As Point)
+        Dim target As Control = Nothing, child As Control = form
+        While child IsNot Nothing
+            target = child
+            child = target.GetChildAtPoint(target.PointToClient(place), GetChildAtPointSkip.Invisible)
+        End While
+        Dim at As Point = target.PointToClient(place)
+        Dim m As Message = Message.Create(target.Handle, msg, New IntPtr(If(msg = &H202, 0, 1)), New IntPtr(at.Y << 16 Or at.X And &HFFFF))
+        GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {m})
     End Sub
 
-    ' A stroke through the points (x, y pairs).
+    ' A stroke through the points (x, y pairs) of the control c, at their places on the shown screen.
     Private Shared Sub Stroke(ByVal c As Control, ByVal ParamArray xy As Integer())
-        Mouse(c, "Down", xy(0), xy(1))
-        For i As Integer = 2 To xy.Length - 1 Step 2
-            Mouse(c, "Move", xy(i), xy(i + 1))
+        Dim form As Control = c.TopLevelControl
+        Dim places As Point() = Enumerable.Range(0, xy.Length \ 2).Select(Function(i) c.PointToScreen(New Point(xy(2 * i), xy(2 * i + 1)))).ToArray()
+        Mouse(form, &H201, places(0))
+        For Each place As Point In places.Skip(1)
+            Mouse(form, &H200, place)
         Next
-        Mouse(c, "Up", xy(xy.Length - 2), xy(xy.Length - 1))
+        Mouse(form, &H202, places.Last)
     End Sub
 
     ' The pen on the 240x64 pad at LCD pixel (x, y).
@@ -131,11 +146,11 @@ Public Class SignatureTests
         Return f
     End Function
 
-    ' The filled, signed and flattened form stands under scan_path\<patient id>\ with a patient_images row,
-    ' and the temp copy the viewer showed is gone.
+    ' The filled, signed and flattened form stands under the scan path in the patient's folder (scans/1/) with a
+    ' patient_images row, and the temp copy the viewer showed is gone.
     Private Sub AssertSignedForm(ByVal filledAt As Date)
         Dim f As SignedForm = ReadSignedForm()
-        Assert.StartsWith(_scans & "\1\consent_" & filledAt.ToString("yyyy_MM_dd"), f.Path)
+        Assert.StartsWith(Path.Combine("scans", "1", "consent_" & filledAt.ToString("yyyy_MM_dd")), f.Path)
         Assert.Equal("Consent", f.Description)
         Assert.Equal("Y", f.OnSummary)
         Assert.Equal(2, f.Pages)
@@ -149,7 +164,7 @@ Public Class SignatureTests
         Dim filled As String = "(" & Today.ToShortDateString & " " & filledAt.ToShortTimeString & ")"
         Dim aMinuteLater As String = "(" & Today.ToShortDateString & " " & filledAt.AddMinutes(1).ToShortTimeString & ")"
         Assert.True(text.Contains(filled) OrElse text.Contains(aMinuteLater), text)
-        Assert.Equal({IO.Path.GetFileName(f.Path.Replace("\", "/"))}, Directory.GetFiles(IO.Path.Combine(_scans, "1")).Select(AddressOf IO.Path.GetFileName))
+        Assert.Equal({IO.Path.GetFileName(f.Path)}, Directory.GetFiles(IO.Path.Combine("scans", "1")).Select(AddressOf IO.Path.GetFileName))
     End Sub
 
     <Fact>
