@@ -214,7 +214,7 @@ Public Class ComplaintScreensTests
     End Sub
 
     <Fact>
-    Public Sub ExistingComplaintReviewLoadsTheLastVisitsComplaintSavesHowItIsDoingAndPaintsItsArea()
+    Public Sub ExistingComplaintReviewLoadsTheLastVisitsComplaintSavesHowItIsDoingKeepsNoOnsetAndPaintsItsArea()
         LastVisitComplaint(5, "Severe", "8", "Constant")
         Using run As New FlowRunner(1)
             Dim screen As ExistingComplaint = run.NextUntil(Of ExistingComplaint)()
@@ -235,7 +235,7 @@ Public Class ComplaintScreensTests
             Find(Of swRadioButton)(screen, "rbSevModerate").Checked = True
             run.NextStep()
 
-            Assert.Equal("Worse|Moderate|8|Constant", Complaint("feeling_today", cid) & "|" & Complaint("severity", cid) & "|" & Complaint("pain_level", cid) & "|" & Complaint("frequency", cid))
+            Assert.Equal("Worse|Moderate|8|Constant|", Complaint("feeling_today", cid) & "|" & Complaint("severity", cid) & "|" & Complaint("pain_level", cid) & "|" & Complaint("frequency", cid) & "|" & Complaint("onset", cid))
         End Using
     End Sub
 

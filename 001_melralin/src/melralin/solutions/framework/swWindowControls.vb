@@ -228,6 +228,11 @@ Namespace melralin.solutions.swWindowControls
     Public Class swDateTimePicker
         Inherits DateTimePicker
 
+        ' The box starts unticked; a screen ticks it for a known date.
+        Public Sub New()
+            Checked = False
+        End Sub
+
         Public Property ZColumnName As String
         Public Property ZTableName As String
         Public Property ZControlId As Long
