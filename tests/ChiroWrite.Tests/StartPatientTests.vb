@@ -42,11 +42,16 @@ Public Class StartPatientTests
     End Sub
 
     <Fact>
-    Public Sub WorkRelatedQueuesTheWorkOutcomeAndWithoutCaptureOrConfiguredOutcomeNothingIsQueued()
+    Public Sub WorkRelatedQueuesTheWorkOutcomeBackAndNotAccidentDropsItAndWithoutCaptureOrConfiguredOutcomeNothingIsQueued()
         Using run As New FlowRunner(1)
             run.Control(Of swRadioButton)("rbWorkComp").Checked = True
             run.NextStep()
             Assert.Equal("503", QueuedFlows())
+            run.Back()
+            run.Control(Of swRadioButton)("rbNotAccident").Checked = True
+            run.NextStep()
+            Assert.Equal("", QueuedFlows())
+            run.ScreenAs(Of KioskAlert)()
         End Using
         _db.Execute("update wf_items set parameter = replace(parameter, ';True;', ';False;') where wf_item_id = 1")
         gKioskMVAOutcome = 0

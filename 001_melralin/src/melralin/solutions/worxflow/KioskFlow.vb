@@ -120,6 +120,10 @@ Namespace melralin.solutions.worxflow
         ' Runs the flows of the queued outcomes next, in the order they were queued.
         Private Sub QueueOutcomes()
             Dim position As Integer = StepIndex(_current) + 1
+            ' The pages this step queued before Back are deleted first, as NewComplaints deletes its own.
+            While _current("wf_category_id") <> OutcomeCategory AndAlso position < _items.Rows.Count AndAlso _items.Rows(position)("wf_category_id") = OutcomeCategory
+                _items.Rows.RemoveAt(position)
+            End While
             For Each queued As Object In gKioskOutcomeToRun
                 For Each outcomeStep As DataRow In FlowSteps(-CInt(queued)).Rows
                     Dim row As DataRow = _items.NewRow()
