@@ -29,7 +29,8 @@ Public Class ImageMap
             Return _Image
         End Get
         Set(ByVal Value As System.Drawing.Image)
-            _Image = Value
+            ' A 32-bit copy: under Mono a double-buffered paint that draws a 24-bit image reaches the screen empty.
+            _Image = If(Value Is Nothing, Nothing, New Bitmap(Value))
             Me.Invalidate()
         End Set
     End Property
