@@ -154,12 +154,17 @@ public sealed class DeviceAgentTests : IAsyncLifetime
             CameraIndex = 1,
             AudioOutputOptions = new List<KioskDeviceOption> { new() { Index = -1, Name = "기본 출력 장치" } }
         };
-        _agent.SettingsApplyHandler = settings =>
+        // As the window's handler: it applies on its own thread and, for a new audio device, restarts the agent in
+        // the background (RestartDeviceAgent) before it finishes saving and returns.
+        _agent.SettingsApplyHandler = settings => Task.Run(async () =>
         {
             applied = settings;
-            return Task.FromResult((true, "원격 설정이 저장되었습니다."));
-        };
+            _ = Task.Run(() => _agent.RestartAsync(Settings()));
+            await Task.Delay(10);
+            return (true, "원격 설정이 저장되었습니다.");
+        });
         await StartRegisteredAsync();
+        var connection = Assert.Single(_server.Log.Connections).Key;
 
         await _server.Clients.All.SendAsync("RequestDeviceSettings", "viewer-1", "req-1");
         var sent = await _server.Log.WaitAsync("SendDeviceSettings");
@@ -171,11 +176,13 @@ public sealed class DeviceAgentTests : IAsyncLifetime
 
         await _server.Clients.All.SendAsync("ApplyDeviceSettings", "viewer-1", " req-2 ", new { sipServer = "sip.remote", cameraRotation = 2 });
         var status = await _server.Log.WaitAsync("SendDeviceSettingsStatus");
-        Assert.Equal(new object?[] { "viewer-1", "req-2", true, "원격 설정이 저장되었습니다." }, status.Args);
+        Assert.Equal(new object?[] { "viewer-1", "req-2", true, "원격 설정이 저장되었습니다.", connection }, status.Args);
         Assert.Equal("sip.remote", applied!.SipServer);
         Assert.Equal(2, applied.CameraRotation);
         Assert.Null(applied.SipUsername);
         Assert.Null(applied.CameraIndex);
+        await _server.Log.WaitAsync("RegisterDevice", c => _server.Log.All("RegisterDevice").Count == 2);
+        await WaitStatusAsync(s => s.State == State.Registered && _statuses.Count(x => x.State == State.Registered) == 2, 5);
     }
 
     [Fact]

@@ -144,5 +144,5 @@ internal sealed class IotHub(HubLog log) : Hub
         log.Add(nameof(SendDeviceSettings), viewerId, requestId, settings);
 
     public void SendDeviceSettingsStatus(string viewerId, string requestId, bool ok, string message) =>
-        log.Add(nameof(SendDeviceSettingsStatus), viewerId, requestId, ok, message);
+        log.Add(nameof(SendDeviceSettingsStatus), viewerId, requestId, ok, message, Context.ConnectionId);
 }

@@ -32,6 +32,8 @@ public sealed class SignalRClient : IAsyncDisposable
     }
 
     private readonly HubConnection _connection;
+    // The status reply to the last settings apply: a restart the apply asks for stops the connection after it.
+    private TaskCompletionSource? _applyReplySent;
 
     public event Action<string>? StartWebRtcReceived;
     public event Action<string, string, string>? ReceiveSdp;
@@ -69,7 +71,10 @@ public sealed class SignalRClient : IAsyncDisposable
         _connection.On<string, string>("RequestDeviceSettings", (viewerId, requestId) =>
             DeviceSettingsRequested?.Invoke(viewerId, requestId));
         _connection.On<string, string, KioskDeviceSettings>("ApplyDeviceSettings", (viewerId, requestId, settings) =>
-            ApplyDeviceSettingsReceived?.Invoke(viewerId, requestId, settings));
+        {
+            _applyReplySent = new TaskCompletionSource(TaskCreationOptions.RunContinuationsAsynchronously);
+            ApplyDeviceSettingsReceived?.Invoke(viewerId, requestId, settings);
+        });
         _connection.On("MuinScheduleRefresh", () => MuinScheduleRefreshReceived?.Invoke());
         _connection.On("RequestDoorOpenAudio", () => DoorOpenAudioRequested?.Invoke());
         _connection.On<string>("RequestCallAction", action => CallActionRequested?.Invoke(action));
@@ -98,7 +103,11 @@ public sealed class SignalRClient : IAsyncDisposable
 
     public Task StartAsync(CancellationToken cancellationToken = default) => _connection.StartAsync(cancellationToken);
 
-    public Task StopAsync() => _connection.StopAsync();
+    public async Task StopAsync()
+    {
+        await Task.WhenAny(_applyReplySent?.Task ?? Task.CompletedTask, Task.Delay(TimeSpan.FromSeconds(10))).ConfigureAwait(false);
+        await _connection.StopAsync().ConfigureAwait(false);
+    }
 
     public Task RegisterDeviceAsync(string deviceId, CancellationToken cancellationToken = default)
         => _connection.InvokeAsync("RegisterDevice", deviceId, cancellationToken);
@@ -115,8 +124,17 @@ public sealed class SignalRClient : IAsyncDisposable
     public Task SendDeviceSettingsAsync(string viewerId, string requestId, KioskDeviceSettings settings)
         => _connection.InvokeAsync("SendDeviceSettings", viewerId, requestId, settings);
 
-    public Task SendDeviceSettingsStatusAsync(string viewerId, string requestId, bool ok, string message)
-        => _connection.InvokeAsync("SendDeviceSettingsStatus", viewerId, requestId, ok, message);
+    public async Task SendDeviceSettingsStatusAsync(string viewerId, string requestId, bool ok, string message)
+    {
+        try
+        {
+            await _connection.InvokeAsync("SendDeviceSettingsStatus", viewerId, requestId, ok, message).ConfigureAwait(false);
+        }
+        finally
+        {
+            _applyReplySent?.TrySetResult();
+        }
+    }
 
     public ValueTask DisposeAsync() => _connection.DisposeAsync();
 }
