@@ -207,6 +207,20 @@ public sealed class DeviceAgentTests : IAsyncLifetime
         var generated = Assert.Single(statuses.Keys, k => k.Length == 32);
         Assert.Equal((false, "설정 적용 중 오류가 발생했습니다."), statuses[generated]);
         Assert.Empty(_server.Log.All("SendDeviceSettings"));
+
+        // A handler that fails after the connection is lost: its status cannot go out, and the kiosk carries on.
+        _agent.SettingsApplyHandler = async _ =>
+        {
+            _server.Refuse = true;
+            Assert.Single(_server.Log.Connections).Value.Abort();
+            await WaitStatusAsync(s => s.State == State.Disconnected, 5);
+            throw new InvalidOperationException("dispatcher");
+        };
+        await _server.Clients.All.SendAsync("ApplyDeviceSettings", "viewer-1", "req-4", new { sipServer = "x" });
+        await WaitStatusAsync(s => s.State == State.Error, 10);
+        _server.Refuse = false;
+        await _server.Log.WaitAsync("RegisterDevice", c => _server.Log.All("RegisterDevice").Count == 2);
+        Assert.Equal(4, _server.Log.All("SendDeviceSettingsStatus").Count);
     }
 
     [Fact]

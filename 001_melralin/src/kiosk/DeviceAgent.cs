@@ -489,11 +489,18 @@ namespace kiosk
             }
             catch (Exception)
             {
-                await _signalR.SendDeviceSettingsStatusAsync(
-                    viewerConnectionId,
-                    normalizedRequestId,
-                    ok: false,
-                    "설정 불러오기 중 오류가 발생했습니다.").ConfigureAwait(false);
+                try
+                {
+                    await _signalR.SendDeviceSettingsStatusAsync(
+                        viewerConnectionId,
+                        normalizedRequestId,
+                        ok: false,
+                        "설정 불러오기 중 오류가 발생했습니다.").ConfigureAwait(false);
+                }
+                catch (Exception ex)
+                {
+                    DeviceLogger.Error("SendDeviceSettingsStatus failed", ex);
+                }
             }
         }
 
@@ -537,11 +544,18 @@ namespace kiosk
             }
             catch (Exception)
             {
-                await _signalR.SendDeviceSettingsStatusAsync(
-                    viewerConnectionId,
-                    normalizedRequestId,
-                    ok: false,
-                    "설정 적용 중 오류가 발생했습니다.").ConfigureAwait(false);
+                try
+                {
+                    await _signalR.SendDeviceSettingsStatusAsync(
+                        viewerConnectionId,
+                        normalizedRequestId,
+                        ok: false,
+                        "설정 적용 중 오류가 발생했습니다.").ConfigureAwait(false);
+                }
+                catch (Exception ex)
+                {
+                    DeviceLogger.Error("SendDeviceSettingsStatus failed", ex);
+                }
             }
         }
 
