@@ -394,7 +394,7 @@ internal sealed class DirectShowCameraCapture : ISampleGrabberCB, IDisposable
                 return false;
             }
 
-            buffer = _buffer;
+            buffer = (byte[])_buffer.Clone();
             width = Width;
             height = Height;
             stride = Stride;
