@@ -476,7 +476,12 @@ public partial class MainWindow
             var localUpdatedAt = _settings.SettingsUpdatedAtUtc;
             var remoteUpdatedAt = result?.UpdatedAt ?? DateTimeOffset.MinValue;
 
-            if (result?.Settings == null)
+            if (result == null)
+            {
+                return;
+            }
+
+            if (result.Settings == null)
             {
                 // No stored settings on the server: upload the current local ones.
                 await PushStoredKioskSettingsAsync(baseUri, token).ConfigureAwait(false);
