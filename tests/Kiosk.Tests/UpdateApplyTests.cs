@@ -62,6 +62,22 @@ public class UpdateApplyTests : IDisposable
     }
 
     [Fact]
+    public void Apply_ThatFailsToCopyAFile_StartsTheKioskAgain()
+    {
+        // The installed kiosk notes where it was started, too; a folder where the update brings a file stops the copy.
+        File.Copy(Path.Combine(_staging, "kiosk"), Path.Combine(_app, "kiosk"), true);
+        File.SetUnixFileMode(Path.Combine(_app, "kiosk"), (UnixFileMode)0b111_101_101);
+        Directory.CreateDirectory(Path.Combine(_app, "kiosk.dll"));
+
+        Assert.True(Apply(Path.Combine(_app, "kiosk")));
+
+        Profile.WaitFor(() => File.Exists(Path.Combine(_app, "started.txt")), 5, "the kiosk");
+        Assert.False(UpdateState.IsUpdateInProgress());
+        Assert.Equal("2.0", UpdateState.Load(_state).PendingVersion);
+        Assert.Equal("user", SettingsStore.Load().SipServer);
+    }
+
+    [Fact]
     public void Apply_WithTheAgentFlag_AlsoCopiesTheAgentFiles()
     {
         Assert.True(Apply(Path.Combine(_app, "kiosk"), "include-agent"));

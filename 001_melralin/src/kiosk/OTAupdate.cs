@@ -266,6 +266,9 @@ internal static class UpdateApplier
         catch (Exception ex)
         {
             DeviceLogger.Error("Update apply failed: " + ex.Message);
+            RestoreSettingsFile(configBackup);
+            UpdateState.ClearUpdateMarker();
+            StartNewProcess(targetExe, targetDir);
         }
         finally
         {
