@@ -63,7 +63,7 @@ public class WatchdogTests : PageTest
     }
 
     [Fact]
-    public void WdtOut1IsWatchdogOne()
+    public void WdtOut1IsWatchdogOne_AndStaysTheOneRefreshedAndStopped()
     {
         using var page = Ui.Open<PageWDT>();
         page.Check("radioButtonWDTOUT1");
@@ -72,6 +72,11 @@ public class WatchdogTests : PageTest
         Assert.Equal("", page.Run("buttonWDTStart_Click"));
 
         Assert.Equal((false, true), (Board.Watchdogs[0].Running, Board.Watchdogs[1].Running));
+
+        page.Check("radioButtonWDTOUT2");
+        Assert.Equal("", page.Run("buttonWDTRefresh_Click"));
+        Assert.Equal("", page.Run("buttonWDTStop_Click"));
+        Assert.Equal((1, false), (Board.Watchdogs[1].Triggers, Board.Watchdogs[1].Running));
     }
 
     [Fact]

@@ -11,6 +11,7 @@ namespace Kiosk
 
         int iTimeOutWDT;
         DateTime WDTTimeStamp;
+        bool bWDTOUT2Started;
 
         public PageWDT()
         {
@@ -107,8 +108,9 @@ namespace Kiosk
 
                 iTimerCountDownWDT = iTimeOutWDT + iDelay;
                 WDTTimeStamp = DateTime.Now.AddMilliseconds(iTimerCountDownWDT);
+                bWDTOUT2Started = radioButtonWDTOUT2.Checked;
 
-                if (radioButtonWDTOUT2.Checked) // Use WDTOUT2
+                if (bWDTOUT2Started) // Use WDTOUT2
                 {
                     if (SUSI_WDT.SusiWDSetConfigEx(0, (uint)iDelay, (uint)iTimeOutWDT) == false)
                     {
@@ -141,7 +143,7 @@ namespace Kiosk
                 iTimerCountDownWDT = Convert.ToInt32(textBoxWDTTimeOut.Text);
                 WDTTimeStamp = DateTime.Now.AddMilliseconds(iTimerCountDownWDT);
 
-                if (radioButtonWDTOUT2.Checked) // Use WDTOUT2
+                if (bWDTOUT2Started) // Use WDTOUT2
                 {
                     if (SUSI_WDT.SusiWDTriggerEx(0) == false)
                     {
@@ -170,7 +172,7 @@ namespace Kiosk
         {
             try
             {
-                if (radioButtonWDTOUT2.Checked) // Use WDTOUT2
+                if (bWDTOUT2Started) // Use WDTOUT2
                 {
                     if (SUSI_WDT.SusiWDDisableEx(0) == false)
                     {
