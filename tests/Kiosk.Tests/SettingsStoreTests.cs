@@ -58,7 +58,7 @@ public class SettingsStoreTests : IDisposable
     }
 
     [Fact]
-    public void Load_WhenTheConfigIsGone_RestoresTheBackup()
+    public void Load_WhenTheConfigIsGoneOrMalformed_RestoresTheBackup()
     {
         SettingsStore.Save(new AppSettings { RecipientNumber = "1001" });
         File.Delete(ConfigPath);
@@ -66,6 +66,10 @@ public class SettingsStoreTests : IDisposable
         var loaded = SettingsStore.Load();
 
         Assert.Equal("1001", loaded.RecipientNumber);
+        Assert.Equal("1001", JsonSerializer.Deserialize<AppSettings>(File.ReadAllText(ConfigPath))!.RecipientNumber);
+
+        File.WriteAllText(ConfigPath, "{\"RecipientNumber\":");
+        Assert.Equal("1001", SettingsStore.Load().RecipientNumber);
         Assert.Equal("1001", JsonSerializer.Deserialize<AppSettings>(File.ReadAllText(ConfigPath))!.RecipientNumber);
     }
 

@@ -42,7 +42,14 @@ public static class SettingsStore
             if (File.Exists(readPath))
             {
                 var json = File.ReadAllText(readPath);
-                var settings = JsonSerializer.Deserialize<AppSettings>(json);
+                AppSettings? settings = null;
+                try
+                {
+                    settings = JsonSerializer.Deserialize<AppSettings>(json);
+                }
+                catch (JsonException)
+                {
+                }
                 if (settings != null)
                 {
                     _lastLoadSucceeded = true;
