@@ -713,7 +713,7 @@ internal static class Program
             var stale = new List<Process>();
             foreach (var proc in processes)
             {
-                if (IsSameProcess(proc, targetExe))
+                if (IsSameProcess(proc, targetExe) || !CanReadMainModulePath(proc))
                 {
                     keep.Add(proc);
                 }
@@ -779,6 +779,18 @@ internal static class Program
                 return false;
             }
             return string.Equals(Path.GetFullPath(path), Path.GetFullPath(targetExe), StringComparison.OrdinalIgnoreCase);
+        }
+        catch
+        {
+            return false;
+        }
+    }
+
+    private static bool CanReadMainModulePath(Process proc)
+    {
+        try
+        {
+            return !string.IsNullOrWhiteSpace(proc.MainModule?.FileName);
         }
         catch
         {
