@@ -176,6 +176,9 @@ internal static class Program
         catch (Exception ex)
         {
             logger.Write("Update apply failed: " + ex.Message);
+            RestoreSettingsFile(backupPath, logger);
+            ClearUpdateMarker();
+            StartNewProcess(targetExe, baseDir, logger);
         }
         finally
         {

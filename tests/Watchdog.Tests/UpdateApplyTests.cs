@@ -89,6 +89,25 @@ public class UpdateApplyTests
     }
 
     [Fact]
+    public void UpdateApply_ThatFailsToCopyAFile_StartsTheTargetAgain()
+    {
+        using var sb = new Sandbox();
+        var staging = sb.Make("staging");
+        File.WriteAllText(Path.Combine(staging, "ko.txt"), "2.0");
+        // A folder where the update brings a file stops the copy.
+        sb.Make("app", "ko.txt");
+        File.WriteAllText(sb.MarkerPath, "");
+        var old = sb.Start(sb.TargetPath);
+
+        sb.ApplyUpdate(staging, sb.TargetPath, "0", "2.0", sb.StatePath);
+
+        Assert.True(old.HasExited);
+        Assert.Contains("Update apply failed", sb.Log());
+        Assert.False(File.Exists(sb.MarkerPath));
+        Sandbox.WaitFor(() => sb.Targets().Length == 1, 5, "the target");
+    }
+
+    [Fact]
     public void UpdateApply_WithoutAStagingFolder_LeavesTargetAndStateAlone()
     {
         using var sb = new Sandbox();
