@@ -752,10 +752,10 @@ public partial class MainWindow
 
         if (TryGetRemoteUri(path, out var remoteUri))
         {
-            var cappedPath = BuildAudioCachePath(remoteUri, cacheTag);
-            if (await DownloadRemoteAssetAsync(remoteUri, cappedPath).ConfigureAwait(false) || File.Exists(cappedPath))
+            var cachedPath = BuildAudioCachePath(remoteUri, cacheTag);
+            if (await DownloadRemoteAssetAsync(remoteUri, cachedPath).ConfigureAwait(false) || File.Exists(cachedPath))
             {
-                return cappedPath;
+                return cachedPath;
             }
 
             return null;

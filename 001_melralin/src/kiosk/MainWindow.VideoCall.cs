@@ -127,14 +127,14 @@ public partial class MainWindow
                         var appliedFrame = frame;
                         if (rotation != 0)
                         {
-                            var flip = rotation switch
+                            var rotateFlag = rotation switch
                             {
                                 1 => RotateFlags.Rotate180,
                                 2 => RotateFlags.Rotate90Clockwise,
                                 3 => RotateFlags.Rotate90Counterclockwise,
                                 _ => RotateFlags.Rotate180
                             };
-                            Cv2.Rotate(frame, rotated, flip);
+                            Cv2.Rotate(frame, rotated, rotateFlag);
                             appliedFrame = rotated;
                         }
 

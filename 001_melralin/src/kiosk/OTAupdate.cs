@@ -483,17 +483,17 @@ internal static class UpdateApplier
         }
     }
 
-    private static void TryCleanup(string? stagingDir)
+    private static void TryCleanup(string? path)
     {
         try
         {
-            if (!string.IsNullOrWhiteSpace(stagingDir) && Directory.Exists(stagingDir))
+            if (!string.IsNullOrWhiteSpace(path) && Directory.Exists(path))
             {
-                Directory.Delete(stagingDir, true);
+                Directory.Delete(path, true);
             }
-            else if (!string.IsNullOrWhiteSpace(stagingDir) && File.Exists(stagingDir))
+            else if (!string.IsNullOrWhiteSpace(path) && File.Exists(path))
             {
-                File.Delete(stagingDir);
+                File.Delete(path);
             }
         }
         catch (Exception ex)
