@@ -386,8 +386,8 @@ internal static class Program
     {
         foreach (var dir in Directory.GetDirectories(sourceDir, "*", SearchOption.AllDirectories))
         {
-            var relative = dir.Replace(sourceDir, targetDir);
-            Directory.CreateDirectory(relative);
+            var targetSubDir = dir.Replace(sourceDir, targetDir);
+            Directory.CreateDirectory(targetSubDir);
         }
 
         foreach (var file in Directory.GetFiles(sourceDir, "*", SearchOption.AllDirectories))
@@ -401,13 +401,13 @@ internal static class Program
             {
                 continue;
             }
-            var relative = file.Replace(sourceDir, targetDir);
-            var destDir = Path.GetDirectoryName(relative);
+            var targetFile = file.Replace(sourceDir, targetDir);
+            var destDir = Path.GetDirectoryName(targetFile);
             if (!string.IsNullOrWhiteSpace(destDir))
             {
                 Directory.CreateDirectory(destDir);
             }
-            CopyWithRetry(file, relative);
+            CopyWithRetry(file, targetFile);
         }
 
         logger.Write("Update files copied.");
