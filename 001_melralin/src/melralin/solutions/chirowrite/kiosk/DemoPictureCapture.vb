@@ -104,11 +104,11 @@ Public Class DemoPictureCapture
             If gCameraZoom > 0 Then
                 ' With 800x600 and zoom 0.5 the rectangle is x 400, y 300, width 400, height 300.
                 ' Zoom must stay below 1 or the width and height reach zero.
-                iTop = Math.Round(Me.cameraControl.Resolution.Width * gCameraZoom, 0)
-                iLeft = Math.Round(Me.cameraControl.Resolution.Height * gCameraZoom, 0)
+                iLeft = Math.Round(Me.cameraControl.Resolution.Width * gCameraZoom, 0)
+                iTop = Math.Round(Me.cameraControl.Resolution.Height * gCameraZoom, 0)
                 iWidth = Me.cameraControl.Resolution.Width - Math.Round(Me.cameraControl.Resolution.Width * gCameraZoom, 0)
                 iHeight = Me.cameraControl.Resolution.Height - Math.Round(Me.cameraControl.Resolution.Height * gCameraZoom, 0)
-                Dim rect As New Rectangle(iTop, iLeft, iWidth, iHeight)
+                Dim rect As New Rectangle(iLeft, iTop, iWidth, iHeight)
                 Me.cameraControl.ZoomToRect(rect)
 
             End If

@@ -192,7 +192,7 @@ Public Class FinishPatient
         Dim dv As SqlDataReader
 
         Dim ImageAreasId As Integer
-        Dim Option_Type_Id As Integer
+        Dim KioskComplaintId As Integer
         Dim onset As Date
         Dim location, severity, pain_level, pain_type, frequency, body_side, pain_effect_on_activity, onset_at_accident, onset_after_accident, feeling_today As String
 
@@ -216,7 +216,7 @@ Public Class FinishPatient
             onset_at_accident = sNullToEmpty(dv(8))
             onset_after_accident = sNullToEmpty(dv(9))
             feeling_today = sNullToEmpty(dv(10))
-            Option_Type_Id = intNullToEmpty(dv(11))
+            KioskComplaintId = intNullToEmpty(dv(11))
 
             oldStmt = " declare @nComplaintId int, @nSequenceNo int "
             ' Complaints are matched by patient, case, new visit and image area. A second save for
@@ -244,7 +244,7 @@ Public Class FinishPatient
                 " and image_areas_id = " & ImageAreasId.ToString
             oldStmt = oldStmt & " insert into patient_complaints_detail (complaint_id, option_id, option_type_id, row_version, create_dt) "
             oldStmt = oldStmt & " select @nComplaintId, option_id, option_type_id, 1, getdate() "
-            oldStmt = oldStmt & " from k_patient_complaints_detail where complaint_id = " & Option_Type_Id.ToString
+            oldStmt = oldStmt & " from k_patient_complaints_detail where complaint_id = " & KioskComplaintId.ToString
             oldStmt = oldStmt & " end "
             oldStmt = oldStmt & " else "
             oldStmt = oldStmt & " begin "
@@ -253,7 +253,7 @@ Public Class FinishPatient
             oldStmt = oldStmt & " from patient_complaints, k_patient_complaints "
             oldStmt = oldStmt & " where k_patient_complaints.patient_id = " & gnCurrentPatientId.ToString & _
                 " and k_patient_complaints.case_id = " & gnCurrentCaseId.ToString & _
-                " and k_patient_complaints.complaint_id = " & Option_Type_Id.ToString
+                " and k_patient_complaints.complaint_id = " & KioskComplaintId.ToString
             oldStmt = oldStmt & " and patient_complaints.patient_id = k_patient_complaints.patient_id and patient_complaints.case_id = k_patient_complaints.case_id and patient_complaints.image_areas_id = k_patient_complaints.image_areas_id "
             oldStmt = oldStmt & " and patient_complaints.visit_id = " & NewVisitId.ToString & _
                 " and k_patient_complaints.visit_id = " & gnCurrentVisitId.ToString
