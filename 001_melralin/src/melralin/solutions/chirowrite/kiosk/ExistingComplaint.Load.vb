@@ -18,7 +18,7 @@ Partial Public Class ExistingComplaint
         If DisplayType = "1" Then
             Dim s As String = "select image_areas_id, onset, location,severity,pain_level, pain_type, frequency, body_side, onset_at_accident, onset_after_accident, feeling_today from k_patient_complaints "
             s = s & "where patient_id = " & gnCurrentPatientId.ToString & " and case_id = " & gnCurrentCaseId.ToString & " and visit_id = " & gnCurrentVisitId.ToString
-            s = s & " and complaint_id = " & ComplaintId.ToString
+            s = s & " and complaint_id = " & ComplaintId
 
             Dim Sev As String
             Dim Loc As String
@@ -77,7 +77,7 @@ Partial Public Class ExistingComplaint
 
         Dim sSql As String = "select c.description, d.option_type, d.description, b.sequence_no, a.option_type_id "
         sSql = sSql & " from k_patient_complaints_detail a, image_areas_options_types b, image_areas_options c, image_option_types d "
-        sSql = sSql & " where a.complaint_id = " & ComplaintId.ToString & _
+        sSql = sSql & " where a.complaint_id = " & ComplaintId & _
             " and a.option_id = b.option_id" & _
             " and a.option_type_id = b.option_type_id" & _
             " and b.option_id = c.option_id" & _

@@ -35,7 +35,7 @@ Partial Public Class ExistingComplaint
             SaveSQL = SaveSQL & ", feeling_today = " & GetFeelingToday()
             ' The update is limited to this complaint in the current patient, case and visit. If
             ' no row matches, nothing changes.
-            SaveSQL = SaveSQL & " where patient_id = " & gnCurrentPatientId.ToString() & " and case_id = " & gnCurrentCaseId.ToString() & " and visit_id = " & gnCurrentVisitId.ToString() & " and complaint_id = " & ComplaintId.ToString()
+            SaveSQL = SaveSQL & " where patient_id = " & gnCurrentPatientId.ToString() & " and case_id = " & gnCurrentCaseId.ToString() & " and visit_id = " & gnCurrentVisitId.ToString() & " and complaint_id = " & ComplaintId
             ExecuteNonQuery(gDBConnection2, CommandType.Text, SaveSQL)
         ElseIf _DisplayType = "2" Then
             SaveOptionTypes("Top", "Pallative", cbTop1, cbTop2, cbTop3, cbTop4, cbTop5, cbTop6, cbTop7, cbTop8, cbTop9, cbTop10, cbTop11, cbTop12, cbTop13, cbTop14, cbTop15, cbTop16, cbTop17, cbTop18, cbTop19, cbTop20)
@@ -67,7 +67,7 @@ Partial Public Class ExistingComplaint
 
         ' The delete runs before any insert so the saved set for this option always equals what is
         ' checked now. Unchecking every box leaves no detail rows for this complaint and option.
-        SaveSQL = "delete from k_patient_complaints_detail where complaint_id = " & ComplaintId.ToString() & " and option_id = " & iOptionId
+        SaveSQL = "delete from k_patient_complaints_detail where complaint_id = " & ComplaintId & " and option_id = " & iOptionId
         ExecuteNonQuery(gDBConnection2, CommandType.Text, SaveSQL)
 
 
@@ -161,7 +161,7 @@ Partial Public Class ExistingComplaint
                 ' The Tag text is placed into the SQL unquoted as option_type_id, so each Tag must
                 ' hold a value SQL can read as it stands.
                 SaveSQL = "insert into k_patient_complaints_detail (complaint_id,option_id, option_type_id, row_version, create_dt) values ("
-                SaveSQL = SaveSQL & ComplaintId.ToString() & ", " & iOptionId & ", " & iOptionType
+                SaveSQL = SaveSQL & ComplaintId & ", " & iOptionId & ", " & iOptionType
                 SaveSQL = SaveSQL & ", 1, getdate())"
                 ExecuteNonQuery(gDBConnection1, CommandType.Text, SaveSQL)
             End If

@@ -248,8 +248,7 @@ Namespace melralin.solutions.chirowrite.kiosk
             If Me.dtpOnset.Value = Nothing Or Me.dtpOnset.Checked = False Then
                 Return "null"
             Else
-                Dim strDate As String = Me.dtpOnset.Value.ToString("u")
-                Return "'" & strDate.Substring(0, 10) & "'"
+                Return "'" & Me.dtpOnset.Value.ToString("u").Substring(0, 10) & "'"
             End If
         End Function
 

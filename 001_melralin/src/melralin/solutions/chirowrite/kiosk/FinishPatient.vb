@@ -35,12 +35,11 @@ Public Class FinishPatient
     Private NewVisitId As Integer
 
     Public Overrides Function LoadComplete(ByVal bnew As Boolean) As Boolean
-        Dim a As Boolean
         ' The timer fires once, 4000 ms after the screen loads, on a thread-pool thread (period 0
         ' means no repeat). The thank-you screen stays visible while all saving runs in
         ' TimerImport, off the UI thread.
         tmr = New Threading.Timer(timerDelegate, Nothing, 4000, 0)
-        Return a
+        Return False
     End Function
     Private tmr As System.Threading.Timer
     Private timerDelegate As New TimerCallback(AddressOf TimerImport)
@@ -268,7 +267,7 @@ Public Class FinishPatient
             oldStmt = oldStmt & " delete from patient_complaints_detail where complaint_id = @nComplaintId"
             oldStmt = oldStmt & " insert into patient_complaints_detail (complaint_id, option_id, option_type_id, row_version, create_dt) "
             oldStmt = oldStmt & " select @nComplaintId, option_id, option_type_id, 1, getdate() "
-            oldStmt = oldStmt & " from k_patient_complaints_detail where complaint_id = " & Option_Type_Id.ToString
+            oldStmt = oldStmt & " from k_patient_complaints_detail where complaint_id = " & KioskComplaintId.ToString
             oldStmt = oldStmt & " end"
             oldStmt = oldStmt & " end"
             dbHelper.ExecuteNonQuery(gDBConnection2, CommandType.Text, oldStmt)

@@ -15,8 +15,7 @@ Public Class KioskAlert
 
         'Add any initialization after the InitializeComponent() call
 
-        Dim gWfPnlNavigation = melralin.solutions.globals.swglobals.gWfPnlNavigation
-        gWfPnlNavigation.Width = 0
+        melralin.solutions.globals.swglobals.gWfPnlNavigation.Width = 0
 
         'get key information
         fields = melralin.solutions.globals.swglobals.gTempString1.Split(chrDelimeter)

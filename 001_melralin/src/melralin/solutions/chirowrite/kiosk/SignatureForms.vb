@@ -67,14 +67,14 @@ Public Class SignatureForms
         _fields = gTempString1.Split(chrDelimeter)
 
         gWfPnlNavigation.Width = 0
-        lblInstructions.Text = CStr(_fields(1))
+        lblInstructions.Text = _fields(1)
         _patientId = CInt(_fields(0))
-        _fromFile = CStr(_fields(2))
+        _fromFile = _fields(2)
         _formId = CInt(_fields(3))
-        _description = CStr(_fields(4))
+        _description = _fields(4)
 
         ' Only an exact uppercase Y sets the flag; anything else leaves it False.
-        If CStr(_fields(5)) = "Y" Then
+        If _fields(5) = "Y" Then
             _bDisplayOnSummary = True
         End If
 
@@ -635,9 +635,7 @@ Public Class SignatureForms
         Dim clearbm As Bitmap
         Dim pleasebm As Bitmap
 
-        Dim wacomScreen As String = Application.StartupPath()
-        wacomScreen = IO.Path.Combine(wacomScreen, "Sign4x5.bmp")
-        sigbm = New Bitmap(wacomScreen)
+        sigbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "Sign4x5.bmp"))
         okbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "OK.bmp"))
         clearbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "CLEAR.bmp"))
         pleasebm = New Bitmap(IO.Path.Combine(Application.StartupPath, "please.bmp"))
@@ -753,9 +751,7 @@ Public Class SignatureForms
         Dim clearbm As Bitmap
         Dim pleasebm As Bitmap
 
-        Dim wacomScreen As String = Application.StartupPath()
-        wacomScreen = IO.Path.Combine(wacomScreen, "Sign1x5.bmp")
-        sigbm = New Bitmap(wacomScreen)
+        sigbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "Sign1x5.bmp"))
         okbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "OK.bmp"))
         clearbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "CLEAR.bmp"))
         pleasebm = New Bitmap(IO.Path.Combine(Application.StartupPath, "please.bmp"))
@@ -856,9 +852,7 @@ Public Class SignatureForms
         Dim clearbm As Bitmap
         Dim pleasebm As Bitmap
 
-        Dim wacomScreen As String = Application.StartupPath()
-        wacomScreen = IO.Path.Combine(wacomScreen, "Sign4x3.bmp")
-        sigbm = New Bitmap(wacomScreen)
+        sigbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "Sign4x3.bmp"))
         okbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "OK.bmp"))
         clearbm = New Bitmap(IO.Path.Combine(Application.StartupPath, "CLEAR.bmp"))
         pleasebm = New Bitmap(IO.Path.Combine(Application.StartupPath, "please.bmp"))

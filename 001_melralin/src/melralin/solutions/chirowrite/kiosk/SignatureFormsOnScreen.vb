@@ -45,7 +45,7 @@ Public Class SignatureFormsOnScreen
         If gRunAsKiosk Then
             If gnCurrentPatientLanguageId > 1 Then
                 ' Translations apply only in kiosk mode with a patient language id above 1.
-                Call Me.UpdateControlTranslations(DirectCast(Me, Control), gnCurrentPatientLanguageId)
+                Call Me.UpdateControlTranslations(Me, gnCurrentPatientLanguageId)
             End If
         End If
 
@@ -522,7 +522,7 @@ Public Class SignatureFormsOnScreen
         End If
         ' The position comes from signature_pos_x/y in the database, not from the field box. The
         ' box only supplies the size.
-        pg.Body.AddImage(vImage, CType(x, Double), CType(y, Double))
+        pg.Body.AddImage(vImage, x, y)
 
 
         'field must be flattened on kiosk else, fields removed on save and exports above of doesn't work'
