@@ -58,7 +58,7 @@ Public Class NewComplaints
             Dim nRow As Integer
 
             'Find all the new outcomes
-            dRow = dsWorkFlow.Tables("wf_items").Select("wf_category_id = 9998")
+            dRow = dsWorkFlow.Tables("wf_items").Select("wf_category_id = " & worxflow.KioskFlow.OutcomeCategory)
 
             'Now delete them - we don't want them added here
             For nRow = 0 To dRow.Length() - 1
