@@ -91,6 +91,7 @@ public class SuperviseTests
         File.WriteAllText(sb.MarkerPath, "");
         File.SetLastWriteTimeUtc(sb.MarkerPath, DateTime.UtcNow.AddSeconds(-6));
         running.Kill();
+        running.WaitForExit();
         Sandbox.WaitFor(() => sb.Targets().Length == 1, 12, "the restart once the marker aged");
         var after = sb.Log()[mark..];
         var held = after.IndexOf("Update marker detected; holding restart.", StringComparison.Ordinal);
