@@ -136,9 +136,9 @@ Public Class KioskMedication
                     status = "InActive"
                 End If
 
-                ' Single quotes are doubled so the name fits inside the SQL literal. This rewrites
-                ' the control's own Text, not a copy.
-                mycontrol.Text = mycontrol.Text.Replace("'", "''")
+                ' Single quotes are doubled so the name fits inside the SQL literal. This works on
+                ' a copy, so the control's own Text is left as shown.
+                Dim medName As String = mycontrol.Text.Replace("'", "''")
                 ' In VB a String equals Nothing when it is empty, so boxes still holding the
                 ' designer's "" ZColumnName (never filled by Populate) are skipped here.
                 If Not CType(mycontrol, swWindowControls.swCheckBox).ZColumnName = Nothing Then
@@ -153,7 +153,7 @@ Public Class KioskMedication
                     If status = "Active" Then
                         sql &= " ELSE "
                         sql &= " BEGIN"
-                        sql &= " INSERT INTO patient_medications (patient_id, medications_id, medication, status) VALUES (" & gnCurrentPatientId.ToString & ", " & CType(mycontrol, swWindowControls.swCheckBox).ZColumnName.ToString & ", '" & mycontrol.Text & "', '" & status & "') "
+                        sql &= " INSERT INTO patient_medications (patient_id, medications_id, medication, status) VALUES (" & gnCurrentPatientId.ToString & ", " & CType(mycontrol, swWindowControls.swCheckBox).ZColumnName.ToString & ", '" & medName & "', '" & status & "') "
                         sql &= " END "
                     End If
                     ExecuteNonQuery(gDBConnection1, CommandType.Text, sql)
