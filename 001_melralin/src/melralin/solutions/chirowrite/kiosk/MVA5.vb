@@ -84,7 +84,7 @@ Namespace melralin.solutions.chirowrite.kiosk
 
         Private Sub rbMedCareYes_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbMedCareYes.CheckedChanged
             If rbMedCareYes.Checked Then
-                pnlAdmitHosp.Enabled = True
+                pnlAdmitHosp.Enabled = rbHospital.Checked
                 pnlTransport.Enabled = True
                 pnlWentTo.Enabled = True
                 pnlWhen.Enabled = True
