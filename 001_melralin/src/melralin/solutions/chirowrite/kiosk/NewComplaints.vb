@@ -84,6 +84,7 @@ Public Class NewComplaints
         fComplaintLevel2 = New SelectComplaintArea(FirstName, LastName)
         AddHandler fComplaintLevel2.Populate, AddressOf PopulateComplaints
         fComplaintLevel2.ShowDialog()
+        fComplaintLevel2.Dispose()
 
     End Sub
 
