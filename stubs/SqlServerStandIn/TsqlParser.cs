@@ -1,6 +1,6 @@
 // Stand-in for SQL Server's T-SQL parser: splits a batch into statements (T-SQL needs no semicolons), reads its
-// control flow, and rewrites the T-SQL spellings SQLite lacks (dbo., dateadd parts, the database's own scalar
-// functions such as dbo.offsetdate, and SQL Server column types in CREATE TABLE).
+// control flow, and rewrites the T-SQL spellings SQLite lacks (dbo., dateadd parts, isnull, table hints, the database's
+// own scalar functions such as dbo.offsetdate, and SQL Server column types in CREATE TABLE).
 using System.Text;
 
 namespace SqlServerStandIn;
@@ -155,6 +155,15 @@ sealed partial class TsqlRunner
                 result.Add(next);
                 result.Add(new Token(TokenKind.String, tokens[i + 2].Text));
                 i += 2;
+            }
+            else if (isCall && token.Is("isnull"))
+            {
+                result.Add(new Token(TokenKind.Word, "ifnull"));
+            }
+            else if (isCall && token.Is("with") && result.Count > 0 && result[^1].Kind == TokenKind.Word)
+            {
+                // A table hint such as with (tablockx, holdlock): every write here already takes the whole database.
+                i = Arguments(tokens, i + 1).Close;
             }
             else if (isCall && _functions.TryGetValue(token.Text, out var function))
             {

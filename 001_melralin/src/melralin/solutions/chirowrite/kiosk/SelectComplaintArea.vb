@@ -62,49 +62,50 @@ Public Class SelectComplaintArea
 
         sSql = "select image_areas_id, description, coordinates, selected_color, tooltip_text, shape, location_options, default_location,body_side from image_areas where image_id = 1 and (status is null or status = 'Active')"
         rsGetImageField = dbHelper.ExecuteReader(gDBConnection1, CommandType.Text, sSql)
+        Try
+            While rsGetImageField.Read()
+                'Add Images & Region Names to Arrays
+                If rsGetImageField.GetInt32(0) > 0 Then
+                    If sNullToEmpty(rsGetImageField.Item(5)) = "Poly" Then
+                        ' Poly coordinates are x,y pairs, e.g. "10,20,30,40" gives the points (10,20)
+                        ' and (30,40).
+                        aBodyArea = BuildPoints(rsGetImageField.GetString(2))
+                        ReDim MyPoints(aBodyArea.Count - 1)
+                        aBodyArea.CopyTo(MyPoints)
+                    Else
+                        sCoordItems = rsGetImageField.GetString(2).Split(",")
+                    End If
 
-        While rsGetImageField.Read()
-            'Add Images & Region Names to Arrays
-            If rsGetImageField.GetInt32(0) > 0 Then
-                If sNullToEmpty(rsGetImageField.Item(5)) = "Poly" Then
-                    ' Poly coordinates are x,y pairs, e.g. "10,20,30,40" gives the points (10,20)
-                    ' and (30,40).
-                    aBodyArea = BuildPoints(rsGetImageField.GetString(2))
-                    ReDim MyPoints(aBodyArea.Count - 1)
-                    aBodyArea.CopyTo(MyPoints)
-                Else
-                    sCoordItems = rsGetImageField.GetString(2).Split(",")
+                    ImageCoordinatePoints.Add(rsGetImageField.GetString(2))
+                    ImageAreaId.Add(rsGetImageField.GetInt32(0))
+                    ImageSelectedColor.Add(rsGetImageField.GetInt32(3))
+                    ImageAreaDescription.Add(rsGetImageField.GetString(1))
+                    ImageAreaLocations.Add(sNullToEmpty(rsGetImageField.Item(6)))
+                    ImageAreaDefaultLocation.Add(sNullToEmpty(rsGetImageField.Item(7)))
+                    ImageAreaBodySide.Add(sNullToEmpty(rsGetImageField.Item(8)))
+
+                    ImageShape.Add(sNullToEmpty(rsGetImageField.Item(4)))
+                    ImageCoordinateShape.Add(sNullToEmpty(rsGetImageField.Item(5)))
+
+                    ' Add drawing regions to the imagemap
+
+                    'Add each the coordinates of each Image Area or Body Area to the ImageMap
+                    If sNullToEmpty(rsGetImageField.Item(5)) = "Poly" Then 'For Polygonal Regions
+                        ImageLocations.Add(ImageMap1.AddPolygon(sNullToEmpty(rsGetImageField.Item(4)), MyPoints))
+                    ElseIf sNullToEmpty(rsGetImageField.Item(5)) = "Rect" Then
+                        ' Rect uses the first four coordinate values; the ellipse branch below uses
+                        ' only the first three.
+                        ImageLocations.Add(ImageMap1.AddRectangle(sNullToEmpty(rsGetImageField.Item(4)), CInt(sCoordItems(0)), CInt(sCoordItems(1)), CInt(sCoordItems(2)), CInt(sCoordItems(3))))
+                    Else ' Circular or elliptical region
+                        ImageLocations.Add(ImageMap1.AddElipse(sNullToEmpty(rsGetImageField.Item(4)), CInt(sCoordItems(0)), CInt(sCoordItems(1)), CInt(sCoordItems(2))))
+                    End If
+                Else ' Defined the surrounding background quirk of the ImageMap control
+
                 End If
-
-                ImageCoordinatePoints.Add(rsGetImageField.GetString(2))
-                ImageAreaId.Add(rsGetImageField.GetInt32(0))
-                ImageSelectedColor.Add(rsGetImageField.GetInt32(3))
-                ImageAreaDescription.Add(rsGetImageField.GetString(1))
-                ImageAreaLocations.Add(sNullToEmpty(rsGetImageField.Item(6)))
-                ImageAreaDefaultLocation.Add(sNullToEmpty(rsGetImageField.Item(7)))
-                ImageAreaBodySide.Add(sNullToEmpty(rsGetImageField.Item(8)))
-
-                ImageShape.Add(sNullToEmpty(rsGetImageField.Item(4)))
-                ImageCoordinateShape.Add(sNullToEmpty(rsGetImageField.Item(5)))
-
-                ' Add drawing regions to the imagemap
-
-                'Add each the coordinates of each Image Area or Body Area to the ImageMap
-                If sNullToEmpty(rsGetImageField.Item(5)) = "Poly" Then 'For Polygonal Regions
-                    ImageLocations.Add(ImageMap1.AddPolygon(rsGetImageField.GetString(4), MyPoints))
-                ElseIf sNullToEmpty(rsGetImageField.Item(5)) = "Rect" Then
-                    ' Rect uses the first four coordinate values; the ellipse branch below uses
-                    ' only the first three.
-                    ImageLocations.Add(ImageMap1.AddRectangle(rsGetImageField.GetString(4), CInt(sCoordItems(0)), CInt(sCoordItems(1)), CInt(sCoordItems(2)), CInt(sCoordItems(3))))
-                Else ' Circular or elliptical region
-                    ImageLocations.Add(ImageMap1.AddElipse(rsGetImageField.GetString(4), CInt(sCoordItems(0)), CInt(sCoordItems(1)), CInt(sCoordItems(2))))
-                End If
-            Else ' Defined the surrounding background quirk of the ImageMap control
-
-            End If
-        End While
-
-        rsGetImageField.Close()
+            End While
+        Finally
+            rsGetImageField.Close()
+        End Try
 
     End Sub
     Private Function BuildPoints(ByVal Coordinates As String) As System.Collections.ArrayList
@@ -159,7 +160,6 @@ Public Class SelectComplaintArea
         Dim RecId As Integer
         Dim rs As SqlDataReader
         Dim sLocation As String
-        Dim iSeq As Integer
         ' gTempInteger2 stays -1 when the complaint already exists and becomes 1 only after a new
         ' row is inserted.
         gTempInteger2 = -1
@@ -179,26 +179,6 @@ Public Class SelectComplaintArea
             Return RecId
         End If
 
-        ' The new id is the highest id in the whole table plus one, e.g. 41 becomes 42.
-        sSql = " select max(complaint_id) from k_patient_complaints"
-        rs = ExecuteReader(gDBConnection2, CommandType.Text, sSql)
-        If rs.Read Then
-            RecId = intNullToEmpty(rs.Item(0))
-        End If
-        rs.Close()
-
-        RecId += 1
-
-        ' sequence_no is also numbered across the whole table, not per visit.
-        sSql = " select max(sequence_no) from k_patient_complaints"
-        rs = ExecuteReader(gDBConnection2, CommandType.Text, sSql)
-        If rs.Read Then
-            iSeq = intNullToEmpty(rs.Item(0))
-        End If
-        rs.Close()
-
-        iSeq = iSeq + 1
-
         'locations.. default.. L-left R-right or spinal..'N'
         If ImageAreaDefaultLocation.Item(index).ToString.Trim = "L" Then
             sLocation = "'Left'"
@@ -208,15 +188,28 @@ Public Class SelectComplaintArea
             sLocation = "null"
         End If
 
-        sSql = "insert into k_patient_complaints (patient_id, case_id, visit_id, complaint_id, image_areas_id, sequence_no, row_version,create_dt,new_condition,location ) values (" & _
+        ' The new id is the highest id in the whole table plus one, e.g. 41 becomes 42; it is
+        ' taken inside the insert itself so each kiosk gets its own id.
+        ' sequence_no is also numbered across the whole table, not per visit.
+        sSql = "insert into k_patient_complaints (patient_id, case_id, visit_id, complaint_id, image_areas_id, sequence_no, row_version,create_dt,new_condition,location ) select " & _
                 gnCurrentPatientId.ToString & "," & _
                 gnCurrentCaseId.ToString & "," & _
                 gnCurrentVisitId.ToString & "," & _
-                RecId.ToString & "," & _
+                "isnull(max(complaint_id), 0) + 1," & _
                 ImageAreasId.ToString & "," & _
-                iSeq.ToString & ","
-        sSql += "1,getdate(),'Y'," & sLocation & ")" 'create date
+                "isnull(max(sequence_no), 0) + 1,"
+        sSql += "1,getdate(),'Y'," & sLocation & " from k_patient_complaints with (tablockx, holdlock)" 'create date
         dbHelper.ExecuteNonQuery(gDBConnection2, CommandType.Text, sSql)
+
+        sSql = " select complaint_id from k_patient_complaints where patient_id = " & gnCurrentPatientId.ToString & _
+                " and case_id = " & gnCurrentCaseId.ToString & _
+                " and visit_id = " & gnCurrentVisitId.ToString & _
+                " and image_areas_id = " & ImageAreasId.ToString
+        rs = ExecuteReader(gDBConnection2, CommandType.Text, sSql)
+        If rs.Read Then
+            RecId = intNullToEmpty(rs.Item(0))
+        End If
+        rs.Close()
         gTempInteger2 = 1
         Return RecId
     End Function
@@ -234,25 +227,14 @@ Public Class SelectComplaintArea
     ''' </summary>
     Private Sub cbOtherItems_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbOtherItems.CheckedChanged
         Dim sSql As String
-        Dim rs As SqlDataReader
-        Dim nAlertId As Integer
 
-        sSql = " select max(alert_id) from patient_alerts"
-        rs = ExecuteReader(gDBConnection2, CommandType.Text, sSql)
-        If rs.Read Then
-            nAlertId = intNullToEmpty(rs.Item(0))
-        End If
-        rs.Close()
-
-        nAlertId = nAlertId + 1
-
-        ' The insert runs only when the patient has no active alert of type -1, so the id computed
-        ' above goes unused in that case.
+        ' The insert runs only when the patient has no active alert of type -1; the new id is the
+        ' highest alert id plus one, taken inside the insert itself.
         sSql = "if not exists (select * from patient_alerts where patient_id = " & gnCurrentPatientId.ToString & " and alert_type_id = -1 and status = 'Active' ) begin "
-        sSql += "insert into patient_alerts (patient_id, alert_id, alert_type_id, description, message_text,row_version,create_dt, status, occurs ) values ("
-        sSql += gnCurrentPatientId.ToString & "," & nAlertId.ToString & ", -1, 'KIOSK ALERT','Complaints to discuss with doctor',"
+        sSql += "insert into patient_alerts (patient_id, alert_id, alert_type_id, description, message_text,row_version,create_dt, status, occurs ) select "
+        sSql += gnCurrentPatientId.ToString & ", isnull(max(alert_id), 0) + 1, -1, 'KIOSK ALERT','Complaints to discuss with doctor',"
 
-        sSql += "1,getdate(), 'Active','Every Time') end"
+        sSql += "1,getdate(), 'Active','Every Time' from patient_alerts with (tablockx, holdlock) end"
         dbHelper.ExecuteNonQuery(gDBConnection2, CommandType.Text, sSql)
         Close()
 
