@@ -8,6 +8,8 @@ Namespace melralin.solutions.chirowrite.kiosk
 Public Class Signature
     Dim sign, ok, clear, please As IntPtr
 
+    Private Declare Function DeleteObject Lib "gdi32" (ByVal hObject As IntPtr) As Boolean
+
     Public Sub New()
         MyBase.New()
 
@@ -53,6 +55,10 @@ Public Class Signature
         ok = bm2.GetHbitmap()
         clear = bm3.GetHbitmap()
         please = bm4.GetHbitmap()
+        bm1.Dispose()
+        bm2.Dispose()
+        bm3.Dispose()
+        bm4.Dispose()
         Me.AxSigPlus1.TabletState = 1
         Me.AxSigPlus1.LCDCaptureMode = 2
         Me.AxSigPlus1.LCDRefresh(0, 0, 0, 240, 64)
@@ -174,6 +180,10 @@ Public Class Signature
         Me.AxSigPlus1.LCDRefresh(1, 10, 0, 53, 17)
         Me.AxSigPlus1.LCDRefresh(2, 0, 0, 240, 64)
         Me.AxSigPlus1.ClearTablet()
+        DeleteObject(sign)
+        DeleteObject(ok)
+        DeleteObject(clear)
+        DeleteObject(please)
         ' Re-enable Next on close so the workflow is not left blocked.
         gBtnWfNext.Enabled = True
     End Sub
