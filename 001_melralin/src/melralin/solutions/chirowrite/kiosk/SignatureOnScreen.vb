@@ -126,8 +126,11 @@ Public Class SignatureOnScreen
             Dim Bit As New System.Drawing.Bitmap(CombinedImage, CInt(CombinedImage.Width * nPercent), CInt(CombinedImage.Height * nPercent))
             Bit.SetResolution(300, 300)
             Bit.Save(mstream, System.Drawing.Imaging.ImageFormat.Jpeg)
-            Dim PicData() As Byte = mstream.GetBuffer
+            Dim PicData() As Byte = mstream.ToArray
             mstream.Close()
+            Bit.Dispose()
+            bitStart.Dispose()
+            CombinedImage.Dispose()
 
             cmd = New SqlCommand(strsql, gDBConnection1)
             cmd.Parameters.Add(New SqlParameter("@pic", SqlDbType.Image)).Value = PicData
@@ -141,9 +144,18 @@ Public Class SignatureOnScreen
     End Sub
 
     ''' <summary>
-    ''' Every close stores the capture, and the insert-if-absent keeps this to one row per visit.
+    ''' Every close with at least one stroke stores the capture, and the insert-if-absent keeps this to one row per visit.
     ''' </summary>
     Private Sub Signature_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        Dim nStrokes As Integer
+        If gRunningOnTabletPC Then
+            nStrokes = ipMisc1.Ink.Strokes.Count
+        Else
+            nStrokes = ipMisc1._inkOverlay.Ink.Strokes.Count
+        End If
+        If nStrokes <= 0 Then
+            Exit Sub
+        End If
         SaveOnScreenSignature()
         gBtnWfNext.Enabled = True
     End Sub
