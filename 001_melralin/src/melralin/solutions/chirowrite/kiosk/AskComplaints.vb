@@ -34,26 +34,14 @@ Public Class AskComplaints
     Public Overrides Function SaveComplete() As Boolean
 
         If rbYes.Checked Then
-            Dim nid As Integer
-
             Dim sSql As String
-            sSql = " select max(alert_id) from patient_alerts"
-            Dim dr As SqlDataReader = dbHelper.ExecuteReader(gDBConnection2, CommandType.Text, sSql)
-            If dr.Read Then
-                nid = intNullToEmpty(dr(0))
-
-            End If
-            ' Closed before the insert, since a SqlConnection without multiple active result sets
-            ' cannot run another command while a reader is open.
-            dr.Close()
-            ' Next alert_id is one past the highest, e.g. a maximum of 41 gives 42.
-            nid = nid + 1
             ' The "if not exists" guard keeps a single active type -1 alert per patient when Yes
-            ' is answered again.
+            ' is answered again. The next alert_id is one past the highest, e.g. a maximum of 41
+            ' gives 42, taken inside the insert itself so each kiosk gets its own id.
             sSql = "if not exists (select * from patient_alerts where patient_id = " & gnCurrentPatientId.ToString & " and alert_type_id = -1 and status = 'Active' ) begin "
-            sSql = sSql & "insert into patient_alerts (patient_id, alert_id, alert_type_id, description, message_text,row_version,create_dt, status, occurs ) values ("
-            sSql = sSql & gnCurrentPatientId.ToString & "," & nid.ToString & ", -1, 'KIOSK ALERT','Complaints to discuss with doctor',"
-            sSql = sSql & "1,getdate(), 'Active','Every Time') end"
+            sSql = sSql & "insert into patient_alerts (patient_id, alert_id, alert_type_id, description, message_text,row_version,create_dt, status, occurs ) select "
+            sSql = sSql & gnCurrentPatientId.ToString & ", isnull(max(alert_id), 0) + 1, -1, 'KIOSK ALERT','Complaints to discuss with doctor',"
+            sSql = sSql & "1,getdate(), 'Active','Every Time' from patient_alerts with (tablockx, holdlock) end"
             dbHelper.ExecuteNonQuery(gDBConnection2, CommandType.Text, sSql)
             Me.Close()
         Else
