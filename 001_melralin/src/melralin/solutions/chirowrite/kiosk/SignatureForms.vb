@@ -26,6 +26,9 @@ Public Class SignatureForms
     Private ok As IntPtr
     Private clear As IntPtr
     Private please As IntPtr
+
+    Private Declare Function DeleteObject Lib "gdi32" (ByVal hObject As IntPtr) As Boolean
+
     Private chrDelimeter() As Char = {Convert.ToChar(";")}
     Private _fields() As String
     Private _ScanImagePath As String
@@ -234,6 +237,10 @@ Public Class SignatureForms
                     End If
                 End If
             End If
+            DeleteObject(sign)
+            DeleteObject(ok)
+            DeleteObject(clear)
+            DeleteObject(please)
         End If
 
         AxSigPlus1.ClearTablet()
@@ -644,6 +651,10 @@ Public Class SignatureForms
         ok = okbm.GetHbitmap()
         clear = clearbm.GetHbitmap()
         please = pleasebm.GetHbitmap()
+        sigbm.Dispose()
+        okbm.Dispose()
+        clearbm.Dispose()
+        pleasebm.Dispose()
 
         AxSigPlus1.TabletState = 1
 
@@ -760,6 +771,10 @@ Public Class SignatureForms
         ok = okbm.GetHbitmap()
         clear = clearbm.GetHbitmap()
         please = pleasebm.GetHbitmap()
+        sigbm.Dispose()
+        okbm.Dispose()
+        clearbm.Dispose()
+        pleasebm.Dispose()
 
         AxSigPlus1.TabletState = 1
 
@@ -861,6 +876,10 @@ Public Class SignatureForms
         ok = okbm.GetHbitmap()
         clear = clearbm.GetHbitmap()
         please = pleasebm.GetHbitmap()
+        sigbm.Dispose()
+        okbm.Dispose()
+        clearbm.Dispose()
+        pleasebm.Dispose()
 
         AxSigPlus1.TabletState = 1
 
