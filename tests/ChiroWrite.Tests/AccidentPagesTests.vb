@@ -182,6 +182,7 @@ Public Class AccidentPagesTests
             Assert.False(run.Control(Of swPanel)("pnlWhen").Enabled)
             Check(run, "rbMedCareYes")
             Assert.True(run.Control(Of swPanel)("pnlWentTo").Enabled)
+            Assert.False(run.Control(Of swPanel)("pnlAdmitHosp").Enabled)
             Check(run, "rbDaysLater")
             run.Control(Of swTextBox)("txtDaysLater").Text = "3"
             Check(run, "SwRadioButton18", "rbHospital", "rbAdmittedHospYes")

@@ -120,6 +120,8 @@ Public Class ComplaintScreensTests
 
     <Fact>
     Public Sub SelectComplaintAreaTapRecordsTheComplaintOnceAndOpensItsFlowAndTheOtherBoxAddsTheKioskAlert()
+        ' An area without a tooltip is on the map like any other.
+        _db.Execute("update image_areas set tooltip_text = null where image_areas_id = 3")
         Using run As New FlowRunner(1)
             run.NextUntil(Of NewComplaints)()
             Dim first, again As Integer

@@ -219,8 +219,14 @@ Public Class SignatureTests
     End Sub
 
     <Fact>
-    Public Sub SignatureOnScreenStoresTheSignatureImageForTheKioskVisit()
-        Using run As FlowRunner = RunFlow("SignatureOnScreen", "Please sign below")
+    Public Sub SignatureOnScreenStoresTheSignatureImageForTheKioskVisitAndNothingOnBackWithoutSigning()
+        Using run As FlowRunner = RunFlow("IntroduceSection", "Before signing.", "SignatureOnScreen", "Please sign below")
+            run.NextStep()
+            run.ScreenAs(Of SignatureOnScreen)()
+            run.Back()
+            run.ScreenAs(Of IntroduceSection)()
+            Assert.Null(Biometrics("kvisit_id"))
+            run.NextStep()
             run.ScreenAs(Of SignatureOnScreen)()
             Assert.False(gBtnWfNext.Enabled)
             Dim ink As Control = SignOnScreen(run)
