@@ -45,7 +45,7 @@ Public Class FinishPatient
     Private timerDelegate As New TimerCallback(AddressOf TimerImport)
     ''' <summary>
     ''' Runs once on a thread-pool thread. The order is save, check in, export, wait, then close the
-    ''' kiosk form.
+    ''' kiosk form on its own thread.
     ''' </summary>
     Public Sub TimerImport(ByVal state As Object)
         'dispose of the timer object
@@ -59,7 +59,7 @@ Public Class FinishPatient
         End If
         ' Thread.Sleep counts in milliseconds.
         Thread.Sleep(gFinalScreenSeconds * 1000)
-        gKioskForm.Close()
+        gKioskForm.Invoke(New MethodInvoker(AddressOf gKioskForm.Close))
 
     End Sub
 
@@ -69,7 +69,8 @@ Public Class FinishPatient
         ' This must run first: complaints, outcomes and signatures are all written under
         ' NewVisitId, which only this step sets. Accident and medical history key on case id and
         ' the kiosk visit id instead.
-        CopyInsertVisit()       'insert central visit record
+        ' Without a visit there is nothing to write under, so the kiosk rows stay as they are.
+        If Not CopyInsertVisit() Then Return 'insert central visit record
         InsertUpdateComplaints()  'insert complains
         InsertAutoInfo()        'insert auto info
         InsertMedicalInfo()     'insert medical history info
@@ -79,7 +80,7 @@ Public Class FinishPatient
         End If
     End Sub
 
-    Private Sub CopyInsertVisit()
+    Private Function CopyInsertVisit() As Boolean
         'create a new visit based upon newest K-visit
         Dim ret As Integer
         If gSystemDebugLevel > 0 Then LogErrorToFile("start SaveKioskDataToStandardTables")
@@ -95,10 +96,9 @@ Public Class FinishPatient
         If ret = -1 Then
             'return of -1 means no standard visit exists, so insert
             Dim isVisitCreated As Boolean = InsertVisit()
-            ' Returning here only leaves CopyInsertVisit; SaveKioskDataToStandardTables still runs
-            ' the remaining steps.
+            ' Returning False here makes SaveKioskDataToStandardTables skip the remaining steps.
             If Not isVisitCreated Then
-                Return
+                Return False
             End If
         ElseIf ret = -2 Then
             'return of -2 means there is no visit for the current date, so a copy is in order
@@ -109,7 +109,8 @@ Public Class FinishPatient
             'return is a visit id, and we assume that that visit id = kvisit_id
             NewVisitId = ret
         End If
-    End Sub
+        Return True
+    End Function
     Private Function InsertVisit() As Boolean
         Dim stmt As String
         Dim dv As SqlDataReader
@@ -134,6 +135,7 @@ Public Class FinishPatient
             AuditInsert(201, gnCurrentPatientId, gnCurrentCaseId, NewVisitId, "", Today.ToShortDateString, "visits", "Kiosk Create Visit")
         Catch ex As Exception
             MessageBox.Show("There was a problem trying to create a new visit.")
+            Return False
         End Try
 
         ' The batch does not return the new id, so it is read back by patient, case and date.
