@@ -88,7 +88,9 @@ Public Class KioskAllergy
                       Today.Month.ToString("00") & "-" & _
                       Today.Day.ToString("00")
 
-        SQLString = " DELETE FROM patient_medication_allergy WHERE patient_id = " & gnCurrentPatientId.ToString & " "
+        ' The patient's allergies are kept as history: all are set inactive, and those in the boxes
+        ' are made active again below.
+        SQLString = " UPDATE patient_medication_allergy SET status = 'InActive' WHERE patient_id = " & gnCurrentPatientId.ToString & " "
 
         dbHelper.ExecuteNonQuery(swGlobals.gDBConnection1, CommandType.Text, SQLString)
 
@@ -113,7 +115,7 @@ Public Class KioskAllergy
                 SQLString = ""
                 SQLString &= " IF EXISTS (SELECT medication_allergy_id FROM patient_medication_allergy WHERE patient_id = " & gnCurrentPatientId.ToString & " AND medication = '" & medString & "' ) "
                 SQLString &= " BEGIN "
-                SQLString &= " UPDATE patient_medication_allergy SET status = '" & status & "' WHERE patient_id =  " & gnCurrentPatientId.ToString & " "
+                SQLString &= " UPDATE patient_medication_allergy SET status = '" & status & "', reaction = '" & reactionString & "' WHERE patient_id =  " & gnCurrentPatientId.ToString & " AND medication = '" & medString & "' "
                 SQLString &= " END "
                 SQLString &= " ELSE "
                 SQLString &= " BEGIN "
