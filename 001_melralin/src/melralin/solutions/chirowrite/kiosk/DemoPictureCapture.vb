@@ -74,8 +74,8 @@ Public Class DemoPictureCapture
             MessageBox.Show(ex.Message, "Error while running camera")
         End Try
 
-        ' When the control was not created, resolution and zoom are skipped.
-        If Me.cameraControl.Created = False Then
+        ' When the camera did not open, resolution and zoom are skipped.
+        If Me.cameraControl.CameraCreated = False Then
         Else
 
             resolutionList = Camera_NET.Camera.GetResolutionList(Me.cameraControl.Moniker)

@@ -143,7 +143,7 @@ Public Class PatientPicture
             MessageBox.Show(ex.Message, "Error while running camera")
         End Try
 
-        If Not cameraControl.Created Then
+        If Not cameraControl.CameraCreated Then
             'do nothing
         Else
 
