@@ -123,9 +123,9 @@ Public Class Signature
             If Me.AxSigPlus1.NumberOfTabletPoints() > 0 Then
                 ' Set the compression mode before reading SigString so the stored text uses it.
                 Me.AxSigPlus1.SigCompressionMode = 1
-                ' SaveSignature shows its own error and returns no status, so the workflow
-                ' advances either way.
-                Me.SaveSignature(AxSigPlus1.SigString)
+                ' SaveSignature shows its own error. After a failed save the screen stays, so OK
+                ' can be pressed again.
+                If Not Me.SaveSignature(AxSigPlus1.SigString) Then Exit Sub
                 Me.AxSigPlus1.LCDCaptureMode = 1
                 Me.AxSigPlus1.LCDRefresh(0, 0, 0, 240, 64)
                 Me.AxSigPlus1.TabletState = 0
@@ -155,7 +155,7 @@ Public Class Signature
     End Sub
 
 
-    Private Sub SaveSignature(ByVal SignatureText As String)
+    Private Function SaveSignature(ByVal SignatureText As String) As Boolean
 
         Dim sqlReader As SqlDataReader
         ' A row is inserted only when none exists for this visit, so a later OK keeps the first
@@ -171,9 +171,10 @@ Public Class Signature
 
         Catch ex As Exception
             MessageBox.Show("There was a problem saving the signature.")
-
+            Return False
         End Try
-    End Sub
+        Return True
+    End Function
 
     Private Sub Signature_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Me.AxSigPlus1.ClearSigWindow(0)
