@@ -50,6 +50,11 @@ Public Class SignatureForms
     Private bUsingLCDScreen As Boolean
     Private SignatureLCDWidth As Short
     Private SignatureLCDHeight As Short
+    ''' <summary>
+    ''' Set once Save Signature has passed its stroke check. Only then does an on-screen close save
+    ''' the form.
+    ''' </summary>
+    Private bSignatureAccepted As Boolean
 
 
     Public Sub New()
@@ -182,6 +187,8 @@ Public Class SignatureForms
     Private Sub SaveSignature(ByVal savePath As String)
 
         Dim SigString As String = ""
+        ' Without a scan path Populate set no file name, so there is nowhere to save.
+        If savePath Is Nothing Then Exit Sub
         ' UsePDFTechLibs must run before the insert. It writes the signed PDF and also sets
         ' imageTypeId, which InsertIntoPatientImagesTable writes into the row.
         UsePDFTechLibs(savePath)
@@ -203,12 +210,12 @@ Public Class SignatureForms
         ' write patient signature scanned into table
 
         If gCaptureSignatureOnScreen Then
-            ' On-screen signatures are saved here every time. pbSaveSignature has already refused
-            ' to move on without strokes.
-            SaveSignature(newFileName)
+            ' On-screen signatures are saved here once pbSaveSignature has accepted the strokes. A
+            ' form left by Back is not saved.
+            If bSignatureAccepted Then SaveSignature(newFileName)
             gBtnWfNext.Enabled = True
             viewer.Clear()
-            System.IO.File.Delete(tempFileName)
+            If Not tempFileName Is Nothing Then System.IO.File.Delete(tempFileName)
             Exit Sub
         End If
 
@@ -249,7 +256,7 @@ Public Class SignatureForms
         gBtnWfNext.Enabled = True
         ' The viewer is cleared before the temp file it was showing is deleted.
         viewer.Clear()
-        System.IO.File.Delete(tempFileName)
+        If Not tempFileName Is Nothing Then System.IO.File.Delete(tempFileName)
 
 
     End Sub
@@ -574,15 +581,18 @@ Public Class SignatureForms
             myImage = System.Drawing.Image.FromStream(ms)
         End If
 
-        ' The signature is stretched to the field box without keeping its shape: a 200 by 50 box
-        ' yields a 200 by 50 image whatever was drawn. Convert.ToInt32 rounds half to even, so
-        ' 49.5 and 50.5 both become 50.
-        oPDFImage = New PDFImage(myImage.GetThumbnailImage(Convert.ToInt32(imgWidth), Convert.ToInt32(imgHeight), Nothing, Nothing))
+        ' A form without a patient_sig field is saved without the signature image.
+        If Not pdfPage Is Nothing Then
+            ' The signature is stretched to the field box without keeping its shape: a 200 by 50
+            ' box yields a 200 by 50 image whatever was drawn. Convert.ToInt32 rounds half to
+            ' even, so 49.5 and 50.5 both become 50.
+            oPDFImage = New PDFImage(myImage.GetThumbnailImage(Convert.ToInt32(imgWidth), Convert.ToInt32(imgHeight), Nothing, Nothing))
 
-        If newPdfDoc.AcroForm.RadioGroups.Count > 0 Then
+            If newPdfDoc.AcroForm.RadioGroups.Count > 0 Then
+            End If
+
+            pdfPage.Body.AddImage(oPDFImage, x, y)
         End If
-
-        pdfPage.Body.AddImage(oPDFImage, x, y)
         ' Flattening turns the filled fields into fixed page content in the saved file.
         newPdfDoc.AcroForm.FlattenFormFields = True
         ' A failed save only adds an error message. SaveSignature still goes on to insert the
@@ -994,6 +1004,7 @@ Public Class SignatureForms
             Exit Sub
         End If
 
+        bSignatureAccepted = True
         gBtnWfNext.Enabled = True
         gBtnWfNext.PerformClick()
     End Sub

@@ -83,6 +83,10 @@ Public Class SignatureFormsOnScreen
     Dim bUsingLCDScreen As Boolean
     Dim SignatureLCDWidth As Int16
     Dim SignatureLCDHeight As Int16
+    ''' <summary>
+    ''' Set once Save Signature has passed its stroke check. Only then does closing save the form.
+    ''' </summary>
+    Dim bSignatureAccepted As Boolean
 
     ''' <summary>
     ''' Off a tablet PC an InkOverlay is attached to the picture's handle and enabled at once. On a
@@ -109,6 +113,8 @@ Public Class SignatureFormsOnScreen
     Private Sub SaveSignature(ByVal savePath As String)
 
         Dim sigString As String = ""
+        ' Without a scan path Populate set no file name, so there is nowhere to save.
+        If savePath Is Nothing Then Exit Sub
 
         UsePDFTechLibs(savePath)
 
@@ -117,19 +123,20 @@ Public Class SignatureFormsOnScreen
     End Sub
 
     ''' <summary>
-    ''' Runs on every close, so the signed file and the patient_images row are written here. The
-    ''' temp file is deleted only after UsePDFTechLibs has read it.
+    ''' Runs on every close. Once Save Signature was used, the signed file and the patient_images
+    ''' row are written here; a form left by Back is not saved. The temp file is deleted only after
+    ''' UsePDFTechLibs has read it.
     ''' </summary>
     Private Sub Signature_Closing(ByVal sender As Object, _
     ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        SaveSignature(newFileName)
+        If bSignatureAccepted Then SaveSignature(newFileName)
 
         gBtnWfNext.Enabled = True
 
 
         viewer.Clear()
 
-        File.Delete(tempFileName)
+        If Not tempFileName Is Nothing Then File.Delete(tempFileName)
 
 
     End Sub
@@ -501,8 +508,7 @@ Public Class SignatureFormsOnScreen
 
         Dim old_width, old_height As Single
         Dim pg As PDFPage
-        ' The template must contain a patient_sig field. Without it pg stays Nothing and the
-        ' AddImage call fails.
+        ' Without a patient_sig field pg stays Nothing and the form is saved without the image.
         If Not (vDoc.AcroForm.Fields("patient_sig") Is Nothing) Then
             old_width = CType(vDoc.AcroForm.Fields("patient_sig"), PDFCustomAnnotation).Box.Width
             old_height = CType(vDoc.AcroForm.Fields("patient_sig"), PDFCustomAnnotation).Box.Height
@@ -513,16 +519,18 @@ Public Class SignatureFormsOnScreen
         Dim img As System.Drawing.Image = CreateScreenshot3(ipMisc1)
 
         Dim myVoid As IntPtr
-        ' The ink image is stretched to the field box size, so aspect ratio is not kept.
-        ' Convert.ToInt32 rounds half to even, so a width of 150.5 becomes 150.
-        vImage = New PDFImage(CType(img.GetThumbnailImage(Convert.ToInt32(old_width), Convert.ToInt32(old_height), Nothing, myVoid), Bitmap))
+        If Not pg Is Nothing Then
+            ' The ink image is stretched to the field box size, so aspect ratio is not kept.
+            ' Convert.ToInt32 rounds half to even, so a width of 150.5 becomes 150.
+            vImage = New PDFImage(CType(img.GetThumbnailImage(Convert.ToInt32(old_width), Convert.ToInt32(old_height), Nothing, myVoid), Bitmap))
 
-        If vDoc.AcroForm.RadioGroups.Count > 0 Then
+            If vDoc.AcroForm.RadioGroups.Count > 0 Then
 
+            End If
+            ' The position comes from signature_pos_x/y in the database, not from the field box.
+            ' The box only supplies the size.
+            pg.Body.AddImage(vImage, x, y)
         End If
-        ' The position comes from signature_pos_x/y in the database, not from the field box. The
-        ' box only supplies the size.
-        pg.Body.AddImage(vImage, x, y)
 
 
         'field must be flattened on kiosk else, fields removed on save and exports above of doesn't work'
@@ -591,6 +599,7 @@ Public Class SignatureFormsOnScreen
                 Exit Sub
             End If
         End If
+        bSignatureAccepted = True
         gBtnWfNext.Enabled = True
 
         gBtnWfNext.PerformClick()
