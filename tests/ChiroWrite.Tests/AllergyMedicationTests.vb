@@ -23,13 +23,23 @@ Public Class AllergyMedicationTests
                     id & ", 1, '" & medication & "', 'Rash', '" & status & "', '2026-01-05')")
     End Sub
 
+    ' Medication, reaction, status and effective date of the patient's allergy of the medication.
+    Private Function Allergy(ByVal medication As String) As String
+        Dim saved As New List(Of String)
+        For Each column As String In {"medication", "reaction", "status", "effective_dt"}
+            saved.Add(_db.Scalar("select " & column & " from patient_medication_allergy where patient_id = 1 and medication = '" & medication & "'").ToString)
+        Next
+        Return String.Join("|", saved)
+    End Function
+
     <Fact>
     Public Sub AllergyPickersFillTheBoxesAndSaveReplacesThePatientsActiveAllergies()
         AddAllergy(1, "Aspirin", "Active")
         AddAllergy(2, "Codeine", "InActive")
+        AddAllergy(3, "Latex", "Active")
         Using run As New FlowRunner(1)
             run.NextUntil(Of KioskAllergy)()
-            Assert.Equal("Aspirin|Rash|", run.Control(Of swTextBox)("txtMed1").Text & "|" & run.Control(Of swTextBox)("txtReaction1").Text & "|" & run.Control(Of swTextBox)("txtMed2").Text)
+            Assert.Equal("Aspirin|Rash|Latex", run.Control(Of swTextBox)("txtMed1").Text & "|" & run.Control(Of swTextBox)("txtReaction1").Text & "|" & run.Control(Of swTextBox)("txtMed2").Text)
             ' The grids as the patient sees them: data rows only, the caption row is the header.
             Dim medications As DataGridView = run.Control(Of C1FlexGrid)("fgMedication")
             Dim reactions As DataGridView = run.Control(Of C1FlexGrid)("fgReaction")
@@ -47,16 +57,16 @@ Public Class AllergyMedicationTests
             reactions.CurrentCell = reactions.Rows(1).Cells(0)
             Tap(reactions)
             Assert.Equal("Penicillin|Hives", run.Control(Of swTextBox)("txtMed2").Text & "|" & run.Control(Of swTextBox)("txtReaction2").Text)
-            run.Control(Of swTextBox)("txtMed1").Text = ""
+            run.Control(Of swTextBox)("txtReaction1").Text = "Hives"
 
             run.NextStep()
 
-            Assert.Equal(1, CInt(_db.Scalar("select count(*) from patient_medication_allergy where patient_id = 1")))
-            Dim saved As New List(Of String)
-            For Each column As String In {"medication", "reaction", "status", "effective_dt"}
-                saved.Add(_db.Scalar("select " & column & " from patient_medication_allergy where patient_id = 1").ToString)
-            Next
-            Assert.Equal("Penicillin|Hives|Active|" & Today.ToString, String.Join("|", saved))
+            ' The allergies no longer in the boxes stay as inactive history; the one kept keeps its date.
+            Assert.Equal(4, CInt(_db.Scalar("select count(*) from patient_medication_allergy where patient_id = 1")))
+            Assert.Equal("Penicillin|Hives|Active|" & Today.ToString, Allergy("Penicillin"))
+            Assert.Equal("Aspirin|Hives|Active|" & #1/5/2026#.ToString, Allergy("Aspirin"))
+            Assert.Equal("Latex|Rash|InActive|" & #1/5/2026#.ToString, Allergy("Latex"))
+            Assert.Equal("Codeine|Rash|InActive|" & #1/5/2026#.ToString, Allergy("Codeine"))
         End Using
     End Sub
 

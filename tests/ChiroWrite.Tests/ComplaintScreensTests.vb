@@ -39,9 +39,10 @@ Public Class ComplaintScreensTests
         timer.Start()
     End Sub
 
-    ' Answers the next message box with the button; its caption goes into shown.
-    Friend Shared Sub Answer(ByVal result As DialogResult, ByVal shown As List(Of String))
+    ' Answers the next message box with the button, once first (if given) has run; its caption goes into shown.
+    Friend Shared Sub Answer(ByVal result As DialogResult, ByVal shown As List(Of String), Optional ByVal first As Action = Nothing)
         WhenOpen(Function(f) f.GetType().Name = "MessageBoxForm", Sub(box)
+                                                                     If first IsNot Nothing Then first()
                                                                      shown.Add(box.Text)
                                                                      box.DialogResult = result
                                                                  End Sub)

@@ -20,13 +20,14 @@ Public Class FinishPatientTests
     End Sub
 
     ' Runs a flow of the finish screen alone for patient 1, with one new complaint (area 2, Neck) recorded for the
-    ' kiosk visit.
-    Private Function RunToTheEnd(Optional ByVal atLeastMs As Integer = 4000) As FlowRunner
+    ' kiosk visit; onShow runs once the screen is shown.
+    Private Function RunToTheEnd(Optional ByVal atLeastMs As Integer = 4000, Optional ByVal onShow As Action = Nothing) As FlowRunner
         Dim run As FlowRunner = FlowRunner.OfSteps(_db, 90, "FinishPatient", "Please take a seat.")
         _db.Execute("insert into k_patient_complaints (complaint_id, patient_id, case_id, visit_id, image_areas_id, sequence_no, location, severity, new_condition) " &
                     "values (900, 1, 1, " & gnCurrentVisitId & ", 2, 1, 'Left', 'Severe', 'Y')")
         _db.Execute("insert into k_patient_complaints_detail (complaint_id, option_id, option_type_id) values (900, 1, 2)")
         run.ScreenAs(Of FinishPatient)()
+        If onShow IsNot Nothing Then onShow()
         Assert.Equal("Please take a seat.", run.Control(Of swLabel)("lblFinalBody").Text)
         Assert.Equal("Thank you Pat", run.Control(Of swLabel)("lblFinalName").Text)
         Assert.Equal(0, gWfPnlNavigation.Width)
@@ -81,5 +82,19 @@ Public Class FinishPatientTests
         Dim line As String = File.ReadAllLines(Path.Combine(folder, "KioskArrived.txt"))(0)
         Assert.StartsWith("""P1"",""7"",""" & Today.ToString("yyyy-MM-dd") & """,", line)
         Directory.Delete(folder, True)
+    End Sub
+
+    <Fact>
+    Public Sub AVisitThatCannotBeCreatedLeavesTheKioskAnswersInPlace()
+        ' The connection is lost when the visit is inserted and back when its message is answered.
+        Dim kept As SqlClient.SqlConnection = gDBConnection1
+        Dim shown As New List(Of String)
+        ComplaintScreensTests.Answer(DialogResult.OK, shown, Sub() gDBConnection1 = kept)
+        RunToTheEnd(onShow:=Sub() gDBConnection1 = New SqlClient.SqlConnection("Data Source=127.0.0.1,1;Connect Timeout=1")).Dispose()
+        Assert.Single(shown)
+        Assert.Equal(0, CInt(_db.Scalar("select count(*) from visits")))
+        Assert.Equal(0, CInt(_db.Scalar("select count(*) from patient_complaints")))
+        Assert.Equal(1, CInt(_db.Scalar("select count(*) from k_patient_complaints")))
+        Assert.Equal("CheckedIn", _db.Scalar("select status from checked_in where patient_id = 1"))
     End Sub
 End Class

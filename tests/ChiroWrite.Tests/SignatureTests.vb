@@ -51,15 +51,15 @@ Public Class SignatureTests
         Return "{patient_id};Please sign the consent.;" & _template & ";1;Consent;" & onSummary & ";" & caseId
     End Function
 
-    ' A two-page form: the patient's and the case's fields and the signature box on page 1.
-    Private Shared Sub MakeTemplate(ByVal file As String)
+    ' A two-page form: the patient's and the case's fields and (unless left out) the signature box on page 1.
+    Private Shared Sub MakeTemplate(ByVal file As String, Optional ByVal withSignatureBox As Boolean = True)
         Dim doc As New iTextSharp.text.Document(iTextSharp.text.PageSize.LETTER)
         Using fs As New FileStream(file, FileMode.Create)
             Dim writer = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, fs)
             doc.Open()
             doc.Add(New iTextSharp.text.Paragraph("Consent to treatment"))
             Dim y As Integer = 700
-            For Each name In {"patient_name", "date_time", "insurance_name", "provider_name", "patient_sig"}
+            For Each name In {"patient_name", "date_time", "insurance_name", "provider_name", "patient_sig"}.Take(If(withSignatureBox, 5, 4))
                 Dim field As New iTextSharp.text.pdf.TextField(writer, New iTextSharp.text.Rectangle(100, y, 300, y + 40), name)
                 writer.AddAnnotation(field.GetTextField())
                 y -= 60
@@ -174,6 +174,15 @@ Public Class SignatureTests
             Assert.False(gBtnWfNext.Enabled)
             Dim pad As Control = run.Control(Of Control)("AxSigPlus1")
             Sign(pad)
+            ' With the connection lost (back by the time the message is answered) the save fails: the screen
+            ' stays and OK saves.
+            Dim kept As SqlClient.SqlConnection = gDBConnection1
+            gDBConnection1 = New SqlClient.SqlConnection("Data Source=127.0.0.1,1;Connect Timeout=1")
+            Dim shown As New List(Of String)
+            ComplaintScreensTests.Answer(DialogResult.OK, shown, Sub() gDBConnection1 = kept)
+            Tap(pad, OkX, OkY)
+            Assert.Single(shown)
+            run.ScreenAs(Of Signature)()
             Tap(pad, OkX, OkY)
 
             run.ScreenAs(Of IntroduceSection)()
@@ -268,8 +277,12 @@ Public Class SignatureTests
     Public Sub SignatureFormsOnScreenModeFillsSignsAndFilesTheForm()
         gCaptureSignatureOnScreen = True
         Dim filledAt As Date = Now
-        Using run As FlowRunner = RunFlow("SignatureForms", FormStep("Y", 1))
+        Using run As FlowRunner = RunFlow("IntroduceSection", "Before the form.", "SignatureForms", FormStep("Y", 1))
+            run.NextStep()
             run.ScreenAs(Of SignatureForms)()
+            run.Back()
+            Assert.Equal(0, CInt(_db.Scalar("select count(*) from patient_images")))
+            run.NextStep()
             Assert.False(gBtnWfNext.Enabled)
             run.Control(Of Button)("btnClear").PerformClick()
             Assert.True(run.Control(Of Panel)("pnlOnScreenSignature").Visible)
@@ -301,8 +314,12 @@ Public Class SignatureTests
     <Fact>
     Public Sub SignatureFormsOnScreenFillsSignsAndFilesTheForm()
         Dim filledAt As Date = Now
-        Using run As FlowRunner = RunFlow("SignatureFormsOnScreen", FormStep("Y", 1))
+        Using run As FlowRunner = RunFlow("IntroduceSection", "Before the form.", "SignatureFormsOnScreen", FormStep("Y", 1))
+            run.NextStep()
             run.ScreenAs(Of SignatureFormsOnScreen)()
+            run.Back()
+            Assert.Equal(0, CInt(_db.Scalar("select count(*) from patient_images")))
+            run.NextStep()
             run.Control(Of Button)("btnSign").PerformClick()
             SignOnScreen(run)
 
@@ -323,6 +340,46 @@ Public Class SignatureTests
             Assert.DoesNotContain("(Acme Health)", f.Text.ToString)
             Assert.DoesNotContain("(Dana Reed)", f.Text.ToString)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFormWithoutASignatureBoxIsFiledWithoutTheImage()
+        gCaptureSignatureOnScreen = True
+        MakeTemplate(Path.Combine(_work, "notice.pdf"), False)
+        Dim notice As String = FormStep("Y", 1).Replace("consent.pdf", "notice.pdf")
+        Using run As FlowRunner = RunFlow("SignatureFormsOnScreen", notice, "SignatureForms", notice)
+            run.Control(Of Button)("btnSign").PerformClick()
+            SignOnScreen(run)
+            run.ScreenAs(Of SignatureForms)()
+            Assert.Equal("2|0", ReadSignedForm().Pages & "|" & ReadSignedForm().Images)
+            _db.Execute("delete from patient_images")
+            run.Control(Of Button)("btnClear").PerformClick()
+            SignOnScreen(run)
+
+            run.ScreenAs(Of IntroduceSection)()
+            Assert.Equal("2|0", ReadSignedForm().Pages & "|" & ReadSignedForm().Images)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WithoutAScanPathTheFormScreensSayItAndFileNothing()
+        gCaptureSignatureOnScreen = True
+        _db.Execute("update system_settings set scan_path = ''")
+        Dim shown As New List(Of String)
+        ComplaintScreensTests.Answer(DialogResult.OK, shown)
+        Using run As FlowRunner = RunFlow("SignatureFormsOnScreen", FormStep("Y", 1), "SignatureForms", FormStep("Y", 1))
+            run.Control(Of Button)("btnSign").PerformClick()
+            ComplaintScreensTests.Answer(DialogResult.OK, shown)
+            SignOnScreen(run)
+            run.ScreenAs(Of SignatureForms)()
+            run.Control(Of Button)("btnClear").PerformClick()
+            SignOnScreen(run)
+
+            run.ScreenAs(Of IntroduceSection)()
+        End Using
+        _db.Execute("update system_settings set scan_path = 'scans'")
+        Assert.Equal({"Scan Error", "Scan Error"}, shown)
+        Assert.Equal(0, CInt(_db.Scalar("select count(*) from patient_images")))
     End Sub
 
 End Class
